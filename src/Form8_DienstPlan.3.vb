@@ -9,7 +9,7 @@ Partial Public Class Form8_DienstPlan
     ''' Each display uses two flags. Both False means nothing is there to toggle and the button only
     ''' beeps. Otherwise exactly one is True: Anzeige means shown, AnzLoeschen means hidden.
     ''' </summary>
-    Private KzWeichenAnzeige As Boolean : Private KzWeichenAnzLoeschen As Boolean
+    Private KzWeichenAnzeige As Boolean
     Private KzDetailAnzeige As Boolean : Private KzSignalWahl As Boolean
     Private KzSteuerstrAnzeige As Boolean : Private KzGBSWeiStrAnz As Boolean : Private KzGBSWeiStrAus As Boolean : Private KzWeiStrAus As Boolean
 

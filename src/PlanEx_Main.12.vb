@@ -1,13 +1,13 @@
 Option Strict Off
 Option Explicit On
 
-Partial Public Module PlanEx_Main
+Partial Public Class PlanEx_Main
 
     ''' <summary>
     ''' Swaps only the first comma or point found, so "1.234,5" becomes "1,234,5". Feld is ByRef and
     ''' is changed in place. An empty field or Nothing leaves the loop without running.
     ''' </summary>
-    Public Sub P54_KommaPunktWandlung(ByRef Feld As String)
+    Public Shared Sub P54_KommaPunktWandlung(ByRef Feld As String)
         'von "," nach "." oder umgekehrt
         Dim Zs, l_Feld As Byte
         ' Zs and l_Feld are Byte, so the field must fit in 255 characters.
@@ -24,7 +24,7 @@ Partial Public Module PlanEx_Main
         Next
     End Sub
 
-    Public Sub P55_DienstPlanLoeschen(ByVal KzSignaleLoeschen As Boolean)
+    Public Shared Sub P55_DienstPlanLoeschen(ByVal KzSignaleLoeschen As Boolean)
         Dim Gs As Byte
         Dim Zs As Short
         Dim Wert As Byte
@@ -148,4 +148,4 @@ Partial Public Module PlanEx_Main
     End Sub
 
 
-End Module
+End Class

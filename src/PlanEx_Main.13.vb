@@ -1,4 +1,3 @@
-Imports PLX271.Form_Main
 
 Partial Public Class PlanEx_Main
     ''' <summary>

@@ -1,13 +1,13 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Partial Module PlanEx_Main
+Partial Public Class PlanEx_Main
 	
     ''' <summary>
     ''' Resets every cell of the 101 by 101 grid. 255 in GlAnl_GleisSymbol marks an empty cell,
     ''' which the counting and numbering routines skip.
     ''' </summary>
-    Sub P57_GleisTabellenGrundstellen()
+    Public Shared Sub P57_GleisTabellenGrundstellen()
 
         '-------------------------------------------------------------------------------
         'Name:      P57_GleisTabellenGrundstellen
@@ -120,7 +120,7 @@ Partial Module PlanEx_Main
 
     End Sub
 
-    Sub P58_ValidierungsTabEinlesen()
+    Public Shared Sub P58_ValidierungsTabEinlesen()
 
         '-------------------------------------------------------------------------------
         'Name:      P58_ValidierungsTabEinlesen
@@ -206,7 +206,7 @@ Partial Module PlanEx_Main
     ''' Counts tracks in the window Glx_Low..Glx_High by Gly_Low..Gly_High. Cells holding 255 or
     ''' symbol 15 count nothing.
     ''' </summary>
-    Sub P59_AnzGleiseAktualisieren()
+    Public Shared Sub P59_AnzGleiseAktualisieren()
 
         '-------------------------------------------------------------------------------
         'Name:      P59_AnzGleiseAktualisieren
@@ -257,7 +257,7 @@ Partial Module PlanEx_Main
     ''' Grows the route tables by ten entries in the last dimension. ReDim Preserve can change only
     ''' that dimension, so the first two stay at 100 and 7.
     ''' </summary>
-    Sub P60_DimDiAnpassenWege()
+    Public Shared Sub P60_DimDiAnpassenWege()
 
         '-------------------------------------------------------------------------------
         'Name:      P60_DimDiAnpassenWege
@@ -308,7 +308,7 @@ Partial Module PlanEx_Main
 
     End Sub
 
-    Sub P61_EinzelGleisNumerierung()
+    Public Shared Sub P61_EinzelGleisNumerierung()
 
         '-------------------------------------------------------------------------------
         'Name:      P61_EinzelGleisNumerierung
@@ -413,7 +413,7 @@ Partial Module PlanEx_Main
     ''' Moves to the next block index and grows the four block-range arrays by one slot when the
     ''' index passes GleisTeil_Dim. Preserve keeps the ranges already stored.
     ''' </summary>
-    Sub P62_GleisTeilIndErhoehen()
+    Public Shared Sub P62_GleisTeilIndErhoehen()
         '-------------------------------------------------------------------------------
         'Name:      P62_GleisTeilIndErhoehen
         '
@@ -435,7 +435,7 @@ Partial Module PlanEx_Main
         End If
     End Sub
 
-    Sub P64_WeichenNumerierung()
+    Public Shared Sub P64_WeichenNumerierung()
 
         '-------------------------------------------------------------------------------
         'Name:      P64_WeichenNumerierung
@@ -516,7 +516,7 @@ Partial Module PlanEx_Main
     ''' not set after that call; otherwise the GBlock tables and GlSym_AnzGlTyp keep their previous
     ''' values.
     ''' </summary>
-    Sub P65_BlockParameterLesen(ByRef Para_Winkel As Single, ByRef Para_Abstand As Single, ByRef Para_Radius As Single, ByRef KzMeldung As Byte)
+    Public Shared Sub P65_BlockParameterLesen(ByRef Para_Winkel As Single, ByRef Para_Abstand As Single, ByRef Para_Radius As Single, ByRef KzMeldung As Byte)
 
         '-------------------------------------------------------------------------------
         'Name:      P65_BlockParameterLesen
@@ -675,4 +675,4 @@ Partial Module PlanEx_Main
 
     End Sub
 
-End Module
+End Class

@@ -2,8 +2,6 @@ Imports System.IO
 
 Partial Public Class PlanEx_Main
 
-    Public Shared DiPla_DimFilter As Byte
-
     ' Declarationen Kap.x
 
     ' Unterprogramme Block

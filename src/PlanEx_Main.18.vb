@@ -1,12 +1,12 @@
 Option Strict Off
 Option Explicit On
-Partial Public Module PlanEx_Main
+Partial Public Class PlanEx_Main
     ''' <summary>
     ''' Copies every field of timetable row xq into row xz. Conflict entries are copied only up to
     ''' the current DiPla_Dim* bounds, and the eight columns match the eight target tracks and
     ''' routes.
     ''' </summary>
-    Public Sub P84_DienstplanZeileUbertragen(ByVal xq As Short, ByVal xz As Short)
+    Public Shared Sub P84_DienstplanZeileUbertragen(ByVal xq As Short, ByVal xz As Short)
 
         Dim Zeile As Short
         Dim Spalte As Byte
@@ -138,7 +138,7 @@ Partial Public Module PlanEx_Main
 
     End Sub
 
-    Public Sub P85_EinfuegungPruefen(ByRef KzKonflikt As Boolean)
+    Public Shared Sub P85_EinfuegungPruefen(ByRef KzKonflikt As Boolean)
 
         Dim Zeile As Short
 
@@ -216,7 +216,7 @@ Partial Public Module PlanEx_Main
 
     End Sub
 
-    Public Sub P86_KonfliktTabellenGrundstellen()
+    Public Shared Sub P86_KonfliktTabellenGrundstellen()
 
         ' ReDim without Preserve drops every stored conflict and leaves one slot per row and
         ' column. The Dim and Ind counters below are set to 0 to match that upper bound. The
@@ -289,7 +289,7 @@ Partial Public Module PlanEx_Main
 
     End Sub
 
-    Public Sub P87_FolgeWegAlternativen(ByRef Weg_Nord As Boolean, ByRef Weg_Mitte As Boolean, ByRef Weg_Süd As Boolean, ByVal StrX As Short, ByVal StrY As Short, ByVal StrY_Alt As Short, ByVal StrStepX As Short, ByVal StrStepY As Short, ByVal KzZielRicht_WO As Char)
+    Public Shared Sub P87_FolgeWegAlternativen(ByRef Weg_Nord As Boolean, ByRef Weg_Mitte As Boolean, ByRef Weg_Süd As Boolean, ByVal StrX As Short, ByVal StrY As Short, ByVal StrY_Alt As Short, ByVal StrStepX As Short, ByVal StrStepY As Short, ByVal KzZielRicht_WO As Char)
 
         ' All three outputs are cleared first, so every early Exit Sub reports no onward way.
         Weg_Nord = False
@@ -449,7 +449,7 @@ Partial Public Module PlanEx_Main
 
     End Sub
 
-    Public Sub P88_WeichenLaternenAnpassen(ByVal s As Byte, ByVal r As Byte, ByVal l As Byte, ByVal x As Byte, ByVal y As Byte)
+    Public Shared Sub P88_WeichenLaternenAnpassen(ByVal s As Byte, ByVal r As Byte, ByVal l As Byte, ByVal x As Byte, ByVal y As Byte)
 
         Dim KSX As String
 
@@ -470,7 +470,7 @@ Partial Public Module PlanEx_Main
     ''' Looks for a symbol 3 cell whose neighbour on its open side is symbol 13. That neighbour is
     ''' on the left for Ausrichtung 0 or 1 and on the right otherwise.
     ''' </summary>
-    Public Sub P89_InkompatibilitätKopfgleisZuTrenngleisFeststellen(ByRef KzF As Boolean, ByRef x As Byte, ByRef y As Byte)
+    Public Shared Sub P89_InkompatibilitätKopfgleisZuTrenngleisFeststellen(ByRef KzF As Boolean, ByRef x As Byte, ByRef y As Byte)
 
         Dim Val As Byte
         Dim Ausr As Byte
@@ -502,4 +502,4 @@ Partial Public Module PlanEx_Main
 
     End Sub
 
-End Module
+End Class

@@ -118,6 +118,7 @@ Partial Public Class PlanEx_Main
     ''' <summary>
     ''' The single As Byte applies to every name in the list, so all six coordinates are Byte. The
     ''' _Alt values start at 255, which lies outside the grid range 0 to 100 and so matches no cell.
+    ''' Posx/Posy are the current marked cell. P13 treats 0 and 100 as the edges.
     ''' </summary>
     Public Shared Glx_Low, Glx_High, Gly_Low, Gly_High, Posx, Posy As Byte, Posx_Alt As Byte = 255, Posy_Alt As Byte = 255
     Public Shared GlAnl_AnzGleiseAkt As Int16

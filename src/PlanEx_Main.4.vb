@@ -11,17 +11,6 @@ Partial Public Class PlanEx_Main
     '* Datum        : 19.09.2007
     '******************************************************************************
 
-    Public Shared RB2 As Boolean
-    Public Shared RB3 As Boolean
-    Public Shared RB4 As Boolean
-    Public Shared Glx_High As Byte
-    Public Shared Gly_Low As Byte
-    Public Shared Gly_High As Byte
-    ''' <summary>
-    ''' Current marked cell. P13 treats 0 and 100 as the edges.
-    ''' </summary>
-    Public Shared Posx As Byte
-    Public Shared Posy As Byte
 
     '*************************************************************************************
     '* Funktionsname: P02_SymbolAuswahl_Drehen

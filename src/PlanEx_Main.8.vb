@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
-Partial Public Module PlanEx_Main
-    Public Sub P44_ParameterLesen(ByRef KzFehler As Boolean, ByRef MyForm As Form3_Main)
+Partial Public Class PlanEx_Main
+    Public Shared Sub P44_ParameterLesen(ByRef KzFehler As Boolean, ByRef MyForm As Form3_Main)
 
 
 
@@ -248,7 +248,7 @@ Partial Public Module PlanEx_Main
 
 
     End Sub
-    Public Sub P45_ParmSeparieren(ByRef Parmsatz As String, ByRef Parameter As String, ByRef ParmInhalt As String)
+    Public Shared Sub P45_ParmSeparieren(ByRef Parmsatz As String, ByRef Parameter As String, ByRef ParmInhalt As String)
 
 
         Dim I1 As Short
@@ -305,7 +305,7 @@ Partial Public Module PlanEx_Main
         ParmInhalt = RTrim(InText)           'nachfolgende spaces enfernen
 
     End Sub
-    Public Sub P46_AnzGleiseErmitteln()        ' Vor: NewTrackPla.txt eingelesen
+    Public Shared Sub P46_AnzGleiseErmitteln()        ' Vor: NewTrackPla.txt eingelesen
 
         Dim Glx As Byte
         Dim Gly As Byte
@@ -337,7 +337,7 @@ Partial Public Module PlanEx_Main
 
     End Sub
 
-    Public Sub P47_GBS_SymbolTabelleAufbauen(ByRef KzFehler As Boolean)            'gleicht dem Sub P47_SymbolTabelleAufbauen
+    Public Shared Sub P47_GBS_SymbolTabelleAufbauen(ByRef KzFehler As Boolean)            'gleicht dem Sub P47_SymbolTabelleAufbauen
 
         'Legt die GBS-Symboltabelle an und füllt sie
         ' mit Textinhalten aus dem File GBS_Parm_V7.txt- die Inhalte der Tabelle lauten:- Gleisname,GleisTyp
@@ -441,4 +441,4 @@ Partial Public Module PlanEx_Main
 
     End Sub
 
-End Module
+End Class

@@ -1,9 +1,9 @@
 Option Strict Off
 Option Explicit On
 
-Partial Module PlanEx_Main
+Partial Public Class PlanEx_Main
 
-    Public Sub P50_SaveFileDialog1(ByRef MyForm As Form1_EditMain)
+    Public Shared Sub P50_SaveFileDialog1(ByRef MyForm As Form1_EditMain)
 
         'SaveFileDialog1Neu -----------------------------------------------------
 
@@ -58,7 +58,7 @@ Partial Module PlanEx_Main
     End Sub
 
 
-    Public Sub P51_AnlagenDateiSchreiben(ByRef Form1 As Form1_EditMain)
+    Public Shared Sub P51_AnlagenDateiSchreiben(ByRef Form1 As Form1_EditMain)
 
         'Zur Sicherheit nochmal Symbole kopieren und drehen, da Drucken evtl. übersprungen wurde
         P09_KopierSymboleGrundst(Form1)
@@ -124,4 +124,4 @@ Partial Module PlanEx_Main
 
     End Sub
 
-End Module
+End Class

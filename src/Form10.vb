@@ -1,0 +1,4 @@
+Public Class Form10
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class Form11
+    Inherits Form
+
+End Class

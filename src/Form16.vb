@@ -1,0 +1,4 @@
+Public Class Form16
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class Form17
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class Form19
+    Inherits Form
+
+End Class

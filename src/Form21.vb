@@ -1,0 +1,4 @@
+Public Class Form21
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class Form22
+    Inherits Form
+
+End Class

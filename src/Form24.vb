@@ -1,0 +1,4 @@
+Public Class Form24
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class Form26
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class Form29
+    Inherits Form
+
+End Class

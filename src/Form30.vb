@@ -1,0 +1,4 @@
+Public Class Form30
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class Form32
+    Inherits Form
+
+End Class

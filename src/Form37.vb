@@ -1,0 +1,4 @@
+Public Class Form37
+    Inherits Form
+
+End Class

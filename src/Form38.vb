@@ -1,0 +1,4 @@
+Public Class Form38
+    Inherits Form
+
+End Class

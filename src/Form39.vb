@@ -1,0 +1,4 @@
+Public Class Form39
+    Inherits Form
+
+End Class

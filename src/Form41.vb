@@ -1,0 +1,4 @@
+Public Class Form41
+    Inherits Form
+
+End Class

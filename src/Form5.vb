@@ -1,0 +1,4 @@
+Public Class Form5
+    Inherits Form
+
+End Class
