@@ -78,6 +78,10 @@ Partial Public Class PlanEx_Main
     Public Shared KnotenAnzGes As Int16 = 0
 
     Public Shared GlSym_Bild(3, 16, 3) As Image
+    ''' <summary>Variant index (third index) of GlSym_Bild: Hp0 is the plain (Norm) variant.</summary>
+    Public Enum SigFunktion
+        Hp0 = 0
+    End Enum
     Public Shared GlSym_OstWest As Char = "W"
     Public Shared GlSym_LinksRechts As Char = "L"
     Public Shared GlSym_Grund(3) As Image
