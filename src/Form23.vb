@@ -91,7 +91,7 @@ Public Class Form23
         ' inactive one.
         Call P91_SymboleInaktivSetzen()
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Bogen.bmp"
-        PictureBox2.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox2.Image = P48_BildLaden(SymbolName)
         Call P02_BauplanAnzeige()
         Call P03_AnzeigeVorbereiten()
     End Sub
@@ -100,7 +100,7 @@ Public Class Form23
         GleisSymbol = 2
         Call P91_SymboleInaktivSetzen()
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Diag_Diagonal.bmp"
-        PictureBox3.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox3.Image = P48_BildLaden(SymbolName)
         Call P02_BauplanAnzeige()
         Call P03_AnzeigeVorbereiten()
     End Sub
@@ -109,7 +109,7 @@ Public Class Form23
         GleisSymbol = 4
         Call P91_SymboleInaktivSetzen()
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Abzw_Gerade.bmp"
-        PictureBox4.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox4.Image = P48_BildLaden(SymbolName)
         Call P02_BauplanAnzeige()
         Call P03_AnzeigeVorbereiten()
     End Sub
@@ -118,7 +118,7 @@ Public Class Form23
         GleisSymbol = 5
         Call P91_SymboleInaktivSetzen()
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Abzw_Diagonal.bmp"
-        PictureBox5.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox5.Image = P48_BildLaden(SymbolName)
         Call P02_BauplanAnzeige()
         Call P03_AnzeigeVorbereiten()
     End Sub
@@ -127,7 +127,7 @@ Public Class Form23
         GleisSymbol = 6
         Call P91_SymboleInaktivSetzen()
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Dreiweg.bmp"
-        PictureBox6.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox6.Image = P48_BildLaden(SymbolName)
         Call P02_BauplanAnzeige()
         Call P03_AnzeigeVorbereiten()
     End Sub
@@ -136,7 +136,7 @@ Public Class Form23
         GleisSymbol = 7
         Call P91_SymboleInaktivSetzen()
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Verzweig.bmp"
-        PictureBox7.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox7.Image = P48_BildLaden(SymbolName)
         Call P02_BauplanAnzeige()
         Call P03_AnzeigeVorbereiten()
     End Sub
@@ -145,7 +145,7 @@ Public Class Form23
         GleisSymbol = 8
         Call P91_SymboleInaktivSetzen()
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Kreuz.bmp"
-        PictureBox8.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox8.Image = P48_BildLaden(SymbolName)
         Call P02_BauplanAnzeige()
         Call P03_AnzeigeVorbereiten()
     End Sub
@@ -154,7 +154,7 @@ Public Class Form23
         GleisSymbol = 9
         Call P91_SymboleInaktivSetzen()
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_EKW.bmp"
-        PictureBox9.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox9.Image = P48_BildLaden(SymbolName)
         Call P02_BauplanAnzeige()
         Call P03_AnzeigeVorbereiten()
     End Sub
@@ -163,7 +163,7 @@ Public Class Form23
         GleisSymbol = 10
         Call P91_SymboleInaktivSetzen()
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_DKW.bmp"
-        PictureBox10.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox10.Image = P48_BildLaden(SymbolName)
         Call P02_BauplanAnzeige()
         Call P03_AnzeigeVorbereiten()
 
@@ -288,7 +288,7 @@ Fehler:
         ' For example, GleisSymbol 4 with Ausrichtung 2 loads "Symbole\BauSym4_2.bmp" below
         ' Pfad_PlanEx. One plan image must exist for every symbol and every orientation 0 to 3.
         Pfad = PlanEx_Main.Pfad_PlanEx & "Symbole\" & "BauSym" & GleisSymbol.ToString & "_" & Ausrichtung.ToString & ".bmp"
-        PictureBox1.Image = System.Drawing.Bitmap.FromFile(Pfad)
+        PictureBox1.Image = P48_BildLaden(Pfad)
 
     End Sub
     '************************************
@@ -872,23 +872,23 @@ Fehler:
     Private Sub P91_SymboleInaktivSetzen()
 
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Bogen_Inakt.bmp"
-        PictureBox2.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox2.Image = P48_BildLaden(SymbolName)
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Diag_Diagonal_Inakt.bmp"
-        PictureBox3.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox3.Image = P48_BildLaden(SymbolName)
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Abzw_Gerade_Inakt.bmp"
-        PictureBox4.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox4.Image = P48_BildLaden(SymbolName)
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Abzw_Diagonal_Inakt.bmp"
-        PictureBox5.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox5.Image = P48_BildLaden(SymbolName)
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Dreiweg_Inakt.bmp"
-        PictureBox6.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox6.Image = P48_BildLaden(SymbolName)
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Verzweig_Inakt.bmp"
-        PictureBox7.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox7.Image = P48_BildLaden(SymbolName)
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_Kreuz_Inakt.bmp"
-        PictureBox8.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox8.Image = P48_BildLaden(SymbolName)
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_EKW_Inakt.bmp"
-        PictureBox9.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox9.Image = P48_BildLaden(SymbolName)
         SymbolName = PlanEx_Main.Pfad_PlanEx & "Symbole\SymDreh_DKW_Inakt.bmp"
-        PictureBox10.Image = System.Drawing.Bitmap.FromFile(SymbolName)
+        PictureBox10.Image = P48_BildLaden(SymbolName)
 
     End Sub
 

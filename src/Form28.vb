@@ -391,15 +391,15 @@ Public Class Form28
             ' Any Fehl_Art other than A, E, F, H or W leaves the picture box empty. Image.FromFile
             ' throws FileNotFoundException when the bitmap is missing.
             Case "A"c
-                PictureBox1.Image = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Fehl_A.bmp")
+                PictureBox1.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Fehl_A.bmp")
             Case "E"c
-                PictureBox1.Image = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Fehl_E.bmp")
+                PictureBox1.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Fehl_E.bmp")
             Case "F"c
-                PictureBox1.Image = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Fehl_F.bmp")
+                PictureBox1.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Fehl_F.bmp")
             Case "H"c
-                PictureBox1.Image = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Fehl_H.bmp")
+                PictureBox1.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Fehl_H.bmp")
             Case "W"c
-                PictureBox1.Image = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Fehl_W.bmp")
+                PictureBox1.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Fehl_W.bmp")
         End Select
 
         '

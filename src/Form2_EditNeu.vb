@@ -313,13 +313,13 @@ Public Class Form2_EditNeu
             KzVorschlagen = True
 
             'Vorschlagsbutton
-            Button6.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
+            Button6.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
             KzWahl_A = "AU"
             Faktor_A = 1
-            Button7.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
+            Button7.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
             KzWahl_W = "AU"
             Faktor_W = 1
-            Button8.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
+            Button8.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
             KzWahl_R = "AU"
             Faktor_R = 1
 
@@ -366,19 +366,19 @@ Public Class Form2_EditNeu
         ' Later clicks on the selected button toggle between SU (+1) and SD (-1).
         If Mid(KzWahl_A, 1, 1) = "A" Then
             'Auswahl auf An ändern das Symbol
-            Button6.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
-            Button7.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
-            Button8.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
+            Button6.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
+            Button7.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
+            Button8.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
             Mid(KzWahl_A, 1, 1) = "S"
             Mid(KzWahl_W, 1, 1) = "A"
             Mid(KzWahl_R, 1, 1) = "A"
         Else
             If KzWahl_A = "SD" Then
-                Button6.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
+                Button6.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
                 KzWahl_A = "SU"
                 Faktor_A = 1
             Else
-                Button6.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAuf.bmp")
+                Button6.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAuf.bmp")
                 KzWahl_A = "SD"
                 Faktor_A = -1
             End If
@@ -404,19 +404,19 @@ Public Class Form2_EditNeu
 
         If Mid(KzWahl_W, 1, 1) = "A" Then
             'Auswahl auf An ändern das Symbol
-            Button6.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
-            Button7.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
-            Button8.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
+            Button6.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
+            Button7.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
+            Button8.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
             Mid(KzWahl_A, 1, 1) = "A"
             Mid(KzWahl_W, 1, 1) = "S"
             Mid(KzWahl_R, 1, 1) = "A"
         Else
             If KzWahl_W = "SD" Then
-                Button7.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
+                Button7.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
                 KzWahl_W = "SU"
                 Faktor_W = 1
             Else
-                Button7.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAuf.bmp")
+                Button7.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAuf.bmp")
                 KzWahl_W = "SD"
                 Faktor_W = -1
             End If
@@ -443,19 +443,19 @@ Public Class Form2_EditNeu
 
         If Mid(KzWahl_R, 1, 1) = "A" Then
             'Auswahl auf An ändern das Symbol
-            Button6.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
-            Button7.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
-            Button8.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
+            Button6.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
+            Button7.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_AktAb.bmp")
+            Button8.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
             Mid(KzWahl_A, 1, 1) = "A"
             Mid(KzWahl_W, 1, 1) = "A"
             Mid(KzWahl_R, 1, 1) = "S"
         Else
             If KzWahl_R = "SD" Then
-                Button8.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
+                Button8.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAb.bmp")
                 KzWahl_R = "SU"
                 Faktor_R = 1
             Else
-                Button8.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAuf.bmp")
+                Button8.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_SelAuf.bmp")
                 KzWahl_R = "SD"
                 Faktor_R = -1
             End If
@@ -1323,13 +1323,13 @@ Public Class Form2_EditNeu
     ''' </summary>
     Private Sub P04_VorschlagsWahlDeaktivieren()
         '"Start Vorschlagslauf
-        Button6.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_Deakt.bmp")
+        Button6.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_Deakt.bmp")
         KzWahl_A = "IN"
         Faktor_A = 1
-        Button7.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_Deakt.bmp")
+        Button7.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_Deakt.bmp")
         KzWahl_W = "IN"
         Faktor_W = 1
-        Button8.BackgroundImage = Image.FromFile(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_Deakt.bmp")
+        Button8.BackgroundImage = P48_BildLaden(PlanEx_Main.Pfad_PlanEx & "Symbole\Sym_Kalk_Deakt.bmp")
         KzWahl_R = "IN"
         Faktor_R = 1
     End Sub

@@ -95,13 +95,13 @@ Public Class Form3_Main
             End If
             Call P.P44_ParameterLesen(q, Me)
             ' Image.FromFile throws if a bitmap is missing from the Symbole folder.
-            PictureBox1.Image = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Toolbox_05.bmp")
-            PictureBox2.Image = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Toolbox_07.bmp")
-            PictureBox3.Image = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Toolbox_14.bmp")
-            PictureBox4.Image = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Toolbox_08.bmp")
-            GroupBox5.BackgroundImage = Image.FromFile(Pfad_PlanEx & "Symbole\BG01.bmp")
-            GroupBox6.BackgroundImage = Image.FromFile(Pfad_PlanEx & "Symbole\BG05.bmp")
-            GroupBox8.BackgroundImage = Image.FromFile(Pfad_PlanEx & "Symbole\BG04.bmp")
+            PictureBox1.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Toolbox_05.bmp")
+            PictureBox2.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Toolbox_07.bmp")
+            PictureBox3.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Toolbox_14.bmp")
+            PictureBox4.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Toolbox_08.bmp")
+            GroupBox5.BackgroundImage = P48_BildLaden(Pfad_PlanEx & "Symbole\BG01.bmp")
+            GroupBox6.BackgroundImage = P48_BildLaden(Pfad_PlanEx & "Symbole\BG05.bmp")
+            GroupBox8.BackgroundImage = P48_BildLaden(Pfad_PlanEx & "Symbole\BG04.bmp")
             Call P.P91_HandbuchReader(q, Me)
             Call P.P01_Lesen_Symbole(Me)
 
@@ -220,12 +220,16 @@ Public Class Form3_Main
                 ' The unpacked folder is optional. Without it, only the main EEP folder is read.
                 Try
                     GleisStilV1 = GleisStilV.GetFiles()
+                    ' .ini and .3dm are paired by order below: sort by name, as NTFS lists them
+                    Array.Sort(GleisStilV1, Function(a, b) String.Compare(a.Name, b.Name, True))
                 Catch
                     KzGleisStilV = False
                 End Try
                 ' The main EEP folder is mandatory. Without it, loading ends with E-F03-FL003.
                 Try
                     GleisStilF1 = GleisStilF.GetFiles()
+                    ' .ini and .3dm are paired by order below: sort by name, as NTFS lists them
+                    Array.Sort(GleisStilF1, Function(a, b) String.Compare(a.Name, b.Name, True))
                 Catch
                     Call P98_FehlerBehandlungGrundstellen()
                     Fehl_Art = "E"
@@ -275,7 +279,7 @@ Public Class Form3_Main
                     For I1 = 0 To GleisStilV1.Length - 1
                         Zeichen1 = UCase(GleisStilV1(I1).Extension)
                         If Zeichen1 = CStr(".ini") Or Zeichen1 = CStr(".INI") Then
-                            r = System.IO.File.OpenText(Pfad_EEP_Unp & "\Gleisstile\Gleise\" & GleisStilV1(I1).ToString)
+                            r = System.IO.File.OpenText(Pfad_EEP_Unp & "\Gleisstile\Gleise\" & GleisStilV1(I1).Name)
 
                             While r.Peek > -1
                                 RegStr = r.ReadLine & Environment.NewLine
@@ -294,7 +298,7 @@ Public Class Form3_Main
                 For I1 = 0 To GleisStilF1.Length - 1
                     Zeichen1 = UCase(GleisStilF1(I1).Extension)
                     If Zeichen1 = CStr(".ini") Or Zeichen1 = CStr(".INI") Then
-                        r = System.IO.File.OpenText(Pfad_EEP & "\Gleisstile\Gleise\" & GleisStilF1(I1).ToString)
+                        r = System.IO.File.OpenText(Pfad_EEP & "\Gleisstile\Gleise\" & GleisStilF1(I1).Name)
 
                         While r.Peek > -1
                             RegStr = r.ReadLine & Environment.NewLine
@@ -321,7 +325,7 @@ Public Class Form3_Main
                     For I1 = 0 To GleisStilV1.Length - 1
                         Zeichen1 = UCase(GleisStilV1(I1).Extension)
                         If Zeichen1 = CStr(".3dm") Or Zeichen1 = CStr(".3DM") Then
-                            F3 = Pfad_EEP_Unp & "\Gleisstile\Gleise\" & GleisStilV1(I1).ToString
+                            F3 = Pfad_EEP_Unp & "\Gleisstile\Gleise\" & GleisStilV1(I1).Name
                             RegStr1 = New System.IO.FileStream(F3, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                             SR = New System.IO.BinaryReader(RegStr1)
                             n = 0
@@ -353,7 +357,7 @@ Public Class Form3_Main
                 For I1 = 0 To GleisStilF1.Length - 1
                     Zeichen1 = UCase(GleisStilF1(I1).Extension)
                     If Zeichen1 = CStr(".3dm") Or Zeichen1 = CStr(".3DM") Then
-                        F3 = Pfad_EEP & "\Gleisstile\Gleise\" & GleisStilF1(I1).ToString
+                        F3 = Pfad_EEP & "\Gleisstile\Gleise\" & GleisStilF1(I1).Name
                         RegStr1 = New System.IO.FileStream(F3, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                         SR = New System.IO.BinaryReader(RegStr1)
                         n = 0
@@ -413,7 +417,7 @@ Public Class Form3_Main
                 For I1 = 0 To GleisStil3DV1.Length - 1
                     Zeichen1 = UCase(GleisStil3DV1(I1).Extension)
                     If Zeichen1 = CStr(".ini") Or Zeichen1 = CStr(".INI") Then
-                        r = System.IO.File.OpenText(Pfad_EEP_Unp & "\Gleisstile\Gleise\3DVersion\" & GleisStil3DV1(I1).ToString)
+                        r = System.IO.File.OpenText(Pfad_EEP_Unp & "\Gleisstile\Gleise\3DVersion\" & GleisStil3DV1(I1).Name)
 
                         While r.Peek > -1
                             RegStr = r.ReadLine & Environment.NewLine
@@ -434,7 +438,7 @@ Public Class Form3_Main
                 For I1 = 0 To GleisStil3DV1.Length - 1
                     Zeichen1 = UCase(GleisStil3DV1(I1).Extension)
                     If Zeichen1 = CStr(".3dm") Or Zeichen1 = CStr(".3DM") Then
-                        F3 = Pfad_EEP_Unp & "\Gleisstile\Gleise\3DVersion\" & GleisStil3DV1(I1).ToString
+                        F3 = Pfad_EEP_Unp & "\Gleisstile\Gleise\3DVersion\" & GleisStil3DV1(I1).Name
                         RegStr1 = New System.IO.FileStream(F3, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                         SR = New System.IO.BinaryReader(RegStr1)
                         n = 0

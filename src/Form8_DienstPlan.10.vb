@@ -87,24 +87,24 @@ Partial Public Class Form8_DienstPlan
         ' than 0, 1 or 2 uses the level 3 files.
         Select Case ZoomStufe
             Case 0
-                ZiffernRot = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern12_Rot.bmp")
-                ZiffernBlau = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern12_Blau.bmp")
-                ZiffernGruen = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern12_Gruen.bmp")
+                ZiffernRot = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern12_Rot.bmp")
+                ZiffernBlau = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern12_Blau.bmp")
+                ZiffernGruen = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern12_Gruen.bmp")
                 Pixel = 11
             Case 1
-                ZiffernRot = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern17_Rot.bmp")
-                ZiffernBlau = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern17_Blau.bmp")
-                ZiffernGruen = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern17_Gruen.bmp")
+                ZiffernRot = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern17_Rot.bmp")
+                ZiffernBlau = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern17_Blau.bmp")
+                ZiffernGruen = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern17_Gruen.bmp")
                 Pixel = 16
             Case 2
-                ZiffernRot = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern35_Rot.bmp")
-                ZiffernBlau = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern35_Blau.bmp")
-                ZiffernGruen = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern35_Gruen.bmp")
+                ZiffernRot = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern35_Rot.bmp")
+                ZiffernBlau = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern35_Blau.bmp")
+                ZiffernGruen = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern35_Gruen.bmp")
                 Pixel = 34
             Case Else '=3
-                ZiffernRot = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern51_Rot.bmp")
-                ZiffernBlau = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern51_Blau.bmp")
-                ZiffernGruen = Bitmap.FromFile(Pfad_PlanEx & "Symbole\Ziffern51_Gruen.bmp")
+                ZiffernRot = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern51_Rot.bmp")
+                ZiffernBlau = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern51_Blau.bmp")
+                ZiffernGruen = P48_BildLaden(Pfad_PlanEx & "Symbole\Ziffern51_Gruen.bmp")
                 Pixel = 50
         End Select
 
@@ -236,7 +236,7 @@ Partial Public Class Form8_DienstPlan
         ' 50, the final pixel of a 51-pixel cell.
         Select Case ZoomStufe
             Case 0
-                GrundbildZiel = Bitmap.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+                GrundbildZiel = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
                 LogX1 = 12 '0-11
                 BandHoehe = 12
                 LogX = 3
@@ -253,7 +253,7 @@ Partial Public Class Form8_DienstPlan
                 End Select
 
             Case 1
-                GrundbildZiel = Bitmap.FromFile(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
+                GrundbildZiel = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
                 LogX1 = 17
                 BandHoehe = 17
                 LogX = 5
@@ -270,7 +270,7 @@ Partial Public Class Form8_DienstPlan
                 End Select
 
             Case 2
-                GrundbildZiel = Bitmap.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+                GrundbildZiel = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
                 LogX1 = 35
                 BandHoehe = 35
                 LogX = 9
@@ -287,7 +287,7 @@ Partial Public Class Form8_DienstPlan
                 End Select
 
             Case Else '3
-                GrundbildZiel = Bitmap.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+                GrundbildZiel = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
                 LogX1 = 51
                 BandHoehe = 51
                 LogX = 14
@@ -304,7 +304,7 @@ Partial Public Class Form8_DienstPlan
                 End Select
         End Select
 
-        GrundbildZiel = Bitmap.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+        GrundbildZiel = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
         Dim TempGraphic As Graphics
         TempGraphic = Graphics.FromImage(GrundbildZiel)
 70:     TempGraphic.DrawImage(ZiffernBlock, Pos1X1, 0, New Rectangle(Zi1 * (LogX + 1), 0, LogX + 1, BandHoehe), GraphicsUnit.Pixel)

@@ -22,13 +22,13 @@ Partial Public Class PlanEx_Main
         Dim StartupPath As String = System.Windows.Forms.Application.StartupPath
 
         ' A start path whose first 16 characters are "C:\Dokumente und" sets sTest and uses the
-        ' fixed path. Pfad_PlanEx always ends in a backslash because file names are appended
-        ' directly.
+        ' fixed path. Pfad_PlanEx always ends in a separator (the platform's) because file names are
+        ' appended directly.
         If Mid(StartupPath, 1, 16) = "C:\Dokumente und" Then
             sTest = True
             Pfad_PlanEx = "C:\Programme\PlanEx\"
         Else
-            Pfad_PlanEx = StartupPath + "\"
+            Pfad_PlanEx = StartupPath + IO.Path.DirectorySeparatorChar
         End If
 
         KzFehler = False

@@ -34,17 +34,17 @@ Partial Public Class PlanEx_Main
         '--------------------------------
         ' Normales Bild laden (Zoom = 0)
         '--------------------------------
-        GlSym_Grund(0) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
-        GlSym_Grund(1) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
-        GlSym_Grund(2) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
-        GlSym_Grund(3) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+        GlSym_Grund(0) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+        GlSym_Grund(1) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
+        GlSym_Grund(2) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+        GlSym_Grund(3) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
         '--------------------------------
         ' Blockbild laden (Zoom = 0)
         '--------------------------------
-        GlSym_Block(0) = Image.FromFile(Pfad_PlanEx & "Symbole\SymBlock12_Grund.bmp")
-        GlSym_Block(1) = Image.FromFile(Pfad_PlanEx & "Symbole\SymBlock17_Grund.bmp")
-        GlSym_Block(2) = Image.FromFile(Pfad_PlanEx & "Symbole\SymBlock35_Grund.bmp")
-        GlSym_Block(3) = Image.FromFile(Pfad_PlanEx & "Symbole\SymBlock51_Grund.bmp")
+        GlSym_Block(0) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymBlock12_Grund.bmp")
+        GlSym_Block(1) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymBlock17_Grund.bmp")
+        GlSym_Block(2) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymBlock35_Grund.bmp")
+        GlSym_Block(3) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymBlock51_Grund.bmp")
 
 
         '------------------------------------
@@ -60,22 +60,22 @@ Partial Public Class PlanEx_Main
         Do
             Zoom = 0
             Do
-                GlSym_Bild(0, Typ, Zoom) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+                GlSym_Bild(0, Typ, Zoom) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
                 Zoom += 1
             Loop Until Zoom > 3
             Zoom = 0
             Do
-                GlSym_Bild(1, Typ, Zoom) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
+                GlSym_Bild(1, Typ, Zoom) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
                 Zoom += 1
             Loop Until Zoom > 3
             Zoom = 0
             Do
-                GlSym_Bild(2, Typ, Zoom) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+                GlSym_Bild(2, Typ, Zoom) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
                 Zoom += 1
             Loop Until Zoom > 3
             Zoom = 0
             Do
-                GlSym_Bild(3, Typ, Zoom) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+                GlSym_Bild(3, Typ, Zoom) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
                 Zoom += 1
             Loop Until Zoom > 3
 
@@ -85,10 +85,10 @@ Partial Public Class PlanEx_Main
         ' GlSym_WeiStra(size, symbol) holds 25 symbols, 0 to 24, per size level.
         Typ = 0
         Do
-            GlSym_WeiStra(0, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
-            GlSym_WeiStra(1, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
-            GlSym_WeiStra(2, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
-            GlSym_WeiStra(3, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+            GlSym_WeiStra(0, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+            GlSym_WeiStra(1, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
+            GlSym_WeiStra(2, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+            GlSym_WeiStra(3, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
 
             Typ += 1
         Loop Until Typ > 24
@@ -100,33 +100,33 @@ Partial Public Class PlanEx_Main
         ' The bundle arrays hold 52 entries, 0 to 51, per size level. BuSteuRot, BuSteuGruen and
         ' BuSteuBlau have no size index and only get 12 px canvases.
         Do
-            BuGrund(0, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
-            BuStart(0, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
-            BuZiel(0, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
-            BuAusschl(0, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
-            BuBlau(0, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+            BuGrund(0, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+            BuStart(0, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+            BuZiel(0, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+            BuAusschl(0, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+            BuBlau(0, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
 
-            BuSteuRot(Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
-            BuSteuGruen(Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
-            BuSteuBlau(Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+            BuSteuRot(Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+            BuSteuGruen(Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+            BuSteuBlau(Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
 
-            BuGrund(1, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
-            BuStart(1, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
-            BuZiel(1, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
-            BuAusschl(1, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
-            BuBlau(1, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
+            BuGrund(1, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
+            BuStart(1, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
+            BuZiel(1, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
+            BuAusschl(1, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
+            BuBlau(1, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
 
-            BuGrund(2, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
-            BuStart(2, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
-            BuZiel(2, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
-            BuAusschl(2, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
-            BuBlau(2, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+            BuGrund(2, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+            BuStart(2, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+            BuZiel(2, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+            BuAusschl(2, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+            BuBlau(2, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
 
-            BuGrund(3, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
-            BuStart(3, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
-            BuZiel(3, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
-            BuAusschl(3, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
-            BuBlau(3, Typ) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+            BuGrund(3, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+            BuStart(3, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+            BuZiel(3, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+            BuAusschl(3, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+            BuBlau(3, Typ) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
 
             Typ += 1
         Loop Until Typ > 51
@@ -139,7 +139,7 @@ Partial Public Class PlanEx_Main
         Gr_hoch = 12
 
         ' The 12 px strips must hold 17 tiles, so they must be at least 17 × 12 = 204 px wide.
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Norm12.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Norm12.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -156,7 +156,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Mark12.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Mark12.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -168,7 +168,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Block12.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Block12.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -180,7 +180,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Fehler12.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Fehler12.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -193,7 +193,7 @@ Partial Public Class PlanEx_Main
         Loop Until Symbol > 16
 
         ' The Fahr strip holds 25 tiles, 300 px at size 12.
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Fahr12.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Fahr12.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -207,7 +207,7 @@ Partial Public Class PlanEx_Main
         '----------------------
         'Buendel
         '----------------------
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2012Grund.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2012Grund.bmp"), Bitmap)
         ' Bundle strips hold 52 tiles: 624 px wide at 12, 884 at 17, 1820 at 35 and 2652 at 51.
         ' The largest offset, 51 × 51 = 2601, fits in a Short.
         Symbol = 0
@@ -219,7 +219,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2012Start.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2012Start.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuStart(Zoom, Symbol))
@@ -229,7 +229,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2012Ziel.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2012Ziel.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuZiel(Zoom, Symbol))
@@ -239,7 +239,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2012Ausschl.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2012Ausschl.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuAusschl(Zoom, Symbol))
@@ -249,7 +249,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2012Blau.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2012Blau.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuBlau(Zoom, Symbol))
@@ -261,7 +261,7 @@ Partial Public Class PlanEx_Main
 
         ' The BuSteu strips are cut only in this section. The sections for levels 1 to 3 have no
         ' counterpart, so these symbols exist only at 12 px.
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\BuSteuRot.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\BuSteuRot.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuSteuRot(Symbol))
@@ -271,7 +271,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\BuSteuGruen.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\BuSteuGruen.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuSteuGruen(Symbol))
@@ -281,7 +281,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\BuSteuBlau.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\BuSteuBlau.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuSteuBlau(Symbol))
@@ -299,7 +299,7 @@ Partial Public Class PlanEx_Main
         Gr_breit = 17
         Gr_hoch = 17
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Norm17.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Norm17.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -310,7 +310,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Mark17.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Mark17.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -321,7 +321,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Block17.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Block17.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -332,7 +332,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Fehler17.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Fehler17.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -343,7 +343,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Fahr17.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Fahr17.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -357,7 +357,7 @@ Partial Public Class PlanEx_Main
         '----------------------
         'Buendel
         '----------------------
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2017Grund.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2017Grund.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuGrund(Zoom, Symbol))
@@ -367,7 +367,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2017Start.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2017Start.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuStart(Zoom, Symbol))
@@ -377,7 +377,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2017Ziel.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2017Ziel.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuZiel(Zoom, Symbol))
@@ -387,7 +387,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2017Ausschl.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2017Ausschl.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuAusschl(Zoom, Symbol))
@@ -397,7 +397,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2017Blau.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2017Blau.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuBlau(Zoom, Symbol))
@@ -415,7 +415,7 @@ Partial Public Class PlanEx_Main
         Gr_breit = 35
         Gr_hoch = 35
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Norm35.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Norm35.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -426,7 +426,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Mark35.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Mark35.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -437,7 +437,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Block35.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Block35.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -448,7 +448,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Fehler35.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Fehler35.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -459,7 +459,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Fahr35.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Fahr35.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -473,7 +473,7 @@ Partial Public Class PlanEx_Main
         '----------------------
         'Buendel
         '----------------------
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2035Grund.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2035Grund.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuGrund(Zoom, Symbol))
@@ -483,7 +483,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2035Start.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2035Start.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuStart(Zoom, Symbol))
@@ -493,7 +493,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2035Ziel.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2035Ziel.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuZiel(Zoom, Symbol))
@@ -503,7 +503,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2035Ausschl.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2035Ausschl.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuAusschl(Zoom, Symbol))
@@ -513,7 +513,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2035Blau.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2035Blau.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuBlau(Zoom, Symbol))
@@ -531,7 +531,7 @@ Partial Public Class PlanEx_Main
         Gr_breit = 51
         Gr_hoch = 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Norm51.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Norm51.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -542,7 +542,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Mark51.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Mark51.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -553,7 +553,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Block51.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Block51.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -564,7 +564,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Fehler51.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Fehler51.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -575,7 +575,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 16
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Sym_20_Fahr51.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_20_Fahr51.bmp"), Bitmap)
 
         Symbol = 0
         Do
@@ -589,7 +589,7 @@ Partial Public Class PlanEx_Main
         '----------------------
         'Buendel
         '----------------------
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2051Grund.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2051Grund.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuGrund(Zoom, Symbol))
@@ -599,7 +599,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2051Start.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2051Start.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuStart(Zoom, Symbol))
@@ -609,7 +609,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2051Ziel.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2051Ziel.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuZiel(Zoom, Symbol))
@@ -619,7 +619,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2051Ausschl.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2051Ausschl.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuAusschl(Zoom, Symbol))
@@ -629,7 +629,7 @@ Partial Public Class PlanEx_Main
             Symbol += 1
         Loop Until Symbol > 51
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\Bu2051Blau.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\Bu2051Blau.bmp"), Bitmap)
         Symbol = 0
         Do
             Graphik = Graphics.FromImage(BuBlau(Zoom, Symbol))
@@ -645,69 +645,69 @@ Partial Public Class PlanEx_Main
         '-------------
         'KP_Norm_DL
         '-------------
-        KoSym_Bild(0, 0) = Image.FromFile(Pfad_PlanEx & "Symbole\KopNorm_Diag_Links_Oben.bmp")
+        KoSym_Bild(0, 0) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopNorm_Diag_Links_Oben.bmp")
         '-------------
         'KP_Norm_DR
         '-------------
-        KoSym_Bild(1, 0) = Image.FromFile(Pfad_PlanEx & "Symbole\KopNorm_Diag_Rechts_Oben.bmp")
+        KoSym_Bild(1, 0) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopNorm_Diag_Rechts_Oben.bmp")
         '-------------
         'KP_Norm_UL
         '-------------
-        KoSym_Bild(2, 0) = Image.FromFile(Pfad_PlanEx & "Symbole\KopNorm_Diag_Links_Unten.bmp")
+        KoSym_Bild(2, 0) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopNorm_Diag_Links_Unten.bmp")
         '-------------
         'KP_Norm_UR
         '-------------
-        KoSym_Bild(3, 0) = Image.FromFile(Pfad_PlanEx & "Symbole\KopNorm_Diag_Rechts_Unten.bmp")
+        KoSym_Bild(3, 0) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopNorm_Diag_Rechts_Unten.bmp")
         '-------------
         'KP_Norm_L
         '-------------
-        KoSym_Bild(4, 0) = Image.FromFile(Pfad_PlanEx & "Symbole\KopNorm_Links.bmp")
+        KoSym_Bild(4, 0) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopNorm_Links.bmp")
         '-------------
         'KP_Norm_O
         '-------------
-        KoSym_Bild(5, 0) = Image.FromFile(Pfad_PlanEx & "Symbole\KopNorm_Oben.bmp")
+        KoSym_Bild(5, 0) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopNorm_Oben.bmp")
         '-------------
         'KP_Norm_R
         '-------------
-        KoSym_Bild(6, 0) = Image.FromFile(Pfad_PlanEx & "Symbole\KopNorm_Rechts.bmp")
+        KoSym_Bild(6, 0) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopNorm_Rechts.bmp")
         '-------------
         'KP_Norm_U
         '-------------
-        KoSym_Bild(7, 0) = Image.FromFile(Pfad_PlanEx & "Symbole\KopNorm_Unten.bmp")
+        KoSym_Bild(7, 0) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopNorm_Unten.bmp")
 
 
         '-------------
         'KP_Mark_DL
         '-------------
-        KoSym_Bild(0, 1) = Image.FromFile(Pfad_PlanEx & "Symbole\KopMark_Diag_Links_Oben.bmp")
+        KoSym_Bild(0, 1) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopMark_Diag_Links_Oben.bmp")
         '-------------
         'KP_Mark_DR
         '-------------
-        KoSym_Bild(1, 1) = Image.FromFile(Pfad_PlanEx & "Symbole\KopMark_Diag_Rechts_Oben.bmp")
+        KoSym_Bild(1, 1) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopMark_Diag_Rechts_Oben.bmp")
         '-------------
         'KP_Mark_UL
         '-------------
-        KoSym_Bild(2, 1) = Image.FromFile(Pfad_PlanEx & "Symbole\KopMark_Diag_Links_Unten.bmp")
+        KoSym_Bild(2, 1) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopMark_Diag_Links_Unten.bmp")
         '-------------
         'KP_Mark_UR
         '-------------
-        KoSym_Bild(3, 1) = Image.FromFile(Pfad_PlanEx & "Symbole\KopMark_Diag_Rechts_Unten.bmp")
+        KoSym_Bild(3, 1) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopMark_Diag_Rechts_Unten.bmp")
         '-------------
         'KP_Mark_L
         '-------------
-        KoSym_Bild(4, 1) = Image.FromFile(Pfad_PlanEx & "Symbole\KopMark_Links.bmp")
+        KoSym_Bild(4, 1) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopMark_Links.bmp")
         '-------------
         'KP_Mark_O
         '-------------
-        KoSym_Bild(5, 1) = Image.FromFile(Pfad_PlanEx & "Symbole\KopMark_Oben.bmp")
+        KoSym_Bild(5, 1) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopMark_Oben.bmp")
         '-------------
         'KP_Mark_R
         '-------------
-        KoSym_Bild(6, 1) = Image.FromFile(Pfad_PlanEx & "Symbole\KopMark_Rechts.bmp")
+        KoSym_Bild(6, 1) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopMark_Rechts.bmp")
         '-------------
         'KP_Mark_U
         '-------------
-        KoSym_Bild(7, 1) = Image.FromFile(Pfad_PlanEx & "Symbole\KopMark_Unten.bmp")
+        KoSym_Bild(7, 1) = P48_BildLaden(Pfad_PlanEx & "Symbole\KopMark_Unten.bmp")
 
         '****************************
         'Drehsymbole
@@ -717,27 +717,27 @@ Partial Public Class PlanEx_Main
         ' slot owns a separate image. Slots 1 to 3 are overwritten by the rotation step further
         ' down.
         Do
-            DrSym_Bild(0, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Gerade.bmp")
-            DrSym_Bild(1, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Bogen.bmp")
-            DrSym_Bild(2, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Diag_Diagonal.bmp")
-            DrSym_Bild(3, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Ende.bmp")
-            DrSym_Bild(4, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Abzw_Gerade.bmp")
-            DrSym_Bild(5, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Abzw_Diagonal.bmp")
-            DrSym_Bild(6, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Dreiweg.bmp")
-            DrSym_Bild(7, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Verzweig.bmp")
-            DrSym_Bild(8, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Kreuz.bmp")
-            DrSym_Bild(9, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_EKW.bmp")
-            DrSym_Bild(10, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_DKW.bmp")
-            DrSym_Bild(11, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_DiagKreuz.bmp")
-            DrSym_Bild(12, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Signal.bmp")
-            DrSym_Bild(13, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Signal_OhneRiUm.bmp")
+            DrSym_Bild(0, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Gerade.bmp")
+            DrSym_Bild(1, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Bogen.bmp")
+            DrSym_Bild(2, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Diag_Diagonal.bmp")
+            DrSym_Bild(3, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Ende.bmp")
+            DrSym_Bild(4, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Abzw_Gerade.bmp")
+            DrSym_Bild(5, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Abzw_Diagonal.bmp")
+            DrSym_Bild(6, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Dreiweg.bmp")
+            DrSym_Bild(7, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Verzweig.bmp")
+            DrSym_Bild(8, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Kreuz.bmp")
+            DrSym_Bild(9, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_EKW.bmp")
+            DrSym_Bild(10, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_DKW.bmp")
+            DrSym_Bild(11, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_DiagKreuz.bmp")
+            DrSym_Bild(12, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Signal.bmp")
+            DrSym_Bild(13, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Signal_OhneRiUm.bmp")
 
             Symbol += 1
         Loop Until Symbol > 3
 
-        DrSym_Grund = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Grund.bmp")
-        DrSym_KippHori = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Kippen_Hori.bmp")
-        DrSym_KippVert = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Kippen_Vert.bmp")
+        DrSym_Grund = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Grund.bmp")
+        DrSym_KippHori = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Kippen_Hori.bmp")
+        DrSym_KippVert = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Kippen_Vert.bmp")
 
         '*********************************
         'Lesen der Steuersymbole aus Datei
@@ -749,7 +749,7 @@ Partial Public Class PlanEx_Main
         Do
             Symbol = 0
             Do
-                GlSym_Steu(Typ, Symbol) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+                GlSym_Steu(Typ, Symbol) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
                 Symbol += 1
             Loop Until Symbol > 1
             Typ += 1
@@ -760,7 +760,7 @@ Partial Public Class PlanEx_Main
         Gr_breit = 35
         Gr_hoch = 35
 
-        LBild = CType(Bitmap.FromFile(Pfad_PlanEx & "Symbole\SteuStreck20.bmp"), Bitmap)
+        LBild = CType(P48_BildLaden(Pfad_PlanEx & "Symbole\SteuStreck20.bmp"), Bitmap)
         Symbol = 0
         Do
             Typ = 0
@@ -783,153 +783,153 @@ Partial Public Class PlanEx_Main
         '------------
         'Grund_N-Z35
         '------------
-        GlSym_Temp(0) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
-        GlSym_Temp(1) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
-        GlSym_Temp(2) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
-        GlSym_Temp(3) = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
+        GlSym_Temp(0) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm12_Grund.bmp")
+        GlSym_Temp(1) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm17_Grund.bmp")
+        GlSym_Temp(2) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm35_Grund.bmp")
+        GlSym_Temp(3) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm51_Grund.bmp")
         ' Slots 0 to 3 are canvases for the four size levels. Slot 4 is the scratch canvas for the
         ' rotation step below and must be loaded before that step runs.
-        GlSym_Temp(4) = Image.FromFile(Pfad_PlanEx & "Symbole\SymDreh_Grund.bmp")
+        GlSym_Temp(4) = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDreh_Grund.bmp")
         '------------
         ' Zoom + Aktiv
         '------------
-        Sym_ZoomPlus_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Zoom_Plus_Aktiv.bmp")
+        Sym_ZoomPlus_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Zoom_Plus_Aktiv.bmp")
         '------------
         ' Zoom - Aktiv
         '------------
-        Sym_ZoomMinus_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Zoom_Minus_Aktiv.bmp")
+        Sym_ZoomMinus_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Zoom_Minus_Aktiv.bmp")
         '------------
         ' Zoom + Deaktiv
         '------------
-        Sym_ZoomPlus_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Zoom_Plus_Deakt.bmp")
+        Sym_ZoomPlus_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Zoom_Plus_Deakt.bmp")
 
         '------------
         ' Zoom - Deaktiv
         '------------
-        Sym_ZoomMinus_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Zoom_Minus_Deakt.bmp")
+        Sym_ZoomMinus_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Zoom_Minus_Deakt.bmp")
 
 
         '-------------------
         ' Loeschen Aktiv
         '-------------------
-        Sym_Loesch_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\SymMark_Loesch.bmp")
+        Sym_Loesch_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\SymMark_Loesch.bmp")
 
         '-------------------
         ' Loeschen Deakt
         '-------------------
-        Sym_Loesch_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\SymNorm_Loesch.bmp")
+        Sym_Loesch_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\SymNorm_Loesch.bmp")
 
         '----------
         ' StaZi loeschen Aktiv
         '----------
-        Sym_StaZiLoesch_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_StaZiLoesch_Aktiv.bmp")
+        Sym_StaZiLoesch_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_StaZiLoesch_Aktiv.bmp")
 
         '---------------------
         ' StaZi loeschen Deaktiv
         '---------------------
-        Sym_StaZiLoesch_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_StaZiLoesch_Deakt.bmp")
+        Sym_StaZiLoesch_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_StaZiLoesch_Deakt.bmp")
         '----------
         ' DiZeiAend Aktiv
         '----------
-        Sym_DieZeiAend_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_DieZeiAend_Aktiv.bmp")
+        Sym_DieZeiAend_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_DieZeiAend_Aktiv.bmp")
 
         '---------------------
         ' DiZeiAend Deaktiv
         '---------------------
-        Sym_DieZeiAend_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_DieZeiAend_Deakt.bmp")
+        Sym_DieZeiAend_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_DieZeiAend_Deakt.bmp")
 
-        Sym_Ausricht_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\SymAusAktiv.bmp")
+        Sym_Ausricht_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\SymAusAktiv.bmp")
 
-        Sym_Ausricht_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\SymAusDeakt.bmp")
+        Sym_Ausricht_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\SymAusDeakt.bmp")
 
-        Sym_Zug_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\SymZugAktiv.bmp")
+        Sym_Zug_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\SymZugAktiv.bmp")
 
-        Sym_Zug_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\SymZugDeakt.bmp")
+        Sym_Zug_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\SymZugDeakt.bmp")
 
-        Sym_Funkt_Export = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Toolbox_06.bmp")
-        Sym_Funkt_Automatik = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Toolbox_11.bmp")
+        Sym_Funkt_Export = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Toolbox_06.bmp")
+        Sym_Funkt_Automatik = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Toolbox_11.bmp")
 
-        Sym_DiZeile_Move_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\SymDiPla_Move.bmp")
-        Sym_DiZeile_Move_Inakt = Image.FromFile(Pfad_PlanEx & "Symbole\SymDiPla_Move_Inakt.bmp")
+        Sym_DiZeile_Move_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDiPla_Move.bmp")
+        Sym_DiZeile_Move_Inakt = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDiPla_Move_Inakt.bmp")
 
-        Sym_DiPlan_Analyse_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\SymDiPla_Analyse_Aktiv.bmp")
-        Sym_DiPlan_Analyse_Inakt = Image.FromFile(Pfad_PlanEx & "Symbole\SymDiPla_Analyse_Inakt.bmp")
+        Sym_DiPlan_Analyse_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDiPla_Analyse_Aktiv.bmp")
+        Sym_DiPlan_Analyse_Inakt = P48_BildLaden(Pfad_PlanEx & "Symbole\SymDiPla_Analyse_Inakt.bmp")
 
-        FahrStrIna_L = Image.FromFile(Pfad_PlanEx & "Symbole\FaStrIna_L.bmp")
-        FahrStrIna_M = Image.FromFile(Pfad_PlanEx & "Symbole\FaStrIna_M.bmp")
-        FahrStrIna_R = Image.FromFile(Pfad_PlanEx & "Symbole\FaStrIna_R.bmp")
+        FahrStrIna_L = P48_BildLaden(Pfad_PlanEx & "Symbole\FaStrIna_L.bmp")
+        FahrStrIna_M = P48_BildLaden(Pfad_PlanEx & "Symbole\FaStrIna_M.bmp")
+        FahrStrIna_R = P48_BildLaden(Pfad_PlanEx & "Symbole\FaStrIna_R.bmp")
 
-        FahrStrAkt_L = Image.FromFile(Pfad_PlanEx & "Symbole\FaStrAkt_L.bmp")
-        FahrStrAkt_M = Image.FromFile(Pfad_PlanEx & "Symbole\FaStrAkt_M.bmp")
-        FahrStrAkt_R = Image.FromFile(Pfad_PlanEx & "Symbole\FaStrAkt_R.bmp")
+        FahrStrAkt_L = P48_BildLaden(Pfad_PlanEx & "Symbole\FaStrAkt_L.bmp")
+        FahrStrAkt_M = P48_BildLaden(Pfad_PlanEx & "Symbole\FaStrAkt_M.bmp")
+        FahrStrAkt_R = P48_BildLaden(Pfad_PlanEx & "Symbole\FaStrAkt_R.bmp")
 
-        FahrStrAus_L = Image.FromFile(Pfad_PlanEx & "Symbole\FaStrAus_L.bmp")
-        FahrStrAus_M = Image.FromFile(Pfad_PlanEx & "Symbole\FaStrAus_M.bmp")
-        FahrStrAus_R = Image.FromFile(Pfad_PlanEx & "Symbole\FaStrAus_R.bmp")
+        FahrStrAus_L = P48_BildLaden(Pfad_PlanEx & "Symbole\FaStrAus_L.bmp")
+        FahrStrAus_M = P48_BildLaden(Pfad_PlanEx & "Symbole\FaStrAus_M.bmp")
+        FahrStrAus_R = P48_BildLaden(Pfad_PlanEx & "Symbole\FaStrAus_R.bmp")
 
-        ZielKonfliktAnzeigeAktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_WeiKonf_Aktiv.bmp")
-        ZielKonfliktAnzeigeInaktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_WeiKonf_Inaktiv.bmp")
-        ZielKonfliktAnzeigeAnzLoe = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_WeiKonf_AnzLoe.bmp")
+        ZielKonfliktAnzeigeAktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_WeiKonf_Aktiv.bmp")
+        ZielKonfliktAnzeigeInaktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_WeiKonf_Inaktiv.bmp")
+        ZielKonfliktAnzeigeAnzLoe = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_WeiKonf_AnzLoe.bmp")
 
-        WeichenAnzeigeAktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Weichen_Aktiv.bmp")
-        WeichenAnzeigeInaktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Weichen_Inaktiv.bmp")
-        WeichenAnzeigeLoeschen = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Weichen_AnzLoe.bmp")
+        WeichenAnzeigeAktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Weichen_Aktiv.bmp")
+        WeichenAnzeigeInaktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Weichen_Inaktiv.bmp")
+        WeichenAnzeigeLoeschen = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Weichen_AnzLoe.bmp")
 
-        ZielKnotenAnzeigeAktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Knoten_Aktiv.bmp")
-        ZielKnotenAnzeigeInaktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Knoten_Inaktiv.bmp")
-        ZielKnotenAnzeigeAnzLoe = Image.FromFile(Pfad_PlanEx & "Symbole\Sym_Knoten_AnzLoe.bmp")
+        ZielKnotenAnzeigeAktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Knoten_Aktiv.bmp")
+        ZielKnotenAnzeigeInaktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Knoten_Inaktiv.bmp")
+        ZielKnotenAnzeigeAnzLoe = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Knoten_AnzLoe.bmp")
 
-        SigRicht51_WestOst = Image.FromFile(Pfad_PlanEx & "Symbole\SigRicht51_WestOst.bmp")
-        SigRicht51_OstWest = Image.FromFile(Pfad_PlanEx & "Symbole\SigRicht51_OstWest.bmp")
-        SigRicht35_WestOst = Image.FromFile(Pfad_PlanEx & "Symbole\SigRicht35_WestOst.bmp")
-        SigRicht35_OstWest = Image.FromFile(Pfad_PlanEx & "Symbole\SigRicht35_OstWest.bmp")
-        SigRicht17_WestOst = Image.FromFile(Pfad_PlanEx & "Symbole\SigRicht17_WestOst.bmp")
-        SigRicht17_OstWest = Image.FromFile(Pfad_PlanEx & "Symbole\SigRicht17_OstWest.bmp")
-        SigRicht12_WestOst = Image.FromFile(Pfad_PlanEx & "Symbole\SigRicht12_WestOst.bmp")
-        SigRicht12_OstWest = Image.FromFile(Pfad_PlanEx & "Symbole\SigRicht12_OstWest.bmp")
+        SigRicht51_WestOst = P48_BildLaden(Pfad_PlanEx & "Symbole\SigRicht51_WestOst.bmp")
+        SigRicht51_OstWest = P48_BildLaden(Pfad_PlanEx & "Symbole\SigRicht51_OstWest.bmp")
+        SigRicht35_WestOst = P48_BildLaden(Pfad_PlanEx & "Symbole\SigRicht35_WestOst.bmp")
+        SigRicht35_OstWest = P48_BildLaden(Pfad_PlanEx & "Symbole\SigRicht35_OstWest.bmp")
+        SigRicht17_WestOst = P48_BildLaden(Pfad_PlanEx & "Symbole\SigRicht17_WestOst.bmp")
+        SigRicht17_OstWest = P48_BildLaden(Pfad_PlanEx & "Symbole\SigRicht17_OstWest.bmp")
+        SigRicht12_WestOst = P48_BildLaden(Pfad_PlanEx & "Symbole\SigRicht12_WestOst.bmp")
+        SigRicht12_OstWest = P48_BildLaden(Pfad_PlanEx & "Symbole\SigRicht12_OstWest.bmp")
 
-        BockRicht51_WestOst = Image.FromFile(Pfad_PlanEx & "Symbole\BockRicht51_WestOst.bmp")
-        BockRicht51_OstWest = Image.FromFile(Pfad_PlanEx & "Symbole\BockRicht51_OstWest.bmp")
-        BockRicht35_WestOst = Image.FromFile(Pfad_PlanEx & "Symbole\BockRicht35_WestOst.bmp")
-        BockRicht35_OstWest = Image.FromFile(Pfad_PlanEx & "Symbole\BockRicht35_OstWest.bmp")
-        BockRicht17_WestOst = Image.FromFile(Pfad_PlanEx & "Symbole\BockRicht17_WestOst.bmp")
-        BockRicht17_OstWest = Image.FromFile(Pfad_PlanEx & "Symbole\BockRicht17_OstWest.bmp")
-        BockRicht12_WestOst = Image.FromFile(Pfad_PlanEx & "Symbole\BockRicht12_WestOst.bmp")
-        BockRicht12_OstWest = Image.FromFile(Pfad_PlanEx & "Symbole\BockRicht12_OstWest.bmp")
+        BockRicht51_WestOst = P48_BildLaden(Pfad_PlanEx & "Symbole\BockRicht51_WestOst.bmp")
+        BockRicht51_OstWest = P48_BildLaden(Pfad_PlanEx & "Symbole\BockRicht51_OstWest.bmp")
+        BockRicht35_WestOst = P48_BildLaden(Pfad_PlanEx & "Symbole\BockRicht35_WestOst.bmp")
+        BockRicht35_OstWest = P48_BildLaden(Pfad_PlanEx & "Symbole\BockRicht35_OstWest.bmp")
+        BockRicht17_WestOst = P48_BildLaden(Pfad_PlanEx & "Symbole\BockRicht17_WestOst.bmp")
+        BockRicht17_OstWest = P48_BildLaden(Pfad_PlanEx & "Symbole\BockRicht17_OstWest.bmp")
+        BockRicht12_WestOst = P48_BildLaden(Pfad_PlanEx & "Symbole\BockRicht12_WestOst.bmp")
+        BockRicht12_OstWest = P48_BildLaden(Pfad_PlanEx & "Symbole\BockRicht12_OstWest.bmp")
 
         '-------------
         'Pfeil_Links_Aktiv
         '-------------
-        Pfeil_links_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Pfeil_links_Aktiv.bmp")
+        Pfeil_links_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Pfeil_links_Aktiv.bmp")
         '-------------
         'Pfeil_Links_Deakt
         '-------------
-        Pfeil_links_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\Pfeil_links_Deakt.bmp")
+        Pfeil_links_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\Pfeil_links_Deakt.bmp")
         '-------------
         'Pfeil_rechts_Aktiv
         '-------------
-        Pfeil_rechts_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Pfeil_rechts_Aktiv.bmp")
+        Pfeil_rechts_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Pfeil_rechts_Aktiv.bmp")
         '-------------
         'Pfeil_rechts_Deakt
         '-------------
-        Pfeil_rechts_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\Pfeil_rechts_Deakt.bmp")
+        Pfeil_rechts_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\Pfeil_rechts_Deakt.bmp")
 
         '-------------
         'Pfeil_oben_Aktiv
         '-------------
-        Pfeil_oben_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Pfeil_oben_Aktiv.bmp")
+        Pfeil_oben_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Pfeil_oben_Aktiv.bmp")
         '-------------
         'Pfeil_oben_Deakt
         '-------------
-        Pfeil_oben_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\Pfeil_oben_Deakt.bmp")
+        Pfeil_oben_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\Pfeil_oben_Deakt.bmp")
         '-------------------
         'Pfeil_unten_Aktiv
         '-------------------
-        Pfeil_unten_Aktiv = Image.FromFile(Pfad_PlanEx & "Symbole\Pfeil_unten_Aktiv.bmp")
+        Pfeil_unten_Aktiv = P48_BildLaden(Pfad_PlanEx & "Symbole\Pfeil_unten_Aktiv.bmp")
         '-------------
         'Pfeil_unten_Deakt
         '-------------
-        Pfeil_unten_Deakt = Image.FromFile(Pfad_PlanEx & "Symbole\Pfeil_unten_Deakt.bmp")
+        Pfeil_unten_Deakt = P48_BildLaden(Pfad_PlanEx & "Symbole\Pfeil_unten_Deakt.bmp")
 
 
         '*************************************************

@@ -337,6 +337,17 @@ Partial Public Class PlanEx_Main
 
     End Sub
 
+    ''' <summary>
+    ''' Loads an image file as a bitmap of its own. Paths are joined with "\", which is turned into
+    ''' the platform separator, since libgdiplus opens the raw path under Mono. The copy keeps no lock
+    ''' on the file and may be rotated (RotateFlip) any number of times.
+    ''' </summary>
+    Public Shared Function P48_BildLaden(ByVal Pfad As String) As Bitmap
+        Using Bild As Image = Image.FromFile(Pfad.Replace("\"c, IO.Path.DirectorySeparatorChar))
+            Return New Bitmap(Bild)
+        End Using
+    End Function
+
     Public Shared Sub P47_GBS_SymbolTabelleAufbauen(ByRef KzFehler As Boolean)            'gleicht dem Sub P47_SymbolTabelleAufbauen
 
         'Legt die GBS-Symboltabelle an und füllt sie
