@@ -335,8 +335,8 @@ Public Class Form28
         FTab(244) = "H-F38-P0401:" & "Automatische eMail-Erstellung nicht möglich. Bitte Details beachten!"
 
         FTab(245) = "E-F08-PB400:" & "Es fehlt noch die Bestimmung des Folgeziels!"
-        FTab(246) = ""
-        FTab(247) = ""
+        FTab(246) = "E-F02-TB402:" & "Bitte geben Sie einen numerischen Wert für die Länge eines Bahnsteig-Objektes ein!"
+        FTab(247) = "A-C01-P9005:" & "Kein Registry-Eintrag für EEP gefunden! EEP ist nicht (vollständig) installiert."
         FTab(248) = ""
 
         '
