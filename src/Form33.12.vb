@@ -9,8 +9,8 @@ Partial Public Class Form33
     ''' <summary>
     ''' Indexed by the track number assigned in P52. Entry 0 is not used.
     ''' </summary>
-    Private LfdSigNrSK As Int32() ' Sp-Nr. Steuerstreckenkonzept
-    Private Dim_LfdSigNrSK As Int16 'Anzahl Eleemnte Array LfdSigNrSK
+    Private LfdSigNrSK(100) As Int32 ' Sp-Nr. Steuerstreckenkonzept
+    Private Dim_LfdSigNrSK As Int16 = 100 'Anzahl Eleemnte Array LfdSigNrSK
 
     'Steuerstreckentabellen für die Komponeten des Stw.
 

@@ -162,6 +162,87 @@ Partial Public Class Form33
 
     End Sub
 
+    Private Sub P21_KnotenImGleisfeldFeststellen()
+
+        '******************************************************************************************
+        '*     Name:     P21_KnotenImGleisfeldFeststellen                                         *
+        '*     Function: Weichen, Start- und Zielknoten als Übergangs- bzw. Endknoten im          *
+        '*               Gleisfeld kennzeichnen und numerieren.                                   *
+        '*               Jede Gleiszelle hat vier Knotenplätze an ihren Ecken (wie die Ausgänge   *
+        '*               in P22C): A = links oben, B = rechts oben, C = links unten,              *
+        '*               D = rechts unten. Ein Knotenplatz wird belegt, wenn die Tabelle          *
+        '*               KnotenDef2 (Kno_Sarea) für Symbol und Ausrichtung der Zelle an diesem    *
+        '*               Platz eine Weichenfunktion führt (Kno_QAFu..Kno_QDFu), denn nur dort     *
+        '*               liest P22B eine Knotennummer.                                            *
+        '*               Eine Ecke gehört bis zu vier Zellen und erhält genau eine Nummer, damit  *
+        '*               Fahrwege benachbarter Zellen, die sich an dieser Ecke kreuzen, denselben *
+        '*               Knoten melden.                                                           *
+        '*     Ergebnis: GlAnl_Knoten(x, y) = vier dreistellige Knotennummern, "---" = kein Knoten*
+        '*               KnotenAnzGes       = Anzahl der vergebenen Knoten (Nummern 1 bis n)      *
+        '*     Aufruf:   P20_SteuerStrecken, vor P22_KnotenRelevanzFeststellen                    *
+        '******************************************************************************************
+
+        Dim KzKnotenPlatz(99, 9, 3) As Boolean  'Knotenplatz A..D je Symbol (00..99) und Ausrichtung (0..9) belegt
+        Dim EckKnoten(101, 101) As Short        'Knotennummer je Zellecke des Gleisfeldes (0 = noch keine)
+        Dim QFu(3) As Char                      'Weichenfunktionen der Knotenplätze A..D einer KnotenDef2-Zeile
+        Dim Symbol_Knoten As String
+        Dim KnoNr As Short = 0
+        Dim Sym, Aus As Byte
+        Dim k, q As Short
+        Dim x, y As Short
+        Dim Ex, Ey As Short
+
+        'Belegte Knotenplätze je Symbol und Ausrichtung aus KnotenDef2 ermitteln
+        For k = 0 To 200
+            If Kno_Sarea(k) <> "" AndAlso Mid(Kno_Sarea(k), 1, 3) Like "###" Then
+                QFu(0) = Kno_QAFu(k)
+                QFu(1) = Kno_QBFu(k)
+                QFu(2) = Kno_QCFu(k)
+                QFu(3) = Kno_QDFu(k)
+                For q = 0 To 3
+                    'leerer Knotenplatz: Blank, "-" oder kein Eintrag
+                    If QFu(q) <> " "c And QFu(q) <> "-"c And QFu(q) <> ChrW(0) Then
+                        KzKnotenPlatz(CInt(Mid(Kno_Sarea(k), 1, 2)), CInt(Mid(Kno_Sarea(k), 3, 1)), q) = True
+                    End If
+                Next q
+            End If
+        Next k
+
+        'Knotenkennzeichnung eines früheren Exports löschen
+        For x = 0 To 100
+            For y = 0 To 100
+                GlAnl_Knoten(x, y) = "------------"
+            Next y
+        Next x
+
+        'Gleisfeld zeilenweise von oben nach unten und je Zeile von links nach rechts durchlaufen
+        For y = Gly_Low To Gly_High
+            For x = Glx_Low To Glx_High
+                Sym = GlAnl_GleisSymbol(x, y)
+                Aus = GlAnl_Ausrichtung(x, y)
+                If Sym < 100 And Aus < 10 Then          'freie Zellen (Symbol 255) haben keine Knoten
+                    Symbol_Knoten = "------------"
+                    For q = 0 To 3
+                        If KzKnotenPlatz(Sym, Aus, q) = True Then
+                            'Ecke des Knotenplatzes: B und D liegen rechts, C und D unten
+                            Ex = x + (q Mod 2)
+                            Ey = y + (q \ 2)
+                            If EckKnoten(Ex, Ey) = 0 Then
+                                KnoNr = KnoNr + 1
+                                EckKnoten(Ex, Ey) = KnoNr
+                            End If
+                            Mid(Symbol_Knoten, 1 + q * 3, 3) = EckKnoten(Ex, Ey).ToString("000")
+                        End If
+                    Next q
+                    GlAnl_Knoten(x, y) = Symbol_Knoten
+                End If
+            Next x
+        Next y
+
+        KnotenAnzGes = KnoNr                            'Gesamtanzahl der Knoten im Gleisfeld
+
+    End Sub
+
     Private Sub P22_KnotenRelevanzFeststellen()
 
         '** Relevanz der Knoten für Rangierstraßensteuerung feststellen

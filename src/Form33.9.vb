@@ -20,7 +20,7 @@ Partial Public Class Form33
     Private KzZweitwegRelevant As Boolean   '2-Weg Fahrweg von Weichenstraße ausgehend Kennzeichen
 
     Private AnzKonflikteProZiel() As Byte  'Anzahl Konflikte je Fahrweg des Zieles
-    Private WeichenTab() As String
+    Private WeichenTab(0) As String             'wächst in P73 mit WeichenTab_Dim (Start 0)
     Private WeichenTab_Ind As Short
 
     Private Symbol As Byte

@@ -38,29 +38,29 @@ Partial Public Class Form33
     'Daten für Anzeige in Progressbar
     Private ZProgBar As Short                               'Hilfsfeld zum setzen Progressbalken1
     Private Signr As Integer
-    Private LfdBlockNr As String
+    Private LfdBlockNr As String = "_00"               'Dateikennung "_NN" je Gleisblock, NN wird in P02 gesetzt
     Private GleisKapGleis As Single                         'Gleiskapazität je Gleisblock (nur Gleis in Gewünschter Länge, Gleis in Weichengrenzen)
     Private GleisKapWeicheA As Single                       'Gleiskapazität je Gleisblock (nur 1. Weiche mit kurzem Gleis <Lng_Gerade>)
     Private GleisKapWeicheB As Single                       'Gleiskapazität je Gleisblock (nur 2. Weiche mit kurzem Gleis <Lng_Gerade>)
 
     'Definitionen für GBS-Übertragung
-    Private GBlock_GUID1_4() As Integer         'GBlock GUID Code 1-4 als Unterprogramm je Zeile
-    Private GBlock_GUID5_8() As Integer         'GBlock GUID Code 5-8 als Unterprogramm je Zeile
-    Private GBlock_GUID9_12() As Integer        'GBlock GUID Code 9-12 als Unterprogramm je Zeile
-    Private GBlock_GUID13_16() As Integer       'GBlock GUID Code 13-16 als Unterprogramm je Zeile
-    Private BBlock_KzWinkel() As Byte           'BBlock 'Ausrichtung in Grad/45' als Unterprogramm je Richtung
-    Private BBlock_Kruemmung() As Byte          'BBlock 'Krümmung in Grad/45' als Unterprogramm je Richtung
-    Private BBlock_Ext_Anf() As Byte            'BBlock 'Erweiterung am Anfang/50' als Unterprogramm je Richtung
-    Private BBlock_Ext_End() As Byte            'BBlock 'Erweiterung am Ende/50' als Unterprogramm je Richtung
-    Private BlockTab_HoehenDiff_SK() As Double  'Tabelle der kreuzenden Gleise unterschiedlicher Höhe
-    Private BlockTab_AbzwWinkel_SK(,) As Double 'Tabelle der unterschiedlichen Abzweigwinkel
-    Private TabFolgeKorrAnf() As String         'Tabelle für Blockfolgekorrekturen (Anfang)
-    Private TabFolgeKorrEnd() As String         'Tabelle für Blockfolgekorrekturen (Ende)
-    Private LfdSigNr() As Integer               'max. bei Doppelausfahr. benötigte Nummer der Signal_Gruppe
+    Private GBlock_GUID1_4(3) As Integer         'GBlock GUID Code 1-4 als Unterprogramm je Zeile
+    Private GBlock_GUID5_8(3) As Integer         'GBlock GUID Code 5-8 als Unterprogramm je Zeile
+    Private GBlock_GUID9_12(3) As Integer        'GBlock GUID Code 9-12 als Unterprogramm je Zeile
+    Private GBlock_GUID13_16(3) As Integer       'GBlock GUID Code 13-16 als Unterprogramm je Zeile
+    Private BBlock_KzWinkel(1) As Byte           'BBlock 'Ausrichtung in Grad/45' als Unterprogramm je Richtung
+    Private BBlock_Kruemmung(1) As Byte          'BBlock 'Krümmung in Grad/45' als Unterprogramm je Richtung
+    Private BBlock_Ext_Anf(1) As Byte            'BBlock 'Erweiterung am Anfang/50' als Unterprogramm je Richtung
+    Private BBlock_Ext_End(1) As Byte            'BBlock 'Erweiterung am Ende/50' als Unterprogramm je Richtung
+    Private BlockTab_HoehenDiff_SK(4) As Double  'Tabelle der kreuzenden Gleise unterschiedlicher Höhe
+    Private BlockTab_AbzwWinkel_SK(3, 3) As Double 'Tabelle der unterschiedlichen Abzweigwinkel
+    Private TabFolgeKorrAnf(23) As String         'Tabelle für Blockfolgekorrekturen (Anfang)
+    Private TabFolgeKorrEnd(23) As String         'Tabelle für Blockfolgekorrekturen (Ende)
+    Private LfdSigNr(100) As Integer               'max. bei Doppelausfahr. benötigte Nummer der Signal_Gruppe
     ''' <summary>
     ''' The upper bound of LfdSigNr, kept in step with every ReDim of that array.
     ''' </summary>
-    Private Dim_LfdSigNr As Short               'Dimension LfdSigNr
+    Private Dim_LfdSigNr As Short = 100         'Dimension LfdSigNr
 
 #Region " Vom Windows Form Designer generierter Code "
 
