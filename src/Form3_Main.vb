@@ -118,12 +118,12 @@ Public Class Form3_Main
             If P.CIDOK = False Then
                 Dim CID1 As Object = "LICENSEMESSAGEKEY0001"
                 ' CIDI cycles through 1 to 21 and wraps, so the key string needs at least 21
-                ' characters. Chr rejects a negative code, so every character of P.CIDTX must be
-                ' at least its key character.
+                ' characters. The difference is taken modulo 256, so a character of P.CIDTX below
+                ' its key character gives no negative code (a Byte difference would overflow).
                 For I1 = 1 To Len(P.CIDTX)
                     CIDF = Asc(Mid$(P.CIDTX, I1, 1))
                     CIDR = Asc(Mid$(CID1, CIDI, 1))
-                    CIDR1 = CIDR1 & Chr(CIDF - CIDR)
+                    CIDR1 = CIDR1 & Chr((CInt(CIDF) - CIDR + 256) Mod 256)
                     CIDI = CIDI + 1
                     If CIDI > 21 Then CIDI = 1
                 Next I1
