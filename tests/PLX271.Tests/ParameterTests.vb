@@ -1,4 +1,5 @@
 ''' <summary>Settings lines of Einstellungen\Parameter_20.txt as P44 reads them through P45.</summary>
+<Collection("Programm")>
 Public Class ParameterTests
 
     <Fact>
