@@ -1,5 +1,13 @@
+''' <summary>
+''' Shows the errors found by P52_AnlagenValidierung. The caller fills ListBox1 with one fixed-width
+''' line per error and TextBox1 with the hint code before ShowDialog; nothing is read back.
+''' </summary>
 Public Class Form7
-    Inherits Form
-    Friend WithEvents ListBox1 As New ListBox
-    Friend WithEvents TextBox1 As New TextBox
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+
+        Close()
+
+    End Sub
+
 End Class
