@@ -34,7 +34,10 @@ Public Module Programm
                     Fertig.Set()
                 End Try
             End Sub))
-        If Not Fertig.WaitOne(180000) Then Throw New TimeoutException("UI-Aktion hängt; Meldungen: " & String.Join(",", Meldungen))
+        If Not Fertig.WaitOne(90000) Then
+            Throw New TimeoutException("UI-Aktion hängt; Meldungen: " & String.Join(",", Meldungen) & "; offen: " &
+                String.Join(",", Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).Select(Function(f) f.GetType().Name)))
+        End If
         If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
     End Sub
 
@@ -101,9 +104,18 @@ Public Module Programm
         Antworten.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) Aktion(DirectCast(f, T))))
     End Sub
 
+    ''' <summary>Like Dialog, then closes the form.</summary>
+    Public Sub DialogSchliessen(Of T As Form)(Aktion As Action(Of T))
+        Dialog(Of T)(
+            Sub(f)
+                Aktion(f)
+                f.Close()
+            End Sub)
+    End Sub
+
+    ''' <summary>Answers the form shown last (the active modal one), once its Load has run.</summary>
     Private Sub Wachen(sender As Object, e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Visible Then Continue For
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.Visible).Reverse().Take(1).ToList()
             Dim i = Antworten.FindIndex(Function(a) a.Key Is f.GetType())
             If i >= 0 Then
                 Dim Aktion = Antworten(i).Value
