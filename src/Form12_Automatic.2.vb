@@ -8,7 +8,6 @@ Partial Public Class Form12_Automatic
     Private Sub Form12_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Form wird (ein- oder mehrfach) aufgerufen aus der Form-1 (Menüpunkte) 'AnlageEinlesen' , 'EEP-Anlage auswaehlen" oder 'Beenden'
         'Das Form wickelt das Menü und die Automatikbedienungen ab.
-        Dim Index As Byte
 
         ' EEP_Version7 changes only the window title here; the object parameters below are the
         ' same for both versions.
@@ -134,7 +133,7 @@ Partial Public Class Form12_Automatic
         ZvbParmName(7) = "Route" : ZvbParmValue(7) = "0"
         ZvbParmName(8) = "LastDir" : ZvbParmValue(8) = "1"
         ZvbParmName(9) = "clsid" : ZvbParmValue(9) = "6FE10FB0-A974-4620-B7A5-D7D047A7903B"
-        ' Load sets this name, and the EEP layout selection in the menu entry checks for it.
+        ' Load sets this name; P61 overwrites it with "#SchaltAuto[;nnn]" for every switching car.
         ZvbParmName(10) = "name" : ZvbParmValue(10) = "#Schaltauto_AS1"
         ZvbParmName(11) = "LightStat" : ZvbParmValue(11) = "0"
         'Ortung
@@ -214,17 +213,11 @@ Partial Public Class Form12_Automatic
 
         HoechsteZugID = 0
         KzAusrichtErfolgt = False
-        KzFensterAnmKont = False
 
         KontakteErmittelnToolStripMenuItem.ForeColor = Color.Gray
-        InfoZuDenAnmeldeKontaktenToolStripMenuItem.ForeColor = Color.Gray
-
-        'Alle 26 Koinf-Index eins runterstellen, da die LBO/LWO-Kontakt entgültig weg sind.
-        For Index = 0 To 25
-            Koinf_Ind(Index) = 0
-        Next
-        ' Koinf_Dim is a Byte, so it cannot go below 0 or above 255.
-        Koinf_Dim = 1   'Da bei der Itembildung der Kontakte immer von Ind=0 der Koinfparameter entnommen wird
+        ' KzFensterAnmKont stays set from the last build (mEnde) until P90 reads another plan, so
+        ' the info on the registration contacts can be opened when the window is opened again.
+        If Not KzFensterAnmKont Then InfoZuDenAnmeldeKontaktenToolStripMenuItem.ForeColor = Color.Gray
 
         'Das GBS-Handbuch dann verfügbar machen, wenn der Benutzer Interesse bekräftigt hat
         If GBS_Verfuegbar Then GBSHandbuchToolStripMenuItem.Enabled = True
@@ -337,6 +330,13 @@ Partial Public Class Form12_Automatic
             P99_FehlerBehandlung()
             Exit Sub
         End If
+
+        'Alle 52 Koinf-Index (A-Z, a-z) eins runterstellen, da die LBO/LWO-Kontakt entgültig weg sind.
+        For Index As Byte = 0 To 51
+            Koinf_Ind(Index) = 0
+        Next
+        ' Koinf_Dim is a Byte, so it cannot go below 0 or above 255.
+        Koinf_Dim = 1   'Da bei der Itembildung der Kontakte immer von Ind=0 der Koinfparameter entnommen wird
 
         'Aufbau dieser Anlage durchführen
         ReferenzTabelle = GlAnl_EEPAnlage : P10_ReferenzTabellenAufbauen(ReferenzTabelle)
@@ -454,7 +454,7 @@ mEnde:
 
     Private Sub AnlageEinlesenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnlageEinlesenToolStripMenuItem.Click
         'Anlage einlesen
-        P90_AnlageEinlesen()
+        Button1_Click(sender, e)
     End Sub
 
     Private Sub EEPAnlageAuswählenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EEPAnlageAuswählenToolStripMenuItem.Click
@@ -463,8 +463,8 @@ mEnde:
         P91_EEPAnlageAuswaehlen(KzAnAuswahl)
         'Programmabbruch bei fehlerhaftem Namen des Schaltautos
         If KzAnAuswahl Then
-            ' The name given here matches the value of ZvbParmValue(10) that is set in Load.
-            MessageBox.Show("In der EEP-Anlage befindet sich ein Schaltauto mit einem ungültigen Namen! Dem Namen '#Schaltauto_AS1' darf nur ein Semikolon und eine 3-stellige Nummer folgen. (P94) ", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
+            ' The name given here is the one P92/P94 check and P61 writes.
+            MessageBox.Show("In der EEP-Anlage befindet sich ein Schaltauto mit einem ungültigen Namen! Dem Namen '#SchaltAuto' darf nur ein Semikolon und eine 3-stellige Nummer folgen. (P94) ", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
             KzWunschForm = 0
             Me.Close()
         End If

@@ -265,6 +265,8 @@ FilterFertig:
         ' Init parms: reading XML File from a _Standard*.anl3-file to receive tracks and switches
         Dim i As Byte
         Dim v As Short
+        ' Numbering starts from this layout's highest ids, not from an earlier build of this window.
+        EEP_KoZiel_High = 0 : EEP_KeyId_High = 0 : SchaSig_Index = 0 : StreSig_Index = 0
         ' Execution of reading XML-File
         While ReadXML.Read()
             ' This counts every node read and is not reset here.

@@ -280,10 +280,10 @@ Partial Public Class Form12_Automatic
             ZaehlRefSignaleFs(GlNr) = 0
         Next
         Dim AdrPlxAuto As String = ""
-        ' A "_Neu" is inserted before every dot in the layout name. For example, "Anlage.anl3"
+        ' A "_Neu" is inserted before the last dot of the layout path. For example, "Anlage.anl3"
         ' becomes "Anlage_Neu.anl3".
         For Zi As Long = 1 To Len(GlAnl_EEPAnlage)
-            If Mid(GlAnl_EEPAnlage, Zi, 1) = "." Then AdrPlxAuto = AdrPlxAuto & "_Neu"
+            If Zi = InStrRev(GlAnl_EEPAnlage, ".") Then AdrPlxAuto = AdrPlxAuto & "_Neu"
             AdrPlxAuto = AdrPlxAuto & Mid(GlAnl_EEPAnlage, Zi, 1)
         Next Zi
         Dim XmlReaderPlx As New XmlTextReader(AdrPlxAuto)
@@ -313,13 +313,13 @@ Partial Public Class Form12_Automatic
                         End If
                         If XmlReaderPlx.Name = "SignalData" Then '== internes Signal 
                             Dim SchalterWert As Long = Convert.ToInt32(XmlReaderPlx.Value) '  SchalterStellungen:1 u 2; 32+32=64; 2^16=65536 binär -  
-                            ' For example, 65541 gives 5 as the "right" position, and 131076 gives
-                            ' 5 as the "left" position. A non-numeric value makes Convert.ToInt32
-                            ' throw.
+                            ' For example, 65541 gives 5 as the "right" position, and 131077 (or
+                            ' 196613 from the 5000-9000 range) gives 5 as the "left" position. A
+                            ' non-numeric value makes Convert.ToInt32 throw.
                             If SchalterWert > 65535 Then '10000000000000000 ' Binärwerte > 65535 werden als Schalter interpretiert
                                 Dim AusBin As Long      '11111111111111111
                                 If SchalterWert > 131071 Then
-                                    AusBin = SchalterWert - 131071 'Schalter-Stellung "links" werten !!!
+                                    AusBin = SchalterWert Mod 65536 'Schalter-Stellung "links" werten !!!
                                 Else
                                     AusBin = SchalterWert - 65536    ' "rechts" 
                                 End If

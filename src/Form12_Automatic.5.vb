@@ -105,10 +105,10 @@ Partial Public Class Form12_Automatic
             P99_FehlerBehandlung()                     'Fehlerroutine
 
             ' Without a highest train id an error is reported and the output name gets "_Neu"
-            ' before every dot. For example, "Anlage.xml" becomes "Anlage_Neu.xml" and "a.b.xml"
-            ' becomes "a_Neu.b_Neu.xml". Otherwise the output goes to PlxTemp3.Xml.
+            ' before the last dot. For example, "Anlage.xml" becomes "Anlage_Neu.xml" and "a.b.xml"
+            ' becomes "a.b_Neu.xml". Otherwise the output goes to PlxTemp3.Xml.
             For StLe = 1 To Len(GlAnl_EEPAnlage)
-                If Mid(GlAnl_EEPAnlage, StLe, 1) = "." Then Dummy = Dummy & "_Neu"
+                If StLe = InStrRev(GlAnl_EEPAnlage, ".") Then Dummy = Dummy & "_Neu"
                 Dummy = Dummy & Mid(GlAnl_EEPAnlage, StLe, 1)
             Next StLe
         Else

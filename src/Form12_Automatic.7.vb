@@ -476,7 +476,7 @@ Kz_Start_Mitte:
         P52_SoundNrErmitteln(PlanEx_Main.Tak_Signal(x), SoundNr)
         UmkParmValue(9) = SoundNr
         'jetzt Bedingungen testen
-        If PlanEx_Main.Tak_BedValue(x) = 0 Then            'V14
+        If PlanEx_Main.Tak_BedSchaltNr(x) = 0 Then            'V14
             UmkParmValue(25) = 0                              'V14
         Else
             P46_KontaktBedingungAufbereiten(x, s)  'V14

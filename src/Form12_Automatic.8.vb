@@ -385,7 +385,9 @@ Partial Public Class Form12_Automatic
                         Next pi
                         writer.WriteEndElement()
 
-                    Else
+                    End If
+                    ' The start tag that flushed Options is then written like any other.
+                    If Not KzFreigAusgabe Then
 
                         '
                         ' Initialisieren KzLeer.
@@ -678,7 +680,7 @@ Partial Public Class Form12_Automatic
             For n = 1 To Len(GlAnl_EEPAnlage)
                 pi = n
                 OName1 = Mid(GlAnl_EEPAnlage, pi, 8)
-                If OName1 = "Anlagen\" Then
+                If OName1 = "Anlagen" & IO.Path.DirectorySeparatorChar Then
                     ' Takes the text after "Anlagen\" minus its last five characters. Example:
                     ' "D:\Anlagen\Bahn.abcd" has length 20 with "Anlagen\" at 4, so Mid(…, 12, 4)
                     ' gives "Bahn". The match is case-sensitive and the last occurrence wins.

@@ -285,9 +285,9 @@ Partial Public Class Form12_Automatic
 		Dim PlxTempQuelle As String = ""
 		Dim j As Long
 		For j = 1 To Len(PlanEx_Main.GlAnl_EEPAnlage)
-			' A "_Neu" is inserted before every dot of the layout path, so "Anlage.anl3" becomes
-			' "Anlage_Neu.anl3"; dots in folder names get one too.
-			If Mid(PlanEx_Main.GlAnl_EEPAnlage, CInt(j), 1) = "." Then PlxTempQuelle = PlxTempQuelle & "_Neu"
+			' A "_Neu" is inserted before the last dot of the layout path, so "Anlage.anl3" becomes
+			' "Anlage_Neu.anl3".
+			If j = InStrRev(PlanEx_Main.GlAnl_EEPAnlage, ".") Then PlxTempQuelle = PlxTempQuelle & "_Neu"
 			PlxTempQuelle = PlxTempQuelle & Mid(PlanEx_Main.GlAnl_EEPAnlage, CInt(j), 1)
 		Next j
 		

@@ -44,6 +44,8 @@ Partial Public Class Form1_EditMain
         KzExportForm = False
         KzAutoForm = False
         KzWunschForm = 0
+        ' Form3_Main reuses this window, so the end mark of the last session is cleared here.
+        KzProgrammEnde = False
 
         ' The layout is sized for a 1024 x 768 picture. Only the difference is added to each
         ' control, so a width of 1280 gives DiffBreite 256, GroupBox4 936 wide and Panel1 914

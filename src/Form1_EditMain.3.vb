@@ -258,31 +258,31 @@ Partial Public Class Form1_EditMain
 
     End Sub
 
-    Private Sub Label1_Click(sender As Object, e As EventArgs)
+    Private Sub Label1_Click(sender As Object, e As EventArgs) Handles Label1.Click
 
         Call P04_WechselZumDienstplan()
 
     End Sub
 
-    Private Sub Label12_Click(sender As Object, e As EventArgs)
+    Private Sub Label12_Click(sender As Object, e As EventArgs) Handles Label12.Click
 
         Call P04_WechselZumDienstplan()
 
     End Sub
 
-    Private Sub NeuePlanExAnlageToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub NeuePlanExAnlageToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NeuePlanExAnlageToolStripMenuItem.Click
 
         Call P26_MenueNeu(Me)
 
     End Sub
 
-    Private Sub PlanExAnlageEinlesenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PlanExAnlageEinlesenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PlanExAnlageEinlesenToolStripMenuItem.Click
 
         Call P01_AnlageLesenAnzeigen()
 
     End Sub
 
-    Private Sub PlanExAnlageSpeichernToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PlanExAnlageSpeichernToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PlanExAnlageSpeichernToolStripMenuItem.Click
 
         Call P12_EditBereichFuellen(Me)
         ' The file is always saved as Anlagen_20\<GlAnl_Name>.plx below Pfad_PlanEx, overwriting
@@ -292,7 +292,7 @@ Partial Public Class Form1_EditMain
 
     End Sub
 
-    Private Sub PlanExAnlageSpeichernUnterToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PlanExAnlageSpeichernUnterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PlanExAnlageSpeichernUnterToolStripMenuItem.Click
 
         Call P12_EditBereichFuellen(Me)
 
@@ -301,15 +301,15 @@ Partial Public Class Form1_EditMain
         SaveFileDialog1.InitialDirectory = Pfad_PlanEx & "Anlagen_20\"
         SaveFileDialog1.FileName = GlAnl_Name
         ' Cancel writes nothing. On OK, P50_SaveFileDialog1 runs before P51_AnlagenDateiSchreiben
-        ' writes the file.
+        ' writes the file; a path outside Anlagen_20 writes nothing.
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Call P50_SaveFileDialog1(Me)
-            Call P51_AnlagenDateiSchreiben(Me)
+            If GlAnl_PfadName <> Nothing Then Call P51_AnlagenDateiSchreiben(Me)
         End If
 
     End Sub
 
-    Private Sub BeendenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub BeendenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BeendenToolStripMenuItem.Click
 
         Call P99_ProgrammEnde()
 
@@ -317,7 +317,7 @@ Partial Public Class Form1_EditMain
 
     End Sub
 
-    Private Sub DetailAnzeigeEinschaltenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DetailAnzeigeEinschaltenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DetailAnzeigeEinschaltenToolStripMenuItem.Click
 
         ' Beeps when no layout is loaded or detail display is already on. The menu items are only
         ' recoloured, not disabled, so this check is the real guard.
@@ -337,7 +337,7 @@ Partial Public Class Form1_EditMain
 
     End Sub
 
-    Private Sub DetailAnzeigeAusschaltenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DetailAnzeigeAusschaltenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DetailAnzeigeAusschaltenToolStripMenuItem.Click
 
         ' Beeps when no layout is loaded or detail display is already off. The caption goes back
         ' to the layout name.
@@ -359,7 +359,7 @@ Partial Public Class Form1_EditMain
 
     End Sub
 
-    Private Sub ProgrammEinstellungenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ProgrammEinstellungenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProgrammEinstellungenToolStripMenuItem.Click
 
         Call P03_ProgrammEinstellungen()
 
@@ -430,19 +430,19 @@ Partial Public Class Form1_EditMain
     ' LINKS
 
 
-    Private Sub DarkTrainToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DarkTrainToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DarkTrainToolStripMenuItem.Click
 
         System.Diagnostics.Process.Start(Pfad_DarkTr)
 
     End Sub
 
-    Private Sub EEPShopToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub EEPShopToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EEPShopToolStripMenuItem.Click
 
         System.Diagnostics.Process.Start(Pfad_Shop)
 
     End Sub
 
-    Private Sub LorvivansHomePageToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LorvivansHomePageToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LorvivansHomePageToolStripMenuItem.Click
 
         System.Diagnostics.Process.Start(Pfad_FM)
 
@@ -470,7 +470,7 @@ Partial Public Class Form1_EditMain
         SaveFileDialog1.FileName = GlAnl_Name
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Call P50_SaveFileDialog1(Me)
-            Call P51_AnlagenDateiSchreiben(Me)
+            If GlAnl_PfadName <> Nothing Then Call P51_AnlagenDateiSchreiben(Me)
         End If
 
     End Sub
@@ -603,12 +603,7 @@ Partial Public Class Form1_EditMain
 
             ' kein Gleisbereich vorhanden: Wechsel zum Dienstplan ohne Speichern der Anlage
         Else
-            ' When KzSaveStop is set, the routine leaves without saving, closing or switching
-            ' forms.
-            If KzSaveStop = True Then
-                Exit Sub
-            Else
-                ' Ausnahme: Initialisierung des Dienstplans
+            ' Ausnahme: Initialisierung des Dienstplans
                 ' der Loeschvorgang wird an dieser Stelle (Rückkehr aus FahrbetriebEditor) projektorientiert ausgefuehrt
                 ' -----------------------------------------------------------------------------------------------------
                 For ix As Byte = Glx_Low To Glx_High
@@ -624,10 +619,11 @@ Partial Public Class Form1_EditMain
                 For il As Byte = 0 To 7
                     DiPla_ZielGleise(DiPla_Index, il) = 255
                 Next
-            End If
 
             GlAnl_PfadName = Pfad_PlanEx & "Anlagen_20\" & GlAnl_Name & ".plx"       ' Uebergabe an Form2_Dienstplan
             Call P51_AnlagenDateiSchreiben(Me)
+            ' When the plan check finds errors (Form7), nothing is saved and the editor stays open.
+            If KzSaveStop = True Then Exit Sub
         End If
 
         ' Set before Close so that P99_ProgrammEnde keeps GlAnl_Name and the track tables;

@@ -160,8 +160,10 @@ Public Class Form2_EditNeu
         'Fehlerhaft eingegebene Werte korrigieren
         'wird hier und in TextBx_hh_Validating bearbeitet
         'hier komplett alle Textboxen erneut prüfen...
-        P01_Validierung(KzFehler)
-        If KzFehler Then Exit Sub
+        ' A corrected value is shown first; the next click takes it over.
+        Dim KzKorrigiert As Boolean
+        P01_Validierung(KzKorrigiert)
+        If KzKorrigiert Then Exit Sub
 
         'Übernahme der Endwerte...
         P02_TextBoxenGrundstellen()
@@ -703,7 +705,7 @@ Public Class Form2_EditNeu
                 PlanEx_Main.Fehl_Code = "E-F02-TB401" 'Größe der Breite im sinnvollen Bertzich eingeben, zwischen 100mm und 1000 mm
                 PlanEx_Main.Fehl_Detail = False
                 PlanEx_Main.P99_FehlerBehandlung()
-                TextBox4.Text = "40,00"
+                TextBox4.Text = Format(PlanEx_Main.Vor_LgBahnst, "###0.000")
                 Exit Sub
             End If
         Catch
@@ -792,10 +794,10 @@ Public Class Form2_EditNeu
                 PlanEx_Main.Fehl_Art = "E"c
                 PlanEx_Main.Fehl_Code = "E-F02-TB701" 'Plankopbreite der sinnvollen Grössenordnung eingeben
                 PlanEx_Main.Fehl_Detail = False
-                PlanEx_Main.Fehl_Inserts(0) = Gleis_Abstand.ToString("##0,00")
-                PlanEx_Main.Fehl_Inserts(1) = (Gleis_Abstand * 101).ToString("#####0,00")
+                PlanEx_Main.Fehl_Inserts(0) = Gleis_Abstand.ToString("##0.00")
+                PlanEx_Main.Fehl_Inserts(1) = (Gleis_Abstand * 101).ToString("#####0.00")
                 PlanEx_Main.P99_FehlerBehandlung()
-                TextBox7.Text = (Gleis_Abstand * 101).ToString("#####0,00")
+                TextBox7.Text = (Gleis_Abstand * 101).ToString("#####0.00")
                 TextBox8.Text = ((Gleis_Abstand * 101) / 5 * 4).ToString("#####0.00")
                 Exit Sub
             End If
@@ -840,7 +842,7 @@ Public Class Form2_EditNeu
                 PlanEx_Main.Fehl_Code = "E-F02-TB801" 'Plankopfbreite, Wert zu groß, bitte kleinen Wert im sinnvollen Bereich eingeben
                 PlanEx_Main.Fehl_Detail = False
                 PlanEx_Main.P99_FehlerBehandlung()
-                TextBox8.Text = "360.000"
+                TextBox8.Text = (PlanEx_Main.GlAnl_BreiteMax / 5 * 4).ToString("##0.000")
                 Exit Sub
             End If
         Catch

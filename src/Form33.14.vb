@@ -52,7 +52,7 @@ Partial Public Class Form33
         'Verzeichnis und Dateiname erstellen für die Ausgabe der Bl9-Datei
         '
         If KzPlanExOrdner Then
-            Pfad = Pfad_EEP + "Blocks\Track_objects_waterway\PlanEx_Anlagen\" + GlAnl_Name
+            Pfad = Pfad_EEP + "Blocks\Track_objects_waterway\PlanEx_GBS\" + GlAnl_Name
         Else
             Pfad = Pfad_EEP + "Blocks\Track_objects_waterway\" + GlAnl_Name
         End If

@@ -14,7 +14,7 @@ Partial Public Class Form33
     Private AnzBahnstGleise As Byte
     Private BlockPfadName As String
 
-    Private Datei_Kennung As Integer
+    Private Datei_Kennung As Integer = 6      'Dateikennung der Gleisblöcke (.bl6)
     Private Rahmen_Breite As Integer
     Private Rahmen_Hoehe As Integer
     Private Anzahl_Immos As Integer
@@ -60,7 +60,7 @@ Partial Public Class Form33
     Private VerbKoa_Sig As Integer
     Private VerbKoa_ID As Integer
     Private ErstFolge4 As Integer
-    Private RefNr_Anl As Int64
+    Private RefNr_Anl As Int64 = -1001     'Pos_Z = RefNr/10 der Gleise (G-Kreis: -(1000 + Gleisnummer)), abwärts gezählt
 
     Private Sub P05_GleisBlock(ByRef a As Byte, ByRef xl As Byte, ByRef xh As Byte, ByRef yl As Byte, ByRef yh As Byte, ByRef LfdBlockNr As String) 'S.32
 

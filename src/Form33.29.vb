@@ -116,7 +116,7 @@ Partial Public Class Form33
     Private StopSigKontakt_Y As Byte
 
     'Dateikennung im Kopf der Steuerkreis- und GBS-Blöcke (.bl9), Breite wie Datei_Kennung
-    Private Datei_Kennung_SK As Integer
+    Private Datei_Kennung_SK As Integer = 9
 
     'Signalnummern des GBS-Blocks (wie LfdSigNr/Dim_LfdSigNr; wächst in P65 in 100er Schritten)
     Private LfdSigNrGBS(100) As Integer
@@ -132,8 +132,9 @@ Partial Public Class Form33
     Private GBS_Gleis_Status As Short
 
     'Referenznummern für die Höhe (Pos_Z) der Steuerkreis- und GBS-Gleise, werden abwärts gezählt
-    Private RefNr_GBS As Long
-    Private RefNr_SKA As Long
+    '(Steuerkreis M: -(20000 + Gleisnummer), GBS B: -(60000 + Gleisnummer), wie Form12 P21 sie liest)
+    Private RefNr_GBS As Long = -60001
+    Private RefNr_SKA As Long = -20001
 
     'Kontaktgenerierung (Form33.17): Index des Zieles in DiPla_ZielGleise, Kennzeichen Fahrweg 2
     Private ZielIndex As Byte

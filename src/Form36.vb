@@ -43,12 +43,12 @@ Public Class Form36
         Dim X As Byte
 
         ' Turns a track letter back into a track number. Uppercase letters count from 'A' = 0, so
-        ' 'C' gives 2. Lowercase letters start at 97 - 70 = 27, so 'a' gives 27 and 'b' gives 28.
+        ' 'C' gives 2. Lowercase letters start at 97 - 71 = 26 (P94's mapping), so 'a' gives 26.
         Z = Asc(ZStart(zMark))
         If Z < 97 Then
             X = Z - 65
         Else
-            X = Z - 70
+            X = Z - 71
         End If
         ' The pair is written at the next free slot. P06 then advances the index, so the start and
         ' target entries always share one index.
@@ -58,7 +58,7 @@ Public Class Form36
         If Z < 97 Then
             X = Z - 65
         Else
-            X = Z - 70
+            X = Z - 71
         End If
         PlanEx_Main.AllgWeiAusZiel(PlanEx_Main.AllgWeiAus_Ind) = X
 
@@ -88,7 +88,7 @@ Public Class Form36
                 If Z < 97 Then
                     X = Z - 65
                 Else
-                    X = Z - 70
+                    X = Z - 71
                 End If
                 PlanEx_Main.AllgWeiAusStart(PlanEx_Main.AllgWeiAus_Ind) = X
 
@@ -96,7 +96,7 @@ Public Class Form36
                 If Z < 97 Then
                     X = Z - 65
                 Else
-                    X = Z - 70
+                    X = Z - 71
                 End If
                 PlanEx_Main.AllgWeiAusZiel(PlanEx_Main.AllgWeiAus_Ind) = X
 
@@ -127,7 +127,7 @@ Public Class Form36
                 If Z < 97 Then
                     X = Z - 65
                 Else
-                    X = Z - 70
+                    X = Z - 71
                 End If
                 PlanEx_Main.AllgWeiAusStart(PlanEx_Main.AllgWeiAus_Ind) = X
 
@@ -135,7 +135,7 @@ Public Class Form36
                 If Z < 97 Then
                     X = Z - 65
                 Else
-                    X = Z - 70
+                    X = Z - 71
                 End If
                 PlanEx_Main.AllgWeiAusZiel(PlanEx_Main.AllgWeiAus_Ind) = X
 

@@ -77,7 +77,7 @@ Partial Public Class PlanEx_Main
         '####################################################################################################################
 
         GlAnl_StilId = Vor_GleisId.ToString("#000")                                             'Id-Nr wird übernommen 3-stellig mit führenden Nullen
-        P68_GleisStilBezErmitteln(GlAnl_StilId, GlAnl_Stil, Vor_GleisId_X)
+        P68_GleisStilBezErmitteln(Vor_GleisId.ToString("0000"), GlAnl_Stil, Vor_GleisId_X)
         GlAnl_GlHoehe = Vor_GlHoehe
         GlAnl_Winkel = Vor_Winkel
         GlAnl_Abstand = Vor_Abstand

@@ -36,7 +36,6 @@ Partial Public Class PlanEx_Main
         Datei = Pfad_PlanEx + "Einstellungen\Blockparm" + Datei + ".txt"
 
         Lies_Ini = File.OpenText(Datei)
-        Lies_Ini = File.OpenText(Datei)
 
         Do While Lies_Ini.Peek() > -1
 
@@ -354,11 +353,12 @@ wrapup:
 
         SigFuncBock = False
 
-        ' Only the EEP_Unp directory is searched here. When the file is missing, SigName_KoE falls
-        ' back to SigNameV_KoE and SigFuncBock stays False.
+        ' As in P80, the EEP_Unp directory is searched first, then the EEP directory. When the file
+        ' is missing in both, SigName_KoE falls back to SigNameV_KoE and SigFuncBock stays False.
         Such_Datei = Pfad_EEP_Unp + "Signale\Signale\" + SigName_KoE + ".ini"
 
         ' Prüfe ob in EEP_Unp-Verzeichnis vorhanden, non standard
+        If Not File.Exists(Such_Datei) Then Such_Datei = Pfad_EEP + "Signale\Signale\" + SigName_KoE + ".ini"
 
         If File.Exists(Such_Datei) Then
         Else

@@ -372,10 +372,8 @@ Partial Public Class PlanEx_Main
         '-- Gleisanzahl ueberschritten --------------------------------
 
         If KzBauStop Then
-            ' When a limit is exceeded, the count drops by the track value of the symbol passed
-            ' in, and the displayed totals stay unchanged.
-            GlAnl_AnzGleiseAkt = GlAnl_AnzGleiseAkt - _
-            GlSym_AnzGlTyp(P19_Symbol, P19_Ausricht)
+            ' When a limit is exceeded, the displayed totals stay unchanged. The caller takes the
+            ' square out again with P17, which also lowers the track count.
         Else
 
             '-- Neue Werte anzeigen --------------------------------
@@ -458,7 +456,8 @@ Partial Public Class PlanEx_Main
 
         KzBauStop = False
 
-        Select Case Symbol_Auswahl
+        ' A copy (P05) has no selected symbol: the marked square's symbol is checked.
+        Select Case If(Symbol_Auswahl = 255, GlAnl_GleisSymbol(Posx, Posy), Symbol_Auswahl)
             ' Removal places nothing, so no column check is needed.
             Case 255                                    'Gleis entfernen -> nicht bestücken!
             Case Is < 13

@@ -10,7 +10,8 @@ Partial Public Class PlanEx_Main
 
         Dim AnfangsName As String
 
-        GlAnl_PfadName = MyForm.SaveFileDialog1.FileName
+        ' The marker below is searched with "\", also where the dialog returns "/" (Mono).
+        GlAnl_PfadName = MyForm.SaveFileDialog1.FileName.Replace(IO.Path.DirectorySeparatorChar, "\"c)
         Dim i, k As Int16
 
 
@@ -44,6 +45,8 @@ Partial Public Class PlanEx_Main
             Fehl_Art = "A"
             Fehl_Code = "A-C01-P5000"
             P99_FehlerBehandlung()
+            ' Nothing tells the callers not to save (P51).
+            GlAnl_PfadName = Nothing
             Exit Sub
         End If
 

@@ -1,0 +1,419 @@
+Imports System.Reflection
+
+''' <summary>
+''' Automatik (Form12_Automatic and its dialogs): the rules the build rests on, through the form's
+''' own procedures.
+''' </summary>
+<Collection("Programm")>
+Public Class AutomatikTests
+
+    Private Const Alle = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    ''' <summary>Calls a procedure of the form; ByRef arguments come back in the array.</summary>
+    Private Shared Function Aufruf(Objekt As Object, Name As String, ParamArray Argumente() As Object) As Object()
+        Objekt.GetType().GetMethod(Name, Alle).Invoke(Objekt, Argumente)
+        Return Argumente
+    End Function
+
+    Private Shared Sub Setzen(Objekt As Object, Name As String, Wert As Object)
+        Objekt.GetType().GetField(Name, Alle).SetValue(Objekt, Wert)
+    End Sub
+
+    Private Shared Function Datei(Name As String, Inhalt As String) As String
+        Dim Ordner = Path.Combine(Path.GetTempPath(), "plx271-automatik")
+        Directory.CreateDirectory(Ordner)
+        Dim Voll = Path.Combine(Ordner, Name)
+        File.WriteAllText(Voll, Inhalt)
+        Return Voll
+    End Function
+
+    ''' <summary>A track of style 101 whose Pos z carries the PlanEx code (P21).</summary>
+    Private Shared Function Gleis(Id As Integer, Z As String, Optional Innen As String = "") As String
+        Return "<Gleis GleisID=""" & Id & """ stil=""101"" Key_Id=""" & Id & """><Dreibein><Vektor x=""100.0"" y=""200.0"" z=""" & Z &
+               """>Pos</Vektor></Dreibein><Charakteristik Laenge=""2000"" />" & Innen & "</Gleis>"
+    End Function
+
+    Private Shared Sub TakEintrag(i As Short, Typ As Char, ZielTyp As Char, ZielNr As Short, ZielAdresse As Short, Funktion As Char)
+        PlanEx_Main.Tak_Typ(i) = Typ : PlanEx_Main.Tak_ZielTyp(i) = ZielTyp : PlanEx_Main.Tak_ZielNr(i) = ZielNr
+        PlanEx_Main.Tak_ZielAdresse(i) = ZielAdresse : PlanEx_Main.Tak_Funktion(i) = Funktion
+        PlanEx_Main.Tak_Route(i) = "" : PlanEx_Main.Tak_Filter(i) = "" : PlanEx_Main.Tak_EEPKontaktZiel(i) = 0
+        PlanEx_Main.Tak_BedSchaltNr(i) = 0 : PlanEx_Main.Tak_BedValue(i) = 0
+    End Sub
+
+    Private Shared Sub PlanExPfad()
+        If PlanEx_Main.Pfad_PlanEx = "" Then PlanEx_Main.Pfad_PlanEx = Application.StartupPath & Path.DirectorySeparatorChar
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program behind the licence, opens Automatik from the main window (menu or
+    ''' picture) and runs Aktion on it; Automatik is closed afterwards if Aktion left it open.
+    ''' </summary>
+    Private Shared Sub Automatik(Aktion As Action(Of Form3_Main, Form12_Automatic), Optional Einstieg As String = "AutomatikAktivierenToolStripMenuItem",
+                                 Optional Vorher As Action = Nothing)
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                Programm.Schluesseldatei("kein Schluessel")
+                PlanEx_Main.sTest = True
+                Dim Haupt = StartTests.Starten()
+                Dim Fehler As Exception = Nothing
+                Try
+                    If Vorher IsNot Nothing Then Vorher()
+                    Dim Geoeffnet = False
+                    ' Aktion runs from Automatik's own message loop, so that the dialogs it opens are answered too
+                    Programm.Dialog(Of Form12_Automatic)(
+                        Sub(f)
+                            Geoeffnet = True
+                            f.BeginInvoke(New MethodInvoker(
+                                Sub()
+                                    Try
+                                        Aktion(Haupt, f)
+                                    Catch ex As Exception
+                                        Fehler = ex
+                                    Finally
+                                        If f.Visible Then f.Close()
+                                    End Try
+                                End Sub))
+                        End Sub)
+                    DialogFehler = Nothing
+                    Programm.Klicken(Haupt, Einstieg)
+                    Assert.True(Geoeffnet)
+                    If Fehler Is Nothing Then Fehler = DialogFehler
+                Finally
+                    If Not Haupt.IsDisposed Then Haupt.Close()
+                    PlanEx_Main.sTest = False
+                    PlanEx_Main.GBS_Verfuegbar = False
+                    Programm.Schluesseldatei(Nothing)
+                End Try
+                If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
+            End Sub)
+    End Sub
+
+    Private Shared DialogFehler As Exception
+
+    ''' <summary>
+    ''' Like Programm.Dialog, but runs Aktion from the dialog's own message loop, so that the
+    ''' dialogs it opens are answered too; an exception closes the dialog and fails the test.
+    ''' </summary>
+    Private Shared Sub ImDialog(Of T As Form)(Aktion As Action(Of T))
+        Programm.Dialog(Of T)(
+            Sub(f) f.BeginInvoke(New MethodInvoker(
+                Sub()
+                    Try
+                        Aktion(f)
+                    Catch ex As Exception
+                        DialogFehler = ex
+                        f.Close()
+                    End Try
+                End Sub)))
+    End Sub
+
+    ''' <summary>Answers the file dialog's next showing with Datei, as the user types the name and clicks Open.</summary>
+    Private Shared Sub DateiWaehlen(Dialog As FileDialog, Datei As String)
+        Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Uhr.Tick,
+            Sub()
+                Dim Fenster = DirectCast(GetType(CommonDialog).GetField("form", Alle).GetValue(Dialog), Form)
+                If Fenster Is Nothing OrElse Not Fenster.Visible Then Return
+                Uhr.Stop()
+                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Alle).GetValue(Dialog), ComboBox).Text = Datei
+                DirectCast(GetType(FileDialog).GetField("openSaveButton", Alle).GetValue(Dialog), Button).PerformClick()
+            End Sub
+        Uhr.Start()
+    End Sub
+
+    ''' <summary>A program that writes its first argument into a protocol file: stands for the PDF reader and the browser.</summary>
+    Private Shared Function Protokollant(Protokoll As String) As String
+        Dim Skript = Path.Combine(Path.GetTempPath(), "plx271-automatik-aufruf.sh")
+        File.WriteAllText(Skript, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & Protokoll & """" & vbLf)
+        Process.Start("chmod", "+x " & Skript).WaitForExit()
+        File.Delete(Protokoll)
+        Return Skript
+    End Function
+
+    <Fact>
+    Public Sub A10BisA13_BeendenHandbuecherInfoUndLinks()
+        Automatik(
+            Sub(Haupt, F12)
+                Dim Protokoll = Path.Combine(Path.GetTempPath(), "plx271-automatik-aufrufe.txt")
+                PlanEx_Main.Pfad_PDF = Protokollant(Protokoll)
+                PlanEx_Main.Pfad_DarkTr = PlanEx_Main.Pfad_PDF : PlanEx_Main.Pfad_Shop = PlanEx_Main.Pfad_PDF : PlanEx_Main.Pfad_FM = PlanEx_Main.Pfad_PDF
+                For Each Menue In {"KurzanleitungToolStripMenuItem", "HandbuchToolStripMenuItem", "TechnicalManualToolStripMenuItem",
+                                   "DemoAnlagenToolStripMenuItem", "GBSHandbuchToolStripMenuItem", "DarkTrainToolStripMenuItem",
+                                   "EEPShopToolStripMenuItem", "LorvivansHomePageToolStripMenuItem"}
+                    Programm.Klicken(F12, Menue)
+                Next
+                Dim Info = False
+                Programm.Dialog(Of Form22)(
+                    Sub(f)
+                        Info = True
+                        f.Close()
+                    End Sub)
+                Programm.Klicken(F12, "InfoToolStripMenuItem")
+                Assert.True(Info)
+                Dim Aufrufe As String() = {}
+                For i = 1 To 50
+                    If File.Exists(Protokoll) Then Aufrufe = File.ReadAllLines(Protokoll)
+                    If Aufrufe.Length >= 8 Then Exit For
+                    Threading.Thread.Sleep(100)
+                Next
+                Assert.Equal({"PlanExKuAnGes20.pdf", "PlanEx20.pdf", "PlanExTeMa20.pdf", "PlanExDemoAnl20_V7.pdf", "PlanEx_GBS_V7.pdf"},
+                             Aufrufe.Take(5).Select(Function(z) Path.GetFileName(z)))
+                Assert.All(Aufrufe.Take(5), Sub(z) Assert.True(File.Exists(z), z))
+                Assert.Equal(8, Aufrufe.Length)
+                ' Beenden closes Automatik and the main window asks for no further form
+                Programm.Klicken(F12, "BeendenToolStripMenuItem")
+                Assert.False(F12.Visible)
+                Assert.Equal(CByte(0), PlanEx_Main.KzWunschForm)
+                Assert.Empty(Programm.Meldungen)
+            End Sub, "PictureBox4", Sub() PlanEx_Main.GBS_Verfuegbar = True)
+    End Sub
+
+    ''' <summary>The stand-in EEP layout (stubs/EEP/Anlagen) in the test's copy of the EEP tree.</summary>
+    Private Shared Function EEPAnlage(Name As String) As String
+        Return Path.Combine(Programm.EEP, "Anlagen", Name & ".anl3")
+    End Function
+
+    <Fact>
+    Public Sub A2_EEPAnlageWaehlen_FuelltDieZugListe_UngueltigesSchaltautoSchliesst()
+        Automatik(
+            Sub(Haupt, F12)
+                For Each Einstieg In {"Button2", "EEPAnlageAuswählenToolStripMenuItem"}
+                    PlanEx_Main.GlAnl_EEPAnlage = Nothing
+                    DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage("Beispiel"))
+                    Programm.Klicken(F12, Einstieg)
+                    Assert.Equal(EEPAnlage("Beispiel"), PlanEx_Main.GlAnl_EEPAnlage)
+                    Assert.Equal("Beispiel", Programm.Steuerelement(Of TextBox)(F12, "TextBox1").Text)
+                    Assert.Equal(1S, PlanEx_Main.ZugInd)
+                    Assert.Equal("#XAEJN001", PlanEx_Main.ZugTab(0))
+                    Assert.Equal(4S, Programm.Steuerelement(Of Short)(F12, "HoechsteZugID"))
+                    Assert.Equal(CByte(3), Programm.Steuerelement(Of Byte)(F12, "HoechsteSchAutoNr"))
+                    Assert.True(Programm.Steuerelement(Of Boolean)(F12, "KzZuege"))
+                Next
+                ' a switching car whose number is no number: A-F12-BU200, Automatik closes
+                File.WriteAllText(EEPAnlage("Schaltauto"), "<sutrackp><Fuhrpark FuhrparkID=""1""><Zugverband ZugID=""1"" name=""#SchaltAuto;x1"" /></Fuhrpark></sutrackp>")
+                DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage("Schaltauto"))
+                Programm.Klicken(F12, "Button2")
+                Assert.Equal({"A-F12-BU200"}, Programm.Meldungen)
+                Assert.False(F12.Visible)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A5_A6_ZugEinfuegenUndAusschliessen()
+        Automatik(
+            Sub(Haupt, F12)
+                ' before an EEP layout is chosen the button only beeps
+                Programm.Klicken(F12, "Button8")
+                DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage("Beispiel"))
+                Programm.Klicken(F12, "Button2")
+                Dim Liste As New List(Of String)
+                ImDialog(Of Form20)(
+                    Sub(f)
+                        Dim Zeilen = Function() Programm.Steuerelement(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(z) z.SubItems(2).Text).ToList()
+                        ' an incomplete name is refused
+                        Programm.Steuerelement(Of RadioButton)(f, "RadioButton5").Checked = True
+                        Programm.Klicken(f, "Button1")
+                        ' freight (F), direction A, electric (E), J, N, number 34
+                        For Each Knopf In {"RadioButton15", "RadioButton21", "RadioButton16", "RadioButton22"}
+                            Programm.Steuerelement(Of RadioButton)(f, Knopf).Checked = True
+                        Next
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "34"
+                        f.GetType().GetMethod("OnMouseLeave", Alle).Invoke(Programm.Steuerelement(Of TextBox)(f, "TextBox2"), {EventArgs.Empty})
+                        Programm.Klicken(f, "Button1")
+                        Liste.AddRange(Zeilen())
+                        ' exclude the new train again: select its row, then "ausschließen"
+                        Dim Zeile = Programm.Steuerelement(Of ListView)(f, "ListView1").Items(0)
+                        Zeile.Focused = True
+                        Zeile.Selected = True
+                        Programm.Klicken(f, "Button3")
+                        Liste.Add("|")
+                        Liste.AddRange(Zeilen())
+                        Programm.Klicken(f, "Button2")
+                    End Sub)
+                Programm.Klicken(F12, "Button8")
+                Assert.Equal({"#FAEJN034", "#XAEJN001", "|", "#XAEJN001"}, Liste)
+                Assert.Equal(1S, PlanEx_Main.ZugInd)
+                Assert.Equal({"E-F20-BU100"}, Programm.Meldungen)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub KontaktZielUndKeyId_WerdenAbDemHoechstenDerEingabeVergeben()
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                PlanExPfad()
+                ' track 5 of circuit G (z -100.5) and track 3 of circuit M (z -2000.3)
+                Dim Anlage = Datei("Nummern.anl3", "<sutrackp><Gleissystem GleissystemID=""1"">" &
+                    Gleis(12, "-100.5", "<KontaktZiel>0</KontaktZiel>") & Gleis(4, "-2000.3") &
+                    "<Gleis GleisID=""7"" stil=""100"" Key_Id=""3""><KontaktZiel>7</KontaktZiel></Gleis></Gleissystem></sutrackp>")
+                PlanEx_Main.Tak_Index = 2
+                TakEintrag(0, "S"c, " "c, 0, 0, "F"c)
+                TakEintrag(1, "S"c, "G"c, 1, 5, "F"c)
+                TakEintrag(2, "X"c, "M"c, 2, 3, "X"c)
+                ' P20 compares each G track with the alignment track (address A, in square 0/0 here);
+                ' P32 collects the sounds of the one duty-plan row
+                PlanEx_Main.StaZi_Gleis_X(0) = 0 : PlanEx_Main.StaZi_Gleis_Y(0) = 0
+                PlanEx_Main.DiPla_Index = 1 : PlanEx_Main.DiPla_KzSoundH(0) = False : PlanEx_Main.DiPla_KzSoundF(0) = False
+                Dim F12 As New Form12_Automatic
+                Try
+                    Aufruf(F12, "P10_ReferenzTabellenAufbauen", Anlage)
+                    Assert.Equal(8S, Programm.Steuerelement(Of Short)(F12, "EEP_KoZiel_High"))
+                    Assert.Equal(13S, Programm.Steuerelement(Of Short)(F12, "EEP_KeyId_High"))
+                    Assert.False(Aufruf(F12, "P12_KontaktZieleVergeben", Anlage, False)(1))
+                    Assert.Equal(8S, PlanEx_Main.Tak_EEPKontaktZiel(1))
+                    Assert.Equal(9S, PlanEx_Main.Tak_EEPKontaktZiel(2))
+                    Assert.Equal(13S, PlanEx_Main.Tak_EEPKeyId(2))
+                    Assert.Contains("<KontaktZiel>8</KontaktZiel>", File.ReadAllText(PlanEx_Main.Pfad_PlanEx & "TempFile/PlxTemp1.Xml"))
+                    ' a second build of the same window numbers from the new input again
+                    Aufruf(F12, "P10_ReferenzTabellenAufbauen", Datei("Klein.anl3", "<sutrackp><Gleis GleisID=""1"" stil=""100"" Key_Id=""2""><KontaktZiel>1</KontaktZiel></Gleis></sutrackp>"))
+                    Assert.Equal(2S, Programm.Steuerelement(Of Short)(F12, "EEP_KoZiel_High"))
+                    Assert.Equal(3S, Programm.Steuerelement(Of Short)(F12, "EEP_KeyId_High"))
+                    Assert.Empty(Programm.Meldungen)
+                Finally
+                    F12.Dispose()
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Schaltbedingung_P46KodiertUndP19DekodiertRechtsLinksUndStreckenblock()
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                Dim F12 As New Form12_Automatic
+                Try
+                    ' switches 12 and 13 (Key_Id 5 and 6, contact targets 1 and 3), block signal 6000 (Key_Id 9, target 2)
+                    Dim Zeilen = {New Object() {"0012", 5S, 1S}, New Object() {"0013", 6S, 3S}, New Object() {"6000", 9S, 2S}}
+                    For z = 0 To 2
+                        Programm.Steuerelement(Of String())(F12, "SchaSigNr")(z) = Zeilen(z)(0)
+                        Programm.Steuerelement(Of Short())(F12, "SchaSigId")(z) = Zeilen(z)(1)
+                        Programm.Steuerelement(Of Short())(F12, "SchaSigKonZi")(z) = Zeilen(z)(2)
+                    Next
+                    TakEintrag(1, "S"c, "G"c, 1, 1, "F"c)
+                    Dim Kodiert As New List(Of String)
+                    For Each Bedingung In {New Object() {12S, 1}, New Object() {12S, 2}, New Object() {6000S, 3}}
+                        PlanEx_Main.Tak_BedSchaltNr(1) = Bedingung(0) : PlanEx_Main.Tak_BedValue(1) = Bedingung(1)
+                        Kodiert.Add(Aufruf(F12, "P46_KontaktBedingungAufbereiten", 1S, "")(1))
+                    Next
+                    Assert.Equal({"65541", "131077", "196617"}, Kodiert)
+                    ' P19 reads the written layout back and counts each condition as a use of the
+                    ' target of its Key_Id: switch 12 "left" uses target 1, the block signal uses
+                    ' target 2, which no KontaktZiel element defines
+                    PlanEx_Main.GlAnl_EEPAnlage = Datei("Bedingung.anl3", "")
+                    File.WriteAllText(Datei("Bedingung_Neu.anl3", ""), "<sutrackp>" &
+                        "<Gleis GleisID=""1""><KontaktZiel>1</KontaktZiel><Kontakt SignalData=""" & Kodiert(1) & """ /></Gleis>" &
+                        "<Gleis GleisID=""3""><KontaktZiel>3</KontaktZiel><Kontakt SignalData=""" & Kodiert(2) & """ /></Gleis></sutrackp>")
+                    Setzen(F12, "EEP_KoZiel_High", 3S)
+                    Assert.True(Aufruf(F12, "P19_ReferenzenAbgleich", PlanEx_Main.GlAnl_EEPAnlage, False)(1))
+                    Assert.Equal({"A-F12-P1901"}, Programm.Meldungen)
+                    Assert.Equal("2", PlanEx_Main.Fehl_Inserts(0))
+                    ' a switch number without a row in the tables: A-F12-P4601 and no condition
+                    Programm.Zuruecksetzen()
+                    PlanEx_Main.Tak_BedSchaltNr(1) = 99
+                    Assert.Equal("0", Aufruf(F12, "P46_KontaktBedingungAufbereiten", 1S, "")(1))
+                    Assert.Equal({"A-F12-P4601"}, Programm.Meldungen)
+                Finally
+                    F12.Dispose()
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RoutenPruefung_P23FindetDieRouteOhneIhrPraefix()
+        Programm.Ausfuehren(
+            Sub()
+                Dim F12 As New Form12_Automatic
+                Try
+                    Setzen(F12, "EEP_RoutenAnz", CByte(2))
+                    Setzen(F12, "EEP_RoutenName", New String() {Nothing, "Nord", "Sued"})
+                    PlanEx_Main.Tak_Index = 2
+                    TakEintrag(1, "S"c, "G"c, 1, 1, "F"c)
+                    TakEintrag(2, "S"c, "G"c, 1, 2, "F"c)
+                    PlanEx_Main.Tak_Route(1) = "AR$Sued  "
+                    Dim Ergebnis = Aufruf(F12, "P23_RoutenPruefung", False, "")
+                    Assert.False(Ergebnis(0))
+                    PlanEx_Main.Tak_Route(2) = "BR$West"
+                    Ergebnis = Aufruf(F12, "P23_RoutenPruefung", False, "")
+                    Assert.True(Ergebnis(0))
+                    Assert.Equal("West", Ergebnis(1))
+                Finally
+                    F12.Dispose()
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub VersionsKontrolle_P96ZeigtForm24MitJedemFtext()
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                Dim F12 As New Form12_Automatic
+                Dim AlteVersion = PlanEx_Main.Anlage_Version
+                Try
+                    ' exported 15.12. at 07:20:45: mark "15.315"; one track, one SKA and one SKG block
+                    Dim Exportiert = Space(27) & "EX 15.12.2026 07:20:45 01 01 01 00"
+                    Dim Faelle = {
+                        New Object() {1, Exportiert.Replace("EX", "ED"), 1, 1, 1, "15.315", False},
+                        New Object() {2, Exportiert, 2, 1, 1, "15.315", False},
+                        New Object() {3, Exportiert, 1, 0, 1, "15.315", False},
+                        New Object() {4, Exportiert, 1, 1, 0, "15.315", True},
+                        New Object() {6, Exportiert, 1, 1, 1, "15.314", False},
+                        New Object() {7, Exportiert, 1, 1, 1, "15.315|15.316", False},
+                        New Object() {8, Exportiert, 1, 1, 1, "15.315|15.315|14.315", True},
+                        New Object() {0, Exportiert, 1, 1, 1, "15.315", True}}
+                    For Each Fall In Faelle
+                        Dim Kennung = CStr(Fall(5)).Split("|"c)
+                        PlanEx_Main.Anlage_Version = Fall(1)
+                        Form12_Automatic.VersKon_Gleise_Ind = Fall(2) : Form12_Automatic.VersKon_Gleise(0) = Kennung(0)
+                        Form12_Automatic.VersKon_SKA_Ind = Fall(3) : Form12_Automatic.VersKon_SKA(0) = Kennung(Math.Min(1, Kennung.Length - 1))
+                        Form12_Automatic.VersKon_SKG_Ind = Fall(4) : Form12_Automatic.VersKon_SKG(0) = Kennung(Kennung.Length - 1)
+                        PlanEx_Main.GBS_Gewuenscht = Fall(6)
+                        Dim Gezeigt As Boolean = False, Details As Boolean = False
+                        Programm.Dialog(Of Form24)(
+                            Sub(f)
+                                Gezeigt = True
+                                Details = Programm.Steuerelement(Of Button)(f, "Button1").Enabled
+                                f.Close()
+                            End Sub)
+                        Dim Fehler As Boolean = Aufruf(F12, "P96_BlockVersionsKontrolle", False)(0)
+                        ' Ftext / error / Form24 shown / its Details button enabled
+                        Assert.Equal(Fall(0) & "/" & (Fall(0) <> 0) & (Fall(0) <> 0) & (Fall(0) > 1), Fall(0) & "/" & Fehler & Gezeigt & Details)
+                        If Fehler Then Assert.Equal(CByte(Fall(0)), Form12_Automatic.Ftext)
+                        Programm.Zuruecksetzen()
+                    Next
+                    Assert.Equal("15.315", Form12_Automatic.Plx_Kennung)
+                Finally
+                    PlanEx_Main.Anlage_Version = AlteVersion
+                    PlanEx_Main.GBS_Gewuenscht = False
+                    F12.Dispose()
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SchaltAutoNummer_P94ZaehltUeberDemHoechstenImNamenWeiter()
+        Programm.Ausfuehren(
+            Sub()
+                Dim F12 As New Form12_Automatic
+                Try
+                    Dim Fehler As Boolean = False
+                    For Each Name In {"#SchaltAuto", "#SchaltAuto;007", "#SchaltAuto;003"}
+                        Aufruf(F12, "P94_NaechsteSchAutoNr", Name, Fehler)
+                    Next
+                    Assert.Equal(CByte(8), Programm.Steuerelement(Of Byte)(F12, "HoechsteSchAutoNr"))
+                    Assert.False(Fehler)
+                    ' P61 names the next switching car with that number
+                    Setzen(F12, "EEP_AdrSchAuto", "17")
+                    Aufruf(F12, "P61_SchaltAutosErstellen")
+                    Assert.Contains("#SchaltAuto;008", Programm.Steuerelement(Of String())(F12, "Plx_Kontakte"))
+                    Assert.True(Aufruf(F12, "P94_NaechsteSchAutoNr", "#SchaltAuto;x1", False)(1))
+                    Assert.True(Aufruf(F12, "P94_NaechsteSchAutoNr", "#SchaltAuto;255", False)(1))
+                Finally
+                    F12.Dispose()
+                End Try
+            End Sub)
+    End Sub
+
+End Class

@@ -1,0 +1,126 @@
+Imports System.Reflection
+
+''' <summary>
+''' The export (P50_Export in the Dienstplan window, Form33 and its dialogs Form27, Form29, Form34,
+''' Form36): its jobs from the main window and the rules they rest on.
+''' </summary>
+<Collection("Programm")>
+Public Class ExportTests
+
+    Private Const Alle = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    ''' <summary>Calls a procedure of an object; ByRef arguments come back in the array.</summary>
+    Private Shared Function Aufruf(Objekt As Object, Name As String, ParamArray Argumente() As Object) As Object()
+        Objekt.GetType().GetMethod(Name, Alle).Invoke(Objekt, Argumente)
+        Return Argumente
+    End Function
+
+    ''' <summary>
+    ''' Starts the program behind the licence, opens the Dienstplan window from the main window's
+    ''' menu and runs Aktion on it; the window is closed afterwards without saving.
+    ''' </summary>
+    Private Shared Sub Dienstplan(Aktion As Action(Of Form8_DienstPlan), Optional Gbs As Boolean = False)
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                Programm.Schluesseldatei("kein Schluessel")
+                PlanEx_Main.sTest = True
+                Dim Haupt = StartTests.Starten()
+                Dim Fehler As Exception = Nothing
+                Try
+                    PlanEx_Main.GBS_Verfuegbar = Gbs
+                    Dim Geoeffnet = False
+                    Programm.Dialog(Of Form8_DienstPlan)(
+                        Sub(f)
+                            Geoeffnet = True
+                            Try
+                                Aktion(f)
+                            Catch ex As Exception
+                                Fehler = ex
+                            Finally
+                                PlanEx_Main.KzVeraendert = False
+                                Programm.MeldungsAntwort("F-F08-P9900") = 2
+                                If f.Visible Then f.Close()
+                            End Try
+                        End Sub)
+                    Programm.Klicken(Haupt, "DienstplanEditorToolStripMenuItem")
+                    Assert.True(Geoeffnet)
+                Finally
+                    PlanEx_Main.GBS_Verfuegbar = False
+                    If Not Haupt.IsDisposed Then Haupt.Close()
+                    PlanEx_Main.sTest = False
+                    Programm.Schluesseldatei(Nothing)
+                End Try
+                If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Form29_AbbrechenUndSchliessenHaltenDenExportAn_FortsetzenSetztGbsWunsch()
+        Dienstplan(
+            Sub(f)
+                ' cancel: the export stops before its first check
+                Programm.Dialog(Of Form29)(Sub(d) Programm.Klicken(d, "Button2"))
+                Programm.Klicken(f, "GroupBox2")
+                Assert.True(PlanEx_Main.KzExportAbbruch)
+                Assert.Empty(Programm.Meldungen)
+                ' closing with X counts as cancel, even after an earlier "continue"
+                PlanEx_Main.KzExportAbbruch = False
+                Programm.Dialog(Of Form29)(Sub(d) d.Close())
+                Programm.Klicken(f, "GroupBox2")
+                Assert.True(PlanEx_Main.KzExportAbbruch)
+                Assert.Empty(Programm.Meldungen)
+                ' continue without GBS: P50 goes on to its checks (no duty plan: B0200)
+                PlanEx_Main.GBS_Gewuenscht = True
+                Programm.Dialog(Of Form29)(
+                    Sub(d)
+                        Programm.Steuerelement(Of RadioButton)(d, "RadioButton2").Checked = True
+                        Programm.Klicken(d, "Button1")
+                    End Sub)
+                Programm.Klicken(f, "GroupBox2")
+                Assert.False(PlanEx_Main.KzExportAbbruch)
+                Assert.False(PlanEx_Main.GBS_Gewuenscht)
+                Assert.Equal({"E-F08-B0200"}, Programm.Meldungen)
+            End Sub, Gbs:=True)
+    End Sub
+
+    <Fact>
+    Public Sub Form36_AusschlussEinesKleinbuchstabenGleisesErreichtP68C()
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                ' one GBS route from track 30 ('e') to track 2 ('C') over one switch step
+                PlanEx_Main.GBS_WeiStra_Start = New Byte(0) {} : PlanEx_Main.GBS_WeiStra_Ziel = New Byte(0) {}
+                PlanEx_Main.GBS_WeiStra_ErstStep = New Short(0) {}
+                PlanEx_Main.GBS_WeiStep_X = New Byte(2) {} : PlanEx_Main.GBS_WeiStep_Y = New Byte(2) {}
+                PlanEx_Main.GBS_WeiStep_Dim = 2
+                PlanEx_Main.GBS_WeiStra_Ind = 1
+                PlanEx_Main.GBS_WeiStra_Start(0) = 30
+                PlanEx_Main.GBS_WeiStra_Ziel(0) = 2
+                PlanEx_Main.GBS_WeiStra_ErstStep(0) = 0
+                PlanEx_Main.GBS_WeiStep_X(0) = 5 : PlanEx_Main.GBS_WeiStep_Y(0) = 3
+                PlanEx_Main.GBS_WeiStep_X(1) = &H80
+                PlanEx_Main.AllgWeiAus_Ind = 0
+                Dim Zeile As String = Nothing
+                Programm.DialogSchliessen(Of Form36)(
+                    Sub(d)
+                        Dim Liste = Programm.Steuerelement(Of ListView)(d, "ListView1")
+                        Zeile = Liste.Items(0).SubItems(2).Text & Liste.Items(0).SubItems(3).Text
+                        Liste.Items(0).Focused = True
+                        Liste.Items(0).Selected = True
+                        Programm.Klicken(d, "Button2")
+                    End Sub)
+                Dim F36 As New Form36
+                F36.ShowDialog()
+                Assert.Equal("eC", Zeile)
+                Assert.Equal(1, PlanEx_Main.AllgWeiAus_Ind)
+                Using F33 As New Form33
+                    Assert.True(CBool(Aufruf(F33, "P68C_WeichenstrassenAusschlussPruefen", CByte(30), CByte(2), False)(2)))
+                    Assert.False(CBool(Aufruf(F33, "P68C_WeichenstrassenAusschlussPruefen", CByte(31), CByte(2), False)(2)))
+                End Using
+                PlanEx_Main.AllgWeiAus_Ind = 0
+                PlanEx_Main.GBS_WeiStra_Ind = 0
+            End Sub)
+    End Sub
+
+End Class
