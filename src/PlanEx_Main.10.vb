@@ -124,7 +124,7 @@ Partial Public Class PlanEx_Main
                     GlAnl_EndGleiseOst(Y) = X16 'östliches Ende gefunden, letzten Eintrag setzen
                     Exit For
                 ElseIf I = 2 Then                       'diogonales Symbol, die Kompatibilität wird noch geprüft
-                    If X16 < 101 And Y < 101 Then
+                    If X16 < 100 And Y < 100 Then
                         If GlAnl_Ausrichtung(X16, Y) = 1 Or GlAnl_Ausrichtung(X16, Y) = 2 Then
                             If GlAnl_GleisSymbol(X16 + 1, Y + 1) = 255 Then
                                 GlAnl_EndGleiseOst(Y) = X16 'östliches Ende gefunden, letzten Eintrag setzen
@@ -132,7 +132,7 @@ Partial Public Class PlanEx_Main
                             End If
                         End If
                     End If
-                    If X16 < 101 And Y > 0 Then
+                    If X16 < 100 And Y > 0 Then
                         If GlAnl_Ausrichtung(X16, Y) = 0 Or GlAnl_Ausrichtung(X16, Y) = 3 Then
                             If GlAnl_GleisSymbol(X16 + 1, Y - 1) = 255 Then
                                 GlAnl_EndGleiseOst(Y) = X16 'östliches Ende gefunden, letzten Eintrag setzen
@@ -172,7 +172,7 @@ Partial Public Class PlanEx_Main
                     End If
                 ElseIf GlAnl_Ausrichtung(GlAnl_EndGleiseWest(Y), Y) = 0 Or GlAnl_Ausrichtung(GlAnl_EndGleiseWest(Y), Y) = 3 Then
                     'Diagonale, die Symbol-Nachbarn sind einfach leer!
-                    If GlAnl_GleisSymbol(GlAnl_EndGleiseWest(Y) + 1, Y - 1) = 255 Then    'südöstlicher Nachbar   
+                    If Y > 0 AndAlso GlAnl_GleisSymbol(GlAnl_EndGleiseWest(Y) + 1, Y - 1) = 255 Then    'südöstlicher Nachbar   
                         'Fehler liegt vor, kein südöstliches Nachbar-Gleis -> nicht OK -> Fehler eintragen
                         GlAnl_FehlerNr(GlAnl_EndGleiseWest(Y), Y) = 2
                         ZwAr_FehlerArt(J) = 2
@@ -182,7 +182,7 @@ Partial Public Class PlanEx_Main
                         KzSaveStop = True
                     End If  'GleisSymbol kann nur Diogonale sein, die Symbol-Nachbarn sind einfach leer!
                 Else
-                    If GlAnl_GleisSymbol(GlAnl_EndGleiseWest(Y) + 1, Y + 1) = 255 Then     'nordöstlicher Nachbar   
+                    If Y < 100 AndAlso GlAnl_GleisSymbol(GlAnl_EndGleiseWest(Y) + 1, Y + 1) = 255 Then     'nordöstlicher Nachbar   
                         'Fehler liegt vor, kein nordöstliches Nachbar Gleis -> nicht OK -> Fehler eintragen
                         GlAnl_FehlerNr(GlAnl_EndGleiseWest(Y), Y) = 2
                         ZwAr_FehlerArt(J) = 2
@@ -214,7 +214,7 @@ Partial Public Class PlanEx_Main
                     End If
                 ElseIf GlAnl_Ausrichtung(GlAnl_EndGleiseOst(Y), Y) = 0 Or GlAnl_Ausrichtung(GlAnl_EndGleiseOst(Y), Y) = 3 Then
                     'Diagonale, die Symbol-Nachbarn sind einfach leer!
-                    If GlAnl_GleisSymbol(GlAnl_EndGleiseOst(Y) - 1, Y + 1) = 255 Then    'nordwestlicher Nachbar 
+                    If Y < 100 AndAlso GlAnl_GleisSymbol(GlAnl_EndGleiseOst(Y) - 1, Y + 1) = 255 Then    'nordwestlicher Nachbar 
                         'Fehler liegt vor, kein nordwestliches Nachbar-Gleis -> nicht OK -> Fehler eintragen
                         GlAnl_FehlerNr(GlAnl_EndGleiseOst(Y), Y) = 2
                         ZwAr_FehlerArt(J) = 3
@@ -224,7 +224,7 @@ Partial Public Class PlanEx_Main
                         KzSaveStop = True
                     End If  'GleisSymbol kann nur Diogonale sein, die Symbol-Nachbarn sind einfach leer!
                 Else
-                    If GlAnl_GleisSymbol(GlAnl_EndGleiseOst(Y) - 1, Y - 1) = 255 Then     'südwestlicher Nachbar   
+                    If Y > 0 AndAlso GlAnl_GleisSymbol(GlAnl_EndGleiseOst(Y) - 1, Y - 1) = 255 Then     'südwestlicher Nachbar   
                         'Fehler liegt vor, kein südwestliches Nachbar Gleis -> nicht OK -> Fehler eintragen
                         GlAnl_FehlerNr(GlAnl_EndGleiseOst(Y), Y) = 2
                         ZwAr_FehlerArt(J) = 3

@@ -103,6 +103,9 @@ Partial Public Class PlanEx_Main
             End If ' Gleissymbole ohne Bahnhofstext
         Next index
 
+        ' The mirrored squares may lie outside the former bounds (P12, P46 and the file use them).
+        P18_EckpunkteErmitteln(0)
+
     End Sub ' P35_BlockHorizontalSpiegeln
 
     ''' <summary>
@@ -175,6 +178,9 @@ Partial Public Class PlanEx_Main
 
             End If ' Gleissymbole ohne Bahnhofstext
         Next index
+
+        ' The mirrored squares may lie outside the former bounds (P12, P46 and the file use them).
+        P18_EckpunkteErmitteln(0)
 
     End Sub ' P36_BlockVertikalSpiegeln
 

@@ -12,6 +12,11 @@ Public Class EditorTests
 
 #Region "Hilfen"
 
+    ''' <summary>The first exception of a dialog answer; it fails the test at its end.</summary>
+    Private Shared Fehler As Exception
+    ''' <summary>The answer timers of the running test; those left over are stopped at its end.</summary>
+    Private Shared ReadOnly Uhren As New List(Of Timer)
+
     ''' <summary>Starts the main window behind the licence and runs Aktion with it.</summary>
     Private Shared Sub MitHauptfenster(Aktion As Action(Of Form3_Main))
         Programm.Ausfuehren(
@@ -20,15 +25,45 @@ Public Class EditorTests
                 Programm.Schluesseldatei("kein Schluessel")
                 PlanEx_Main.sTest = True
                 PlanEx_Main.GlAnl_Name = Nothing
+                Fehler = Nothing
                 Dim Haupt = StartTests.Starten()
                 Try
                     Aktion(Haupt)
                 Finally
+                    For Each Uhr In Uhren
+                        Uhr.Dispose()
+                    Next
+                    Uhren.Clear()
                     Haupt.Close()
                     PlanEx_Main.sTest = False
                     Programm.Schluesseldatei(Nothing)
                 End Try
+                If TypeOf Fehler Is TargetInvocationException Then Fehler = Fehler.InnerException
+                If Fehler IsNot Nothing Then ExceptionDispatchInfo.Capture(Fehler).Throw()
             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Runs Aktion once on the next visible form of type T, from a timer of its own: Mono never
+    ''' fires a timer again while its tick runs, so each answer (and Programm's answers to Form28)
+    ''' can still come while an answer before it waits in a modal dialog.
+    ''' </summary>
+    Private Shared Sub Antwort(Of T As Form)(Aktion As Action(Of T))
+        Dim Uhr As New Timer With {.Interval = 100}
+        Uhren.Add(Uhr)
+        AddHandler Uhr.Tick,
+            Sub()
+                Dim d = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                If d Is Nothing Then Return
+                Uhr.Stop()
+                Try
+                    Aktion(d)
+                Catch ex As Exception
+                    If Fehler Is Nothing Then Fehler = ex
+                    If d.Visible Then d.Close()
+                End Try
+            End Sub
+        Uhr.Start()
     End Sub
 
     ''' <summary>
@@ -36,13 +71,10 @@ Public Class EditorTests
     ''' editor still open afterwards is closed without saving.
     ''' </summary>
     Private Shared Sub Oeffnen(Haupt As Form3_Main, Aktion As Action(Of Form1_EditMain))
-        Dim Fehler As Exception = Nothing
-        Programm.Dialog(Of Form1_EditMain)(
+        Antwort(Of Form1_EditMain)(
             Sub(f)
                 Try
                     Aktion(f)
-                Catch ex As Exception
-                    Fehler = ex
                 Finally
                     If f.Visible Then
                         PlanEx_Main.KzVeraendert = False
@@ -51,8 +83,6 @@ Public Class EditorTests
                 End Try
             End Sub)
         Programm.Klicken(Haupt, "PictureBox1")
-        If TypeOf Fehler Is TargetInvocationException Then Fehler = Fehler.InnerException
-        If Fehler IsNot Nothing Then ExceptionDispatchInfo.Capture(Fehler).Throw()
     End Sub
 
     Private Shared Sub ImEditor(Aktion As Action(Of Form1_EditMain))
@@ -98,17 +128,28 @@ Public Class EditorTests
     ''' </summary>
     Private Shared Sub DateiDialog(Pfad As String)
         Dim Uhr As New Timer With {.Interval = 100}
+        Uhren.Add(Uhr)
+        Dim Geklickt As Boolean, Warten As Integer
         AddHandler Uhr.Tick,
             Sub()
-                For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If d.Visible AndAlso d.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" Then
-                        Uhr.Stop()
-                        Dim Name = d.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("*.plx"))
-                        Name.Text = Pfad
-                        d.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" Or b.Text = "Open").PerformClick()
-                        Return
-                    End If
-                Next
+                Dim Offen = Application.OpenForms.Cast(Of Form).Where(Function(d) d.Visible).ToList()
+                Dim Meldung = Offen.FirstOrDefault(Function(d) d.GetType().Name = "MessageBoxForm")
+                Dim Dialog = Offen.FirstOrDefault(Function(d) d.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
+                If Meldung IsNot Nothing Then
+                    ' the file dialog's own question ("... does not exist. Do you want to create it?"): OK
+                    Dim Ok = Meldung.Controls.OfType(Of Button).First(Function(b) b.Text = "OK")
+                    Meldung.BeginInvoke(New MethodInvoker(AddressOf Ok.PerformClick))
+                ElseIf Dialog IsNot Nothing And Not Geklickt Then
+                    Geklickt = True
+                    Dialog.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("*.plx")).Text = Pfad
+                    Dim Knopf = Dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" Or b.Text = "Open")
+                    Dialog.BeginInvoke(New MethodInvoker(AddressOf Knopf.PerformClick))
+                ElseIf Dialog IsNot Nothing Then
+                    Warten += 1
+                    If Warten > 20 Then Dialog.Close()
+                ElseIf Geklickt Then
+                    Uhr.Stop()
+                End If
             End Sub
         Uhr.Start()
     End Sub
@@ -344,7 +385,7 @@ Public Class EditorTests
                 Ausrichten(f, "RadioButton1", "RadioButton3")
                 Setzen(f, 1, 10, 10)
                 Setzen(f, 0, 11, 10)
-                Programm.Dialog(Of Form6)(
+                Antwort(Of Form6)(
                     Sub(d)
                         Assert.Equal("10", Text(d, "TextBox1"))
                         Assert.Equal("20", Text(d, "TextBox5"))
@@ -378,7 +419,7 @@ Public Class EditorTests
             Sub(f)
                 Setzen(f, 0, 10, 10)
                 Setzen(f, 0, 11, 10)
-                Programm.Dialog(Of Form6)(Sub(d) Programm.Klicken(d, "Button1"))
+                Antwort(Of Form6)(Sub(d) Programm.Klicken(d, "Button1"))
                 Maus(f, 10, 10, MouseButtons.Right)
                 Maus(f, 11, 10, MouseButtons.Right)
                 Maus(f, 100, 20, MouseButtons.Right)
@@ -388,7 +429,7 @@ Public Class EditorTests
                 Assert.Equal(255, CInt(PlanEx_Main.GlAnl_GleisSymbol(100, 20)))
 
                 Setzen(f, 2, 31, 20)
-                Programm.Dialog(Of Form6)(
+                Antwort(Of Form6)(
                     Sub(d)
                         Programm.Steuerelement(Of CheckBox)(d, "CheckBox1").Checked = True
                         Programm.Klicken(d, "Button1")
@@ -446,7 +487,7 @@ Public Class EditorTests
             Sub(f)
                 Setzen(f, 0, 10, 10)
                 Programm.MeldungsAntwort("F-C01-P2600") = 2
-                Programm.Dialog(Of Form2_EditNeu)(
+                Antwort(Of Form2_EditNeu)(
                     Sub(d)
                         Programm.Steuerelement(Of TextBox)(d, "TextBox1").Text = "Bahnhof"
                         Programm.Klicken(d, "Button1")
@@ -466,7 +507,7 @@ Public Class EditorTests
     Public Sub N7_FeldpruefungenUndKorrektur()
         ImEditor(
             Sub(f)
-                Programm.Dialog(Of Form2_EditNeu)(
+                Antwort(Of Form2_EditNeu)(
                     Sub(d)
                         Programm.Steuerelement(Of TextBox)(d, "TextBox4").Text = "50"
                         Pruefen(d, "TextBox4")
@@ -500,7 +541,7 @@ Public Class EditorTests
     Public Sub N5_RechnenVorschlagenGrundstellungAbbruch()
         ImEditor(
             Sub(f)
-                Programm.Dialog(Of Form2_EditNeu)(
+                Antwort(Of Form2_EditNeu)(
                     Sub(d)
                         Dim Abstand = Programm.Steuerelement(Of TextBox)(d, "TextBox10")
                         GetType(Form2_EditNeu).GetMethod("TextBox10_Enter", Alle).Invoke(d, {Abstand, EventArgs.Empty})
@@ -508,6 +549,7 @@ Public Class EditorTests
                         Assert.False(PlanEx_Main.KzSymbolFehler)
                         Assert.Empty(Programm.Meldungen)
 
+                        GetType(Form2_EditNeu).GetMethod("TextBox10_Enter", Alle).Invoke(d, {Abstand, EventArgs.Empty})
                         Abstand.Text = "15"
                         Programm.Steuerelement(Of TextBox)(d, "TextBox11").Text = "3"
                         Programm.Klicken(d, "Button5")
@@ -550,7 +592,7 @@ Public Class EditorTests
 
                 DateiDialog(Datei)
                 Programm.Klicken(f, "PictureBox4")
-                Assert.True(File.Exists(Datei))
+                Assert.True(File.Exists(Datei), String.Join(",", Programm.Meldungen))
                 Assert.Equal("Rundreise", PlanEx_Main.GlAnl_Name)
                 Assert.False(PlanEx_Main.KzVeraendert)
                 Dim Markierungen = CType(PlanEx_Main.GlAnl_Markiert.Clone(), Byte(,))
@@ -581,7 +623,7 @@ Public Class EditorTests
             Sub(f)
                 Setzen(f, 0, 10, 10)
                 Dim Liste As String() = Nothing
-                Programm.Dialog(Of Form7)(
+                Antwort(Of Form7)(
                     Sub(d)
                         Liste = Programm.Steuerelement(Of ListBox)(d, "ListBox1").Items.Cast(Of String).ToArray
                         Assert.Equal("H-C01-P5201", Text(d, "TextBox1"))
@@ -620,7 +662,7 @@ Public Class EditorTests
                     PlanEx_Main.GlAnl_Ausrichtung(CInt(Ort(0)), CInt(Ort(1))) = CByte(If(Symbol.Length > 1, Symbol(1), "0"))
                 Next
                 Dim Liste As String() = Nothing
-                Programm.Dialog(Of Form7)(
+                Antwort(Of Form7)(
                     Sub(d)
                         Liste = Programm.Steuerelement(Of ListBox)(d, "ListBox1").Items.Cast(Of String).ToArray
                         d.Close()
@@ -654,7 +696,7 @@ Public Class EditorTests
                         Assert.False(f.Visible)
                     End Sub)
                 Assert.Equal(1, Programm.Meldungen.Where(Function(m) m = "F-F01-P9900").Count())
-                Assert.Null(PlanEx_Main.GlAnl_Name)
+                Assert.Equal(255, CInt(PlanEx_Main.GlAnl_GleisSymbol(20, 20)))
 
                 PlanEx_Main.P53_AnlagenLaden(Datei, "F01")
                 PlanEx_Main.KzVeraendert = False
@@ -678,7 +720,7 @@ Public Class EditorTests
         Dim Dienstplan As Boolean
         MitHauptfenster(
             Sub(h)
-                Programm.Dialog(Of Form8_DienstPlan)(
+                Antwort(Of Form8_DienstPlan)(
                     Sub(d)
                         Dienstplan = True
                         Assert.Equal("[Neu]", PlanEx_Main.GlAnl_Name)
@@ -704,15 +746,15 @@ Public Class EditorTests
                 Programm.Klicken(f, "DetailAnzeigeEinschaltenToolStripMenuItem")
                 Assert.Equal("Detail-Anzeige ist eingeschaltet", Text(f, "GroupBox4"))
                 Dim Bauplan As Drawing.Image = Nothing, Weiche As String = Nothing
-                Programm.Dialog(Of Form13)(
+                Antwort(Of Form13)(
                     Sub(d)
-                        Programm.Dialog(Of Form14)(
+                        Antwort(Of Form14)(
                             Sub(b)
                                 Bauplan = Programm.Steuerelement(Of PictureBox)(b, "PictureBox1").Image
                                 b.Close()
                             End Sub)
                         Programm.Klicken(d, "Button2")
-                        Programm.Dialog(Of Form32)(
+                        Antwort(Of Form32)(
                             Sub(w)
                                 Weiche = Text(w, "Label1")
                                 w.Close()
@@ -736,7 +778,7 @@ Public Class EditorTests
         Try
             ImEditor(
                 Sub(f)
-                    Programm.Dialog(Of Form5)(
+                    Antwort(Of Form5)(
                         Sub(d)
                             Programm.Steuerelement(Of TextBox)(d, "TextBox7").Text = "300"
                             Programm.Klicken(d, "Button1")
@@ -768,7 +810,7 @@ Public Class EditorTests
                     Assert.Single(Programm.Meldungen)
 
                     Dim Info As Boolean
-                    Programm.Dialog(Of Form22)(
+                    Antwort(Of Form22)(
                         Sub(d)
                             Info = True
                             d.Close()

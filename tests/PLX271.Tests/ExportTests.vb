@@ -30,18 +30,23 @@ Public Class ExportTests
                 Try
                     PlanEx_Main.GBS_Verfuegbar = Gbs
                     Dim Geoeffnet = False
+                    ' The window's work runs after the watcher's answer has returned, so the
+                    ' watcher can answer the dialogs it opens.
                     Programm.Dialog(Of Form8_DienstPlan)(
                         Sub(f)
                             Geoeffnet = True
-                            Try
-                                Aktion(f)
-                            Catch ex As Exception
-                                Fehler = ex
-                            Finally
-                                PlanEx_Main.KzVeraendert = False
-                                Programm.MeldungsAntwort("F-F08-P9900") = 2
-                                If f.Visible Then f.Close()
-                            End Try
+                            f.BeginInvoke(New MethodInvoker(
+                                Sub()
+                                    Try
+                                        Aktion(f)
+                                    Catch ex As Exception
+                                        Fehler = ex
+                                    Finally
+                                        PlanEx_Main.KzVeraendert = False
+                                        Programm.MeldungsAntwort("F-F08-P9900") = 2
+                                        If f.Visible Then f.Close()
+                                    End Try
+                                End Sub))
                         End Sub)
                     Programm.Klicken(Haupt, "DienstplanEditorToolStripMenuItem")
                     Assert.True(Geoeffnet)
@@ -52,6 +57,75 @@ Public Class ExportTests
                     Programm.Schluesseldatei(Nothing)
                 End Try
                 If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
+            End Sub)
+    End Sub
+
+
+    ''' <summary>Answers the file dialog's next showing with Datei, as the user types the name and clicks Open.</summary>
+    Private Shared Sub DateiWaehlen(Dialog As FileDialog, Datei As String)
+        Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Uhr.Tick,
+            Sub()
+                Dim Fenster = DirectCast(GetType(CommonDialog).GetField("form", Alle).GetValue(Dialog), Form)
+                If Fenster Is Nothing OrElse Not Fenster.Visible Then Return
+                Uhr.Stop()
+                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Alle).GetValue(Dialog), ComboBox).Text = Datei
+                DirectCast(GetType(FileDialog).GetField("openSaveButton", Alle).GetValue(Dialog), Button).PerformClick()
+            End Sub
+        Uhr.Start()
+    End Sub
+
+    ''' <summary>Loads the sample layout with its duty plan through the window's Datei menu.</summary>
+    Private Shared Sub BeispielLaden(f As Form8_DienstPlan)
+        DateiWaehlen(Programm.Steuerelement(Of FileDialog)(f, "OpenFileDialog1"), Path.Combine(Application.StartupPath, "Daten", "Beispiel.plx"))
+        Programm.Klicken(f, "PlanExAnlageEinlesenToolStripMenuItem")
+        Assert.Equal("Beispiel", PlanEx_Main.GlAnl_Name)
+        Assert.Equal(4, PlanEx_Main.DiPla_Index)
+    End Sub
+
+    ''' <summary>Starts the export as the user does and closes Form33 when it is done; returns its result list.</summary>
+    Private Shared Function Exportieren(f As Form8_DienstPlan) As List(Of String)
+        Dim Liste As New List(Of String)
+        Programm.Dialog(Of Form33)(
+            Sub(d)
+                For Each Eintrag As ListViewItem In Programm.Steuerelement(Of ListView)(d, "ListView1").Items
+                    Liste.Add(Eintrag.SubItems(1).Text & Eintrag.SubItems(2).Text)
+                Next
+                Liste.Add(Programm.Steuerelement(Of TextBox)(d, "TextBox1").Text)
+                Liste.Add(Programm.Steuerelement(Of TextBox)(d, "TextBox2").Text)
+                Assert.True(Programm.Steuerelement(Of Button)(d, "Button1").Enabled)
+                Programm.Klicken(d, "Button1")
+            End Sub)
+        Programm.Klicken(f, "GroupBox2")
+        Return Liste
+    End Function
+
+    Private Shared Function Bloecke() As String
+        Return Path.Combine(Programm.EEP, "Blocks", "Track_objects_Track", "PlanEx_Anlagen", "Beispiel")
+    End Function
+
+    <Fact>
+    Public Sub Export_Bau0_SchreibtBloeckeSteuerkreisUndKontakteInDieAnlage()
+        Dienstplan(
+            Sub(f)
+                BeispielLaden(f)
+                PlanEx_Main.BauAuspraegung = 0
+                If Directory.Exists(Bloecke()) Then Directory.Delete(Bloecke(), True)
+                Dim Liste = Exportieren(f)
+                Assert.Empty(Programm.Meldungen)
+                Dim Bl6 = Directory.GetFiles(Bloecke(), "*.bl6").Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d).ToArray()
+                Assert.Equal(Enumerable.Range(1, PlanEx_Main.AnzBl).Select(Function(i) "Beispiel_" & i.ToString("00") & ".bl6"), Bl6)
+                Dim Sta = Path.Combine(Programm.EEP, "Blocks", "Track_objects_waterway", "PlanEx_StKreise", "Beispiel", "Beispiel_STA.bl9")
+                Assert.True(File.Exists(Sta))
+                ' the result list names the files written
+                Assert.Contains(Liste, Function(z) z.EndsWith("Beispiel_01.bl6"))
+                Assert.Contains(Liste, Function(z) z.EndsWith("Beispiel_STA.bl9"))
+                ' the layout file is rewritten with contacts and lanterns, which P53 reads back
+                Dim Anlage = File.ReadAllLines(PlanEx_Main.GlAnl_PfadName)
+                Assert.Contains(Anlage, Function(z) z.StartsWith("Kontakt="))
+                Assert.Contains(Anlage, Function(z) z.StartsWith("LaterneNr="))
+                ' the duty plan window offers the displays that need an export
+                Assert.True(Programm.Steuerelement(Of Boolean)(f, "KzSteuerstrAnzeige"))
             End Sub)
     End Sub
 
