@@ -97,14 +97,13 @@ Partial Public Class Form1_EditMain
 
         'Werte übertragen
         TextBox1.Text = GlAnl_LaengeBahnst.ToString("###0.000")
-        TextBox2.Text = "4,5/6,4/190"
-        TextBox5.Text = "40,118"
-        TextBox3.Text = "0.000"
-        TextBox4.Text = "0.000"
-        TextBox6.Text = "0"
-        ' Vor_GlHoehe is divided by 100 before formatting, so 450 is shown as 4.50, using the
+        ' The layout's own values, as after loading it (P01_AnlageLesenAnzeigen); length, width and
+        ' track count (TextBox3, 4, 6) were filled by P19 or P00 above.
+        TextBox2.Text = GlAnl_Abstand.ToString("#0.0") & "/" & GlAnl_Winkel.ToString("#0.0") & "/" & GlAnl_Radius.ToString("###0")
+        TextBox5.Text = Format(GlAnl_LaengeObj / 100, "0.000")
+        ' GlAnl_GlHoehe is divided by 100 before formatting, so 450 is shown as 4.50, using the
         ' current culture's decimal separator.
-        TextBox7.Text = (Vor_GlHoehe / 100).ToString("###0.00")
+        TextBox7.Text = (GlAnl_GlHoehe / 100).ToString("###0.00")
         TextBox8.Text = GlAnl_Stil
         GroupBox4.Text = GlAnl_Name
         GroupBox4.BackColor = Color.LightSteelBlue

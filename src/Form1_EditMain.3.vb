@@ -655,6 +655,9 @@ Partial Public Class Form1_EditMain
                 Call P12_EditBereichFuellen(Me)
                 GlAnl_PfadName = Pfad_PlanEx & "Anlagen_20\" & GlAnl_Name & ".plx"
                 Call P51_AnlagenDateiSchreiben(Me)
+                ' A plan check with errors (Form7) saved nothing: the layout is kept for the next
+                ' session instead of being reset below.
+                If KzSaveStop = True Then Exit Sub
             End If
             ' Choosing "Nein" discards the edits and returns here, before KzWunschForm and
             ' KzProgrammEnde are set below.

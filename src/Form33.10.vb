@@ -12,8 +12,8 @@ Partial Public Class Form33
                                                 '             Rangierstrassen, 128-255 sind Zugstrassen)
     Private GBS_WeiStra_PassZie_Dim As Short     ' 1. Dimension von GBS_WeiStra_PassZie
     ' neu
-    Private PrioWeiche_X() As Byte       ' Priowechsel in der Schleife der alten Eingangsweichen: Koordinate X
-    Private PrioWeiche_Y() As Byte       ' Priowechsel in der Schleife der alten Eingangsweichen: Koordinate Y
+    Private PrioWeiche_X(0) As Byte       ' Priowechsel in der Schleife der alten Eingangsweichen: Koordinate X
+    Private PrioWeiche_Y(0) As Byte       ' Priowechsel in der Schleife der alten Eingangsweichen: Koordinate Y
     Private PrioWeicheDim As Byte        ' 1. Dimension des Feldes
     Private WeicheNr As Short
 #End Region

@@ -11,7 +11,7 @@ Partial Public Class Form33
 	''''Lokale Daten
 	
 	Private GleisSymbol, GleisAusr As Byte
-	Private FilterTab() As String
+	Private FilterTab(0) As String
 	Private FilterTabDim As Short
 	
 	''Kontaktdaten

@@ -10,9 +10,9 @@ Partial Public Class Form33
 
     Private Kon_SigHalt As Byte
     Private Kon_SigFahrt As Byte
-    Private Reset_ZielNr(,) As Object
-    Private Reset_ZielAdresse(,) As Object
-    Private Reset_Ind() As Short
+    Private Reset_ZielNr(300, 0) As Object
+    Private Reset_ZielAdresse(300, 0) As Object
+    Private Reset_Ind(300) As Short
     Private Reset_Dim As Short
     Private WSBedGrust As Char
     Private SchaltSigNr As Short

@@ -8,9 +8,9 @@ Partial Public Class Form33
 	Public Shared Aus_GZMS_GAMS_X As Byte 'Gleis links
 	Public Shared Aus_GZMS_GAMS_Y As Byte 'Gleis oben
 	
-	Private Leucht_SigLfdNr(,) As Short
-	Private Leucht_ZielAdresse(,) As Short
-	Private Leucht_Ind() As Short
+	Private Leucht_SigLfdNr(300, 0) As Short
+	Private Leucht_ZielAdresse(300, 0) As Short
+	Private Leucht_Ind(300) As Short
 	
 	Private Partner_ZielNr As Short
 	Private ZielGleis As Byte

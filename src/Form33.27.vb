@@ -11,8 +11,8 @@ Partial Public Class Form33
     'Filtertabelle
 
     'Tabelle für JokerFilter
-    Dim jTab1() As String
-    Dim jTab2() As String
+    Dim jTab1(0) As String
+    Dim jTab2(0) As String
     Dim jTabDim As Short
 
 

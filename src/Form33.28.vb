@@ -1,8 +1,8 @@
 Partial Public Class Form33
     Inherits System.Windows.Forms.Form
 
-    Dim SteuerGleisZielNr As Short
-    Dim GBSGleisZielNr As Short
+    Dim SteuerGleisZielNr As Short = 1     'interne Zielnummern beginnen bei 1 (0 = keine Nummer, z.B. ZielRef)
+    Dim GBSGleisZielNr As Short = 1
 
 
     Private Sub P94_SteuerungsTabellenEinlesen()

@@ -6,7 +6,7 @@ Partial Public Class Form33
     ''' One row per GBS route j, with columns filled from GBS_WeiStra_Knoten_Ind. 0 marks an empty
     ''' or removed cell.
     ''' </summary>
-    Private GBS_WeiStra_Knoten(,) As Int16
+    Private GBS_WeiStra_Knoten(255, 0) As Int16
     Private GBS_WeiStra_Knoten_Dim As Int16
     Private GBS_WeiStra_Knoten_Ind As Int16
     ''' <summary>

@@ -11,12 +11,12 @@ Partial Public Class Form33
     ''' The GBS_WeiStra_* arrays are parallel, indexed by (route, slot). Slot 0 of
     ''' GBS_WeiStra_Weichen means empty.
     ''' </summary>
-    Private GBS_WeiStra_Weichen(,) As Short
-    Private GBS_WeiStra_WeiStat(,) As Char
-    Private GBS_WeiStra_WeiRich(,) As Char
-    Private GBS_WeiStra_WeiVerz(,) As Char
-    Private GBS_WeiStra_WeiSymb(,) As Byte
-    Private GBS_WeiStra_WeiAusr(,) As Byte
+    Private GBS_WeiStra_Weichen(255, 0) As Short
+    Private GBS_WeiStra_WeiStat(255, 0) As Char
+    Private GBS_WeiStra_WeiRich(255, 0) As Char
+    Private GBS_WeiStra_WeiVerz(255, 0) As Char
+    Private GBS_WeiStra_WeiSymb(255, 0) As Byte
+    Private GBS_WeiStra_WeiAusr(255, 0) As Byte
 
     Private GBS_WeiStra_Weichen_Dim As Short
     Private GBS_WeiStra_Weichen_Ind As Short
@@ -24,7 +24,7 @@ Partial Public Class Form33
     ''' <summary>
     ''' Indexed by turnout id. The count is compared against 2 when pruning shunting route turnouts.
     ''' </summary>
-    Private GBS_Weichen_AnzVerwend() As Byte
+    Private GBS_Weichen_AnzVerwend(0) As Byte
 
 #End Region
 

@@ -3,7 +3,7 @@ Partial Public Class Form33
 
 
 
-    Private AnzKnoVerw() As Byte           'Jeweils Anzahl Verwendung eines Knotens innerhalb der Fahrwege eines Zielgleises
+    Private AnzKnoVerw(0) As Byte           'Jeweils Anzahl Verwendung eines Knotens innerhalb der Fahrwege eines Zielgleises
     Private AnzKnoVerw_Dim As Byte         'Dimensionierung AnzKnoVerw
 
     Private AnzWeiVerw() As Byte           'Jeweils Anzahl Verwendung einer Weiche innerhalb der Fahrwege eines Zielgleises
@@ -19,7 +19,7 @@ Partial Public Class Form33
 
     Private KzZweitwegRelevant As Boolean   '2-Weg Fahrweg von Weichenstraße ausgehend Kennzeichen
 
-    Private AnzKonflikteProZiel() As Byte  'Anzahl Konflikte je Fahrweg des Zieles
+    Private AnzKonflikteProZiel(7) As Byte  'Anzahl Konflikte je Fahrweg des Zieles
     Private WeichenTab(0) As String             'wächst in P73 mit WeichenTab_Dim (Start 0)
     Private WeichenTab_Ind As Short
 

@@ -139,9 +139,9 @@ Partial Public Class Form8_DienstPlan
       '*** Index in Dienstplan = Focus
       PlanEx_Main.DiPla_Index = IndexStrMark
       ' DiPla_Index now holds IndexStrMark, so P16 removes the marking of the row marked last,
-      ' even though no row is selected any more.
+      ' even though no row is selected any more; with no row marked yet (255) nothing is removed.
       PlanEx_Main.DiPla_IndexZielGl = 1
-      Call P16_WeichenStrMarkEntfernen()
+      If IndexStrMark <> 255 Then Call P16_WeichenStrMarkEntfernen()
       '****
     End If
 

@@ -343,7 +343,7 @@ FilterListeFertig:
         Dim i2 As Short = 1
         Dim cHilfsName As String
         'zu kopierendes Verzeichnis
-        GlAnl_PfadName = SaveFileDialog1.FileName
+        GlAnl_PfadName = SaveFileDialog1.FileName.Replace(IO.Path.DirectorySeparatorChar, "\"c)
 
         ' Looks for the 11-character folder marker "Anlagen_20\"; the name is the text after
         ' it up to the first ".", e.g. "...\Anlagen_20\Bahnhof.plx" gives "Bahnhof".

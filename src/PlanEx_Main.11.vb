@@ -466,8 +466,8 @@ Partial Public Class PlanEx_Main
                             DiPla_SigStFoZiHalt(Glxy) = CType(Mid$(Wert, 21, 1), Byte)
                         ElseIf DiParm = "SFoZiF" Then
                             DiPla_SigStFoZiFahrt(Glxy) = CType(Mid$(Wert, 22, 1), Byte)
-                        ElseIf DiParm = "SigFokmh" Then
-                            DiPla_SigFokmh(Glxy) = CType(Mid$(Wert, 22, 3), Int16)
+                        ElseIf DiParm = "SigFok" Then
+                            DiPla_SigFokmh(Glxy) = CType(Mid$(Wert, 20, 3), Int16)
                         ElseIf DiParm = "SoundH" Then
                             ' The name runs from column 18 to the trimmed length: a trimmed length
                             ' of 25 gives 8 characters.

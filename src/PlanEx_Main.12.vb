@@ -139,8 +139,8 @@ Partial Public Class PlanEx_Main
             Next
         End If
         ' Unlike the signals, these are reset whatever the flag says.
-        StaZi_VerlVon_X = 0
-        StaZi_VerlVon_Y = 0
+        StaZi_VerlVon_X = 255
+        StaZi_VerlVon_Y = 255
 
         DiPla_Index = 0
         AnzZiele = 0        '22-03-02

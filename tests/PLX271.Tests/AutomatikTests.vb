@@ -83,6 +83,7 @@ Public Class AutomatikTests
                     If Not Haupt.IsDisposed Then Haupt.Close()
                     PlanEx_Main.sTest = False
                     PlanEx_Main.GBS_Verfuegbar = False
+                    PlanEx_Main.GBS_Gewuenscht = False
                     Programm.Schluesseldatei(Nothing)
                 End Try
                 If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
@@ -173,6 +174,52 @@ Public Class AutomatikTests
     Private Shared Function EEPAnlage(Name As String) As String
         Return Path.Combine(Programm.EEP, "Anlagen", Name & ".anl3")
     End Function
+
+    ''' <summary>The exported sample layout (tests/PLX271.Tests/Daten), copied to Anlagen_20 where the dialog starts.</summary>
+    Private Const Plan = "Beispiel"
+
+    Private Shared Function PlanDatei() As String
+        Dim Ziel = Path.Combine(Application.StartupPath, "Anlagen_20", Plan & ".plx")
+        File.Copy(Path.Combine(Application.StartupPath, "Daten", Plan & ".plx"), Ziel, True)
+        Return Ziel
+    End Function
+
+    ''' <summary>A1 as the user does it: Button1 (or the menu) and the sample layout in the file dialog.</summary>
+    Private Shared Sub PlanLaden(F12 As Form12_Automatic, Optional Einstieg As String = "Button1")
+        DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog1"), PlanDatei())
+        Programm.Klicken(F12, Einstieg)
+    End Sub
+
+    ''' <summary>A2 as the user does it: Button2 and the stand-in EEP layout.</summary>
+    Private Shared Sub EEPAnlageWaehlen(F12 As Form12_Automatic, Name As String)
+        DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage(Name))
+        Programm.Klicken(F12, "Button2")
+    End Sub
+
+    <Fact>
+    Public Sub A1_AnlageEinlesen_ZeigtDenSchaltplan_MenueWieButton1()
+        Automatik(
+            Sub(Haupt, F12)
+                ' before a plan is read the build refuses
+                Programm.Klicken(F12, "Button5")
+                Assert.Equal({"A-F12-BU500"}, Programm.Meldungen)
+                Programm.Zuruecksetzen()
+                PlanEx_Main.GBS_Gewuenscht = True
+                Dim Zeilen As New List(Of String)
+                For Each Einstieg In {"Button1", "AnlageEinlesenToolStripMenuItem"}
+                    Setzen(F12, "GBS_HoeheOben", 0.0F)
+                    PlanLaden(F12, Einstieg)
+                    Assert.Equal("Schaltplan der Anlage " & Plan, Programm.Steuerelement(Of GroupBox)(F12, "GroupBox4").Text)
+                    Assert.True(Programm.Steuerelement(Of Boolean)(F12, "KzAusricht"))
+                    Assert.Equal((PlanEx_Main.GBS_AnzZeilen + 2) * 173.20508F + PlanEx_Main.GBS_Hoehe, Programm.Steuerelement(Of Single)(F12, "GBS_HoeheOben"))
+                    Zeilen.Add(String.Join(";", Programm.Steuerelement(Of ListView)(F12, "ListView1").Items.Cast(Of ListViewItem).Select(
+                        Function(z) String.Join(" ", z.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))))
+                Next
+                Assert.Equal("x", Zeilen(0))
+                Assert.Equal(Zeilen(0), Zeilen(1))
+                Assert.Empty(Programm.Meldungen)
+            End Sub)
+    End Sub
 
     <Fact>
     Public Sub A2_EEPAnlageWaehlen_FuelltDieZugListe_UngueltigesSchaltautoSchliesst()

@@ -29,6 +29,8 @@ Public Class EditorTests
                 Dim Haupt = StartTests.Starten()
                 Try
                     Aktion(Haupt)
+                Catch ex As Exception When Fehler IsNot Nothing
+                    ' the failure inside a dialog came first
                 Finally
                     For Each Uhr In Uhren
                         Uhr.Dispose()
@@ -678,8 +680,9 @@ Public Class EditorTests
 #Region "Beenden, Wechsel, Details, Einstellungen, Hilfe"
 
     ''' <summary>
-    ''' A second session in the same main window opens with the loaded layout and still asks before
-    ''' unsaved edits are dropped; the menu Beenden asks as well.
+    ''' The menu Beenden asks before unsaved edits are dropped; a second session in the same main
+    ''' window opens with the loaded layout and asks again, and "Ja" with a failing plan check
+    ''' keeps the layout.
     ''' </summary>
     <Fact>
     Public Sub E16_E01_ZweiteSitzungMitAnlageFragtVorDemSchliessen()
@@ -700,19 +703,31 @@ Public Class EditorTests
 
                 PlanEx_Main.P53_AnlagenLaden(Datei, "F01")
                 PlanEx_Main.KzVeraendert = False
+                Programm.MeldungsAntwort("F-F01-P9900") = 1
+                Dim Fehlerliste As Boolean
                 Oeffnen(h,
                     Sub(f)
                         Assert.Equal("[Neu]", Text(f, "GroupBox4"))
                         Assert.Equal(0, CInt(PlanEx_Main.GlAnl_GleisSymbol(11, 10)))
                         Assert.Equal(PlanEx_Main.GlAnl_AnzGleiseAkt.ToString, Text(f, "TextBox6"))
                         Setzen(f, 0, 20, 20)
+                        Antwort(Of Form7)(
+                            Sub(d)
+                                Fehlerliste = True
+                                d.Close()
+                            End Sub)
                         f.Close()
                     End Sub)
                 Assert.Equal(2, Programm.Meldungen.Where(Function(m) m = "F-F01-P9900").Count())
+                ' "Ja" with a plan that fails the check saves nothing and keeps the layout
+                Assert.True(Fehlerliste)
+                Assert.DoesNotContain("X=020,Y=020", File.ReadAllText(Datei))
+                Assert.Equal(0, CInt(PlanEx_Main.GlAnl_GleisSymbol(20, 20)))
             End Sub)
         File.Delete(Datei)
     End Sub
 
+    ''' <summary>The switch saves first; a plan with errors stays in the editor, a valid one goes on to the duty plan.</summary>
     <Fact>
     Public Sub E17_WechselZumDienstplan()
         Dim Datei = Anlagendatei("[Neu]")
@@ -729,7 +744,12 @@ Public Class EditorTests
                     End Sub)
                 Oeffnen(h,
                     Sub(f)
-                        GeradeReihe(f, 10)
+                        Setzen(f, 0, 10, 10)
+                        Antwort(Of Form7)(Sub(d) d.Close())
+                        Programm.Klicken(f, "Button13")
+                        Assert.True(f.Visible)
+                        Assert.False(File.Exists(Datei))
+                        Setzen(f, 0, 11, 10)
                         Programm.Klicken(f, "Button13")
                     End Sub)
             End Sub)

@@ -104,6 +104,24 @@ Public Class ExportTests
         Return Path.Combine(Programm.EEP, "Blocks", "Track_objects_Track", "PlanEx_Anlagen", "Beispiel")
     End Function
 
+    ''' <summary>The contact table as P53 reads it from Kontakt= records (index 1..Tak_Index).</summary>
+    Private Shared Function Kontakte() As List(Of String)
+        Dim Liste As New List(Of String)
+        For i = 1 To PlanEx_Main.Tak_Index
+            Liste.Add(String.Join("|", PlanEx_Main.Tak_Typ(i), PlanEx_Main.Tak_ZielTyp(i), PlanEx_Main.Tak_ZielNr(i), PlanEx_Main.Tak_ZielAdresse(i),
+                                  PlanEx_Main.Tak_KontaktAdresseTyp(i), PlanEx_Main.Tak_KontaktAdresse(i), PlanEx_Main.Tak_AdrInGleis(i),
+                                  PlanEx_Main.Tak_Funktion(i), PlanEx_Main.Tak_AnfangOderEnde(i), PlanEx_Main.Tak_Verzoegerung(i)))
+        Next
+        Return Liste
+    End Function
+
+    ''' <summary>Header (5 Int32) and record count (148 bytes each) of a block file.</summary>
+    Private Shared Function Kopf(Datei As String) As Integer()
+        Dim Inhalt = File.ReadAllBytes(Datei)
+        Return Enumerable.Range(0, 5).Select(Function(i) BitConverter.ToInt32(Inhalt, i * 4)).
+            Concat({(Inhalt.Length - 20) \ 148, (Inhalt.Length - 20) Mod 148}).ToArray()
+    End Function
+
     <Fact>
     Public Sub Export_Bau0_SchreibtBloeckeSteuerkreisUndKontakteInDieAnlage()
         Dienstplan(
@@ -113,19 +131,56 @@ Public Class ExportTests
                 If Directory.Exists(Bloecke()) Then Directory.Delete(Bloecke(), True)
                 Dim Liste = Exportieren(f)
                 Assert.Empty(Programm.Meldungen)
-                Dim Bl6 = Directory.GetFiles(Bloecke(), "*.bl6").Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d).ToArray()
-                Assert.Equal(Enumerable.Range(1, PlanEx_Main.AnzBl).Select(Function(i) "Beispiel_" & i.ToString("00") & ".bl6"), Bl6)
-                Dim Sta = Path.Combine(Programm.EEP, "Blocks", "Track_objects_waterway", "PlanEx_StKreise", "Beispiel", "Beispiel_STA.bl9")
-                Assert.True(File.Exists(Sta))
+                ' no separator symbol 13: one block with every track of the layout plus the extra track
+                Assert.Equal(1, PlanEx_Main.AnzBl)
+                Assert.Equal({"Beispiel_01.bl6"}, Directory.GetFiles(Bloecke()).Select(Function(d) Path.GetFileName(d)))
+                Dim Bl6 = Kopf(Path.Combine(Bloecke(), "Beispiel_01.bl6"))
+                Assert.Equal({6, 0, PlanEx_Main.GlAnl_AnzGleiseAkt + 1, PlanEx_Main.GlAnl_AnzGleiseAkt + 1, 0}, {Bl6(0), Bl6(3), Bl6(4), Bl6(5), Bl6(6)})
+                Dim Sta = Kopf(Path.Combine(Programm.EEP, "Blocks", "Track_objects_waterway", "PlanEx_StKreise", "Beispiel", "Beispiel_STA.bl9"))
+                Assert.Equal({9, PlanEx_Main.AnzSteuerGleise, PlanEx_Main.AnzSteuerGleise, 0}, {Sta(0), Sta(4), Sta(5), Sta(6)})
                 ' the result list names the files written
-                Assert.Contains(Liste, Function(z) z.EndsWith("Beispiel_01.bl6"))
-                Assert.Contains(Liste, Function(z) z.EndsWith("Beispiel_STA.bl9"))
-                ' the layout file is rewritten with contacts and lanterns, which P53 reads back
+                Assert.Contains(Liste, Function(z) z.EndsWith("PlanEx_Anlagen\Beispiel\Beispiel_01.bl6"))
+                Assert.Contains(Liste, Function(z) z.EndsWith("PlanEx_StKreise\Beispiel\ Beispiel_STA.bl9"))
+                ' P20/P25: every duty-plan line gets a control section that releases it ("G")
+                Dim Freigaben As New SortedSet(Of Short)
+                For x = 0 To Form33.SteuStr_X_High
+                    For y = 0 To Form33.SteuStr_Y_High
+                        If Form33.SteuStreck_BedArt(x, y) = "G"c Then Freigaben.Add(Form33.SteuStreck_BedValue1(x, y))
+                    Next
+                Next
+                Assert.Equal({0S, 1S, 2S, 3S}, Freigaben)
+                ' the layout file is rewritten with contacts and lanterns; P53 reads the contacts back unchanged
                 Dim Anlage = File.ReadAllLines(PlanEx_Main.GlAnl_PfadName)
-                Assert.Contains(Anlage, Function(z) z.StartsWith("Kontakt="))
                 Assert.Contains(Anlage, Function(z) z.StartsWith("LaterneNr="))
-                ' the duty plan window offers the displays that need an export
-                Assert.True(Programm.Steuerelement(Of Boolean)(f, "KzSteuerstrAnzeige"))
+                Dim Geschrieben = Kontakte()
+                Assert.Equal(Anlage.Count(Function(z) z.StartsWith("Kontakt=")), Geschrieben.Count)
+                DateiWaehlen(Programm.Steuerelement(Of FileDialog)(f, "OpenFileDialog1"), PlanEx_Main.GlAnl_PfadName)
+                Programm.Klicken(f, "PlanExAnlageEinlesenToolStripMenuItem")
+                Assert.Equal(Geschrieben, Kontakte())
+                Assert.Empty(Programm.Meldungen)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Export_Bau1UndBau2_Bau1OhneKontakte_Bau2NurGleisbloecke()
+        Dienstplan(
+            Sub(f)
+                BeispielLaden(f)
+                Dim Sta = Path.Combine(Programm.EEP, "Blocks", "Track_objects_waterway", "PlanEx_StKreise", "Beispiel")
+                Dim Anlage = Path.Combine(Application.StartupPath, "Anlagen_20", "Beispiel.plx")
+                For Each Bau As Byte In {1, 2}
+                    PlanEx_Main.BauAuspraegung = Bau
+                    For Each Ordner In {Bloecke(), Sta}
+                        If Directory.Exists(Ordner) Then Directory.Delete(Ordner, True)
+                    Next
+                    File.Delete(Anlage)
+                    Exportieren(f)
+                    Assert.Empty(Programm.Meldungen)
+                    Assert.True(File.Exists(Path.Combine(Bloecke(), "Beispiel_01.bl6")))
+                    Assert.Equal(Bau = 1, File.Exists(Path.Combine(Sta, "Beispiel_STA.bl9")))
+                    ' contacts and the rewritten layout file come only with BauAuspraegung 0
+                    Assert.False(File.Exists(Anlage))
+                Next
             End Sub)
     End Sub
 

@@ -1,0 +1,513 @@
+Imports System.Reflection
+
+''' <summary>The duty-plan editor (Form8_DienstPlan) and its dialogs, run from the main window behind the licence.</summary>
+<Collection("Programm")>
+Public Class DienstplanTests
+
+    Private Const Alle = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    ''' <summary>Calls a handler or procedure of a form by name.</summary>
+    Friend Shared Function Rufen(Objekt As Object, Name As String, ParamArray Argumente() As Object) As Object
+        Return Objekt.GetType().GetMethod(Name, Alle).Invoke(Objekt, Argumente)
+    End Function
+
+    ''' <summary>A mouse click on cell (x, y) of the plan picture PictureBox8 of the editor or the duty plan.</summary>
+    Friend Shared Sub Zelle(Fenster As Form, x As Integer, y As Integer, Optional Taste As MouseButtons = MouseButtons.Left)
+        Rufen(Fenster, "PictureBox8_MouseDown", Nothing, New MouseEventArgs(Taste, 1, x * PlanEx_Main.GrPlanQua + 1, y * PlanEx_Main.GrPlanQua + 1, 0))
+    End Sub
+
+    ''' <summary>
+    ''' Runs Aktion on the UI thread once no message (Form28) is open and outside the watcher's
+    ''' tick, so the dialogs it opens are answered (a form's Load may still show messages when the
+    ''' watcher finds the form).
+    ''' </summary>
+    Friend Shared Sub Spaeter(Aktion As Action)
+        Dim Uhr As New Timer With {.Interval = 200}
+        AddHandler Uhr.Tick,
+            Sub()
+                If Application.OpenForms.OfType(Of Form28)().Any() Then Return
+                Uhr.Stop()
+                Uhr.Dispose()
+                Aktion()
+            End Sub
+        Uhr.Start()
+    End Sub
+
+    ''' <summary>Answers the next showing of a file dialog with a path (Mono's FileDialog: name box and open/save button).</summary>
+    Friend Shared Sub DateiWaehlen(Dialog As FileDialog, Pfad As String)
+        Const Intern = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim Uhr As New Timer With {.Interval = 200}
+        AddHandler Uhr.Tick,
+            Sub()
+                Dim Fenster = DirectCast(GetType(CommonDialog).GetField("form", Intern).GetValue(Dialog), Form)
+                If Fenster Is Nothing OrElse Not Fenster.Visible Then Return
+                Uhr.Stop()
+                Uhr.Dispose()
+                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Intern).GetValue(Dialog), ComboBox).Text = Pfad
+                DirectCast(GetType(FileDialog).GetField("openSaveButton", Intern).GetValue(Dialog), Button).PerformClick()
+            End Sub
+        Uhr.Start()
+    End Sub
+
+    ''' <summary>Copies the sample layout Daten\Beispiel.plx into Anlagen_20\ and returns its path there.</summary>
+    Friend Shared Function Beispiel() As String
+        Dim Datei = Path.Combine(Application.StartupPath, "Anlagen_20", "Beispiel.plx")
+        File.Copy(Path.Combine(Application.StartupPath, "Daten", "Beispiel.plx"), Datei, True)
+        Return Datei
+    End Function
+
+    ''' <summary>
+    ''' Opens the duty plan from the main window (PictureBox2), runs Aktion on it once it is up
+    ''' (outside the watcher's tick), then closes it without saving.
+    ''' </summary>
+    Friend Shared Sub ImDienstplan(Aktion As Action(Of Form8_DienstPlan), Optional Haupt As Form3_Main = Nothing)
+        Dim Lauf = Sub(h As Form3_Main)
+                       Dim Fehler As Exception = Nothing
+                       Programm.Dialog(Of Form8_DienstPlan)(
+                           Sub(f8) Spaeter(
+                               Sub()
+                                   Try
+                                       Aktion(f8)
+                                   Catch ex As Exception
+                                       Fehler = ex
+                                   End Try
+                                   Programm.MeldungsAntwort("F-F08-P9900") = 2
+                                   If Not f8.IsDisposed AndAlso f8.Visible Then f8.Close()
+                               End Sub))
+                       Programm.Klicken(h, "PictureBox2")
+                       If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
+                   End Sub
+        If Haupt Is Nothing Then
+            HauptfensterTests.Freigeschaltet(Lauf)
+        Else
+            Lauf(Haupt)
+        End If
+    End Sub
+
+    ''' <summary>Loads a layout as the duty plan's menu "PlanEx-Anlage einlesen" does (P23 → P53).</summary>
+    Friend Shared Sub Einlesen(f8 As Form8_DienstPlan, Datei As String)
+        DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(f8, "OpenFileDialog1"), Datei)
+        Programm.Klicken(f8, "PlanExAnlageEinlesenToolStripMenuItem")
+    End Sub
+
+    ''' <summary>Answers the next form of type T outside the watcher's tick, so the messages it shows are answered too.</summary>
+    Friend Shared Sub Antwort(Of T As Form)(Aktion As Action(Of T))
+        Programm.Dialog(Of T)(Sub(f) f.BeginInvoke(New MethodInvoker(Sub() Aktion(f))))
+    End Sub
+
+    ''' <summary>Form9 "Details zum Dienst-Plan": all standard features chosen, then "bestätigen und übernehmen".</summary>
+    Friend Shared Sub DetailsBestaetigen()
+        Antwort(Of Form9)(
+            Sub(f9)
+                For Each Knopf In {"Button4", "Button5", "Button6", "Button3"}
+                    Programm.Klicken(f9, Knopf)
+                Next
+            End Sub)
+    End Sub
+
+    ''' <summary>Selects (focuses) row i of the duty-plan list as a click does.</summary>
+    Private Shared Sub ZeileWaehlen(f8 As Form8_DienstPlan, i As Integer)
+        Dim Liste = Programm.Steuerelement(Of ListView)(f8, "ListView1")
+        Liste.FocusedItem = Liste.Items(i)
+        Liste.Items(i).Selected = True
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Starts() As Integer()
+        Return Enumerable.Range(0, PlanEx_Main.DiPla_Index).Select(Function(i) CInt(PlanEx_Main.DiPla_StartGleis(i))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub AnlageEinlesen_LaedtDieAnlageMitDienstplan()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Assert.Empty(Programm.Meldungen)
+                Assert.Equal("Beispiel", PlanEx_Main.GlAnl_Name)
+                Assert.Equal(4, CInt(PlanEx_Main.DiPla_Index))
+                Assert.Equal(4, Programm.Steuerelement(Of ListView)(f8, "ListView1").Items.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ZeilePlanen_StartZielUndDetails_NachGanzemDienstplanLoeschen()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Programm.MeldungsAntwort("F-F08-P4001") = 1
+                Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
+                Assert.Equal(0, CInt(PlanEx_Main.DiPla_Index))
+                Zelle(f8, 1, 3)                         ' A: Startgleis
+                Zelle(f8, 3, 3)                         ' C: Zielgleis, Weg über (2,3)
+                Assert.Equal("C", Programm.Steuerelement(Of TextBox)(f8, "TextBox5").Text)
+                DetailsBestaetigen()
+                Programm.Klicken(f8, "Button4")         ' Ziel(e) OK → Form9
+                Assert.Equal(1, CInt(PlanEx_Main.DiPla_Index))
+                Assert.Equal(0, CInt(PlanEx_Main.DiPla_StartGleis(0)))
+                Assert.Equal(2, CInt(PlanEx_Main.DiPla_ZielGleise(0, 0)))
+                Assert.Equal(2, CInt(PlanEx_Main.DiPla_Weg_X(0, 0, 0)))
+                Assert.True(PlanEx_Main.DiPla_StandFilter(0))
+                Assert.Equal(1, Programm.Steuerelement(Of ListView)(f8, "ListView1").Items.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StartUndZiel_Regeln_PB804_PB807_PB808_PB810_PB811()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Zelle(f8, 13, 3)                        ' B ist schon Ziel: kein Start
+                Zelle(f8, 11, 3)                        ' E (Signal nach Westen) als Start
+                Zelle(f8, 11, 3)                        ' Ziel = Start
+                Zelle(f8, 13, 3)                        ' Start E liegt nicht östlich von B
+                Programm.Klicken(f8, "Button6")         ' Neuer Start
+                Zelle(f8, 1, 3)                         ' A
+                Zelle(f8, 11, 3)                        ' Ziel E (nach Westen) von Westen her
+                Zelle(f8, 3, 3)                         ' C
+                Zelle(f8, 3, 3)                         ' C noch einmal
+                Assert.Equal({"E-F08-PB804", "E-F08-PB807", "E-F08-PB811", "E-F08-PB810", "E-F08-PB808"}, Programm.Meldungen.ToArray())
+                Assert.Equal(0, CInt(PlanEx_Main.DiPla_StartGleis(4)))
+                Assert.Equal(2, CInt(PlanEx_Main.DiPla_ZielGleise(4, 0)))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Speichern_UndWiederEinlesen_BehaeltJedesDienstplanFeld()
+        ImDienstplan(
+            Sub(f8)
+                Dim Datei = Beispiel()
+                Einlesen(f8, Datei)
+                PlanEx_Main.DiPla_SigFokmh(1) = 45
+                PlanEx_Main.DiPla_Sigkmh(1) = 60
+                PlanEx_Main.DiPla_StreGesch(1) = 80
+                PlanEx_Main.DiPla_Verzoegerung(1) = 12
+                PlanEx_Main.DiPla_WendeVerz(1) = 7
+                PlanEx_Main.DiPla_RichtUmkehr(1) = True
+                PlanEx_Main.DiPla_Prioritaet(1) = True
+                PlanEx_Main.DiPla_ZweitWeg(2) = True
+                PlanEx_Main.DiPla_SigStFoZiHalt(1) = 1
+                PlanEx_Main.DiPla_SigStFoZiFahrt(1) = 3
+                PlanEx_Main.DiPla_KzSoundH(3) = True
+                PlanEx_Main.DiPla_SoundNameH(3) = "Pfiff"
+                PlanEx_Main.DiPla_KzSoundF(3) = True
+                PlanEx_Main.DiPla_SoundNameF(3) = "Glocke"
+                PlanEx_Main.KzVeraendert = True
+                Dim Vorher = Felder()
+                File.Delete(Datei)
+                Programm.Klicken(f8, "PictureBox3")     ' PlanEx-Anlage speichern (P24)
+                Assert.True(File.Exists(Datei))
+                Assert.False(PlanEx_Main.KzVeraendert)
+                Einlesen(f8, Datei)
+                Dim Nachher = Felder()
+                For Each Name In Vorher.Keys
+                    Assert.True(Vorher(Name).SequenceEqual(Nachher(Name)), Name)
+                Next
+                Assert.Equal(45, CInt(PlanEx_Main.DiPla_SigFokmh(1)))
+            End Sub)
+    End Sub
+
+    ''' <summary>Every DiPla_* table of the plan rows in use, as text per field.</summary>
+    Private Shared Function Felder() As Dictionary(Of String, String())
+        Dim Ergebnis As New Dictionary(Of String, String())
+        Dim Zeilen = CInt(PlanEx_Main.DiPla_Index)
+        For Each Feld In GetType(PlanEx_Main).GetFields(BindingFlags.Public Or BindingFlags.Static)
+            If Not Feld.Name.StartsWith("DiPla_") OrElse Not Feld.FieldType.IsArray Then Continue For
+            Dim Tabelle = DirectCast(Feld.GetValue(Nothing), Array)
+            If Tabelle Is Nothing OrElse Tabelle.Length = 0 Then Continue For
+            Dim Werte As New List(Of String)
+            Dim i = 0
+            For Each Wert In Tabelle
+                ' the first index is the plan row: keep the rows in use only
+                Dim Zeile = If(Tabelle.Rank = 1, i, i \ (Tabelle.Length \ Tabelle.GetLength(0)))
+                If Zeile < Zeilen Then Werte.Add(If(Wert Is Nothing, "", Wert.ToString()))
+                i += 1
+            Next
+            Ergebnis(Feld.Name) = Werte.ToArray()
+        Next
+        Return Ergebnis
+    End Function
+
+    <Fact>
+    Public Sub EinlesenAbgebrochen_LinksklickWirdNichtAlsVerlegungAbgewiesen()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Dim Dialog = Programm.Steuerelement(Of OpenFileDialog)(f8, "OpenFileDialog1")
+                Dim Uhr As New Timer With {.Interval = 200}
+                AddHandler Uhr.Tick,
+                    Sub()
+                        Dim Fenster = DirectCast(GetType(CommonDialog).GetField("form", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialog), Form)
+                        If Fenster Is Nothing OrElse Not Fenster.Visible Then Return
+                        Uhr.Stop()
+                        Fenster.Close()
+                    End Sub
+                Uhr.Start()
+                Programm.Klicken(f8, "PlanExAnlageEinlesenToolStripMenuItem")
+                Assert.Equal(255, CInt(PlanEx_Main.StaZi_VerlVon_X))
+                Zelle(f8, 1, 3)
+                Assert.DoesNotContain("H-F08-PB801", Programm.Meldungen)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ZeileWaehlenAbwaehlenUndLoeschen_MitEntfTaste()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                ' no row marked yet: deselecting removes no marks (row 255 does not exist)
+                Rufen(f8, "ListView1_SelectedIndexChanged", Nothing, EventArgs.Empty)
+                ZeileWaehlen(f8, 2)
+                Assert.Equal(2, CInt(Programm.Steuerelement(Of Byte)(f8, "IndexStrMark")))
+                Rufen(f8, "Form8_DienstPlan_KeyDown", f8, New KeyEventArgs(Keys.Delete))
+                Assert.Equal({0, 2, 5}, Starts())
+                Assert.Equal(3, Programm.Steuerelement(Of ListView)(f8, "ListView1").Items.Count)
+                Assert.True(PlanEx_Main.KzVeraendert)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ZeileVerschieben_Form15_OrdnetDieZeilenUm()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Antwort(Of Form15)(
+                    Sub(f)
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = "9"
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "1"
+                        Programm.Klicken(f, "Button1")
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = "2"
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "2"
+                        Programm.Klicken(f, "Button1")
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = "1"
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "3"
+                        Programm.Klicken(f, "Button1")
+                    End Sub)
+                Programm.Klicken(f8, "PictureBox10")
+                Assert.Equal({"E-F15-TB101", "E-F15-BU101"}, Programm.Meldungen.ToArray())
+                Assert.Equal({2, 3, 0, 5}, Starts())
+                Assert.Equal(2, CInt(PlanEx_Main.DiPla_ZielGleise(2, 0)))
+                Assert.Equal(4, CInt(PlanEx_Main.DiPla_Index))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ZeileAendern_Form21_PrueftUndSchreibtDieMarkierteZeile()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                ZeileWaehlen(f8, 3)
+                Antwort(Of Form21)(
+                    Sub(f)
+                        Dim Verz = Programm.Steuerelement(Of TextBox)(f, "TextBox1")
+                        Verz.Text = "x1"
+                        Programm.Klicken(f, "Button1")
+                        Verz.Text = "4000"
+                        Programm.Klicken(f, "Button1")
+                        Verz.Text = "30"
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox4").Text = "999"
+                        Programm.Klicken(f, "Button1")
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox4").Text = "40"
+                        Programm.Klicken(f, "Button1")
+                    End Sub)
+                Programm.Klicken(f8, "Button5")
+                Assert.Equal({"E-F21-BU101", "E-F21-BU102", "E-F21-BU105"}, Programm.Meldungen.ToArray())
+                Assert.Equal(30, CInt(PlanEx_Main.DiPla_Verzoegerung(3)))
+                Assert.Equal(40, CInt(PlanEx_Main.DiPla_Sigkmh(3)))
+                Assert.Equal(5, CInt(PlanEx_Main.DiPla_Verzoegerung(2)))
+                Assert.Equal(4, CInt(PlanEx_Main.DiPla_Index))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Analyse_Form10_ListetZeilen_DoppelklickZeigtKonflikte()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Dim Zeilen As Integer, Konflikte As Boolean
+                Programm.DialogSchliessen(Of Form35)(Sub(f) Konflikte = True)
+                Antwort(Of Form10)(
+                    Sub(f)
+                        Dim Liste = Programm.Steuerelement(Of ListView)(f, "ListView1")
+                        Zeilen = Liste.Items.Count
+                        Liste.FocusedItem = Liste.Items(2)
+                        Rufen(f, "ListView1_DoubleClick", Liste, EventArgs.Empty)
+                        f.Close()
+                    End Sub)
+                Programm.Klicken(f8, "PictureBox11")
+                Assert.Equal(4, Zeilen)
+                Assert.True(Konflikte)
+                Assert.Equal(2, CInt(PlanEx_Main.KonfliktZeile))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Protokoll_SchreibtDieDienstplanDatei()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Dim Datei = Path.Combine(Application.StartupPath, "Dienstplan", "Beispiel.txt")
+                File.Delete(Datei)
+                Programm.Klicken(f8, "PictureBox9")
+                Assert.Contains("H-F08-P9502", Programm.Meldungen)
+                Assert.Contains("D,F", File.ReadAllText(Datei, Text.Encoding.Default))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub IndividuelleSignale_Form30_SetztSignalUndFahrtstellungZurueck()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                PlanEx_Main.DiPla_SigStFahrt(1) = 5
+                Antwort(Of Form30)(
+                    Sub(f)
+                        Dim Liste = Programm.Steuerelement(Of ListView)(f, "ListView1")
+                        Liste.Items.Cast(Of ListViewItem).First(Function(z) CInt(z.Tag) = 2).Selected = True
+                        Dim Wahl = Programm.Steuerelement(Of ComboBox)(f, "ComboBox1")
+                        Wahl.SelectedIndex = Wahl.Items.IndexOf("HP012_Licht")
+                        Programm.Klicken(f, "Button1")
+                        Programm.Klicken(f, "Button2")
+                    End Sub)
+                Programm.Klicken(f8, "IndividuelleSignaleToolStripMenuItem")
+                Assert.Equal("HP012_Licht", PlanEx_Main.StaZi_Signal(2))
+                Assert.Contains("H-F30-P0301", Programm.Meldungen)
+                Assert.NotEqual(5, CInt(PlanEx_Main.DiPla_SigStFahrt(1)))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Tendenz_FolgezielUndNeuerStart()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Zelle(f8, 1, 3)                         ' A
+                Programm.Klicken(f8, "Button10")        ' Tendenz links
+                Programm.Klicken(f8, "Button12")        ' Tendenz rechts (links wieder aus)
+                Assert.True(Programm.Steuerelement(Of Boolean)(f8, "KzFahrStr_R"))
+                Assert.False(Programm.Steuerelement(Of Boolean)(f8, "KzFahrStr_L"))
+                Zelle(f8, 3, 3)                         ' Ziel C
+                Programm.Klicken(f8, "Button9")         ' Folgeziel
+                Zelle(f8, 7, 4)                         ' von C weiter nach F (Weiche abzweigend)
+                Assert.Empty(Programm.Meldungen)
+                Assert.Equal("C+F", Programm.Steuerelement(Of TextBox)(f8, "TextBox5").Text)
+                Assert.True(PlanEx_Main.DiPla_ZielGleisPlus(4))
+                Assert.Equal({2, 5}, {CInt(PlanEx_Main.DiPla_ZielGleise(4, 0)), CInt(PlanEx_Main.DiPla_ZielGleise(4, 1))})
+                Assert.Equal(0, CInt(PlanEx_Main.DiPla_StartGleis(4)))
+                Programm.Klicken(f8, "Button6")         ' Neuer Start: die Zeile wird verworfen
+                Assert.Equal(255, CInt(PlanEx_Main.DiPla_StartGleis(4)))
+                Assert.Equal(4, CInt(PlanEx_Main.DiPla_Index))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Anzeige_ListeZoomWeichennummernKoordinaten()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Dim Liste = Programm.Steuerelement(Of ListView)(f8, "ListView1")
+                Dim Hoehe = Liste.Height
+                Programm.Klicken(f8, "Button16")        ' Anzeigefenster +
+                Assert.True(Liste.Height > Hoehe)
+                Programm.Klicken(f8, "Button13")        ' Anzeigefenster -
+                Assert.Equal(Hoehe, Liste.Height)
+                Dim Stufe = PlanEx_Main.ZoomStufe
+                Programm.Klicken(f8, If(Stufe < 3, "PictureBox7", "PictureBox6"))
+                Assert.NotEqual(Stufe, PlanEx_Main.ZoomStufe)
+                Dim Weichen = Programm.Steuerelement(Of Boolean)(f8, "KzWeichenAnzeige")
+                Programm.Klicken(f8, "Button14")        ' Weichen-Nummern
+                Assert.NotEqual(Weichen, Programm.Steuerelement(Of Boolean)(f8, "KzWeichenAnzeige"))
+                Rufen(f8, "PictureBox8_MouseMove", Nothing, New MouseEventArgs(MouseButtons.None, 0, 9 * PlanEx_Main.GrPlanQua + 1, 4 * PlanEx_Main.GrPlanQua + 1, 0))
+                Assert.Equal(9, CInt(Programm.Steuerelement(Of TextBox)(f8, "TextBox2").Text))
+                Assert.Equal(4, CInt(Programm.Steuerelement(Of TextBox)(f8, "TextBox1").Text))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Dialoge_DetailEinstellungenGrunddatenGleisparameterInfo()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Dim Gezeigt As New List(Of String)
+                Programm.DialogSchliessen(Of Form13)(Sub(f) Gezeigt.Add(f.Name))
+                Programm.Klicken(f8, "DetailAnzeigeEinschaltenToolStripMenuItem")
+                Zelle(f8, 5, 3)
+                Programm.Klicken(f8, "DetailAnzeigeAusschaltenToolStripMenuItem")
+                Programm.DialogSchliessen(Of Form4)(Sub(f) Gezeigt.Add(f.Name))
+                Programm.Klicken(f8, "GrunddatenDerAnlageÄndernToolStripMenuItem")
+                Programm.DialogSchliessen(Of Form23)(Sub(f) Gezeigt.Add(f.Name))
+                Programm.Klicken(f8, "GleisParameterBerechnenToolStripMenuItem")
+                Programm.DialogSchliessen(Of Form22)(Sub(f) Gezeigt.Add(f.Name))
+                Programm.Klicken(f8, "InfoToolStripMenuItem")
+                Assert.Equal({"Form13", "Form4", "Form23", "Form22"}, Gezeigt.ToArray())
+                ' Programm-Einstellungen: warning, Form5, then the plan is cleared
+                Programm.MeldungsAntwort("W-F08-P4100") = 1
+                Programm.DialogSchliessen(Of Form5)(Sub(f) Gezeigt.Add(f.Name))
+                Programm.Klicken(f8, "PictureBox5")
+                Assert.Contains("Form5", Gezeigt)
+                Assert.Equal(0, CInt(PlanEx_Main.DiPla_Index))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SpeichernUnter_SchreibtUnterDemGewaehltenNamen()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Dim Kopie = Path.Combine(Application.StartupPath, "Anlagen_20", "Kopie.plx")
+                File.Delete(Kopie)
+                DateiWaehlen(Programm.Steuerelement(Of SaveFileDialog)(f8, "SaveFileDialog1"), Kopie)
+                Programm.Klicken(f8, "PictureBox4")
+                Assert.Empty(Programm.Meldungen.Where(Function(m) Not m.StartsWith("H-C01-P66")))
+                Assert.Equal("Kopie", PlanEx_Main.GlAnl_Name)
+                Assert.Contains("Name=Kopie", File.ReadAllLines(Kopie))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GBS_AusschlussUndAnalogie()
+        PlanEx_Main.GBS_Verfuegbar = True
+        Try
+            ImDienstplan(
+                Sub(f8)
+                    Einlesen(f8, Beispiel())
+                    Assert.True(Programm.Steuerelement(Of ToolStripMenuItem)(f8, "GBSDienstplanAnalogieToolStripMenuItem").Available)
+                    Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")
+                    Zelle(f8, 1, 3)                     ' A wird ausgeschlossen
+                    Assert.True(PlanEx_Main.StaZi_GBS_Ausschluss(0))
+                    Zelle(f8, 1, 3)                     ' und wieder zugelassen
+                    Assert.False(PlanEx_Main.StaZi_GBS_Ausschluss(0))
+                    Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")
+                    Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")
+                    Assert.True(PlanEx_Main.GlAnl_GBS_DiPlaAnalogie)
+                End Sub)
+        Finally
+            PlanEx_Main.GBS_Verfuegbar = False
+            PlanEx_Main.GlAnl_GBS_DiPlaAnalogie = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ZurueckZumGleisEditor_UndBeenden()
+        HauptfensterTests.Freigeschaltet(
+            Sub(Haupt)
+                Dim Editor As Boolean
+                Programm.DialogSchliessen(Of Form1_EditMain)(Sub(f) Editor = True)
+                ImDienstplan(
+                    Sub(f8)
+                        Einlesen(f8, Beispiel())
+                        Programm.Klicken(f8, "Button1")     ' Wechseln zum Gleis-Editor
+                    End Sub, Haupt)
+                Assert.True(Editor)
+                Assert.Equal(0, CInt(PlanEx_Main.DiPla_Index))
+                Programm.MeldungsAntwort("F-F08-P9900") = 2
+                ImDienstplan(
+                    Sub(f8)
+                        PlanEx_Main.KzVeraendert = True
+                        Programm.Klicken(f8, "BeendenToolStripMenuItem")
+                        Assert.False(f8.Visible)
+                    End Sub, Haupt)
+                Assert.Contains("F-F08-P9900", Programm.Meldungen)
+            End Sub)
+    End Sub
+
+End Class
