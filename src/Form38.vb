@@ -1,48 +1,11 @@
 ''' <summary>
-''' Activation request by e-mail (CIDArt "M"). It collects what P2703_MailTextErstellen needs,
-''' builds the request text from P2701_FSCodeErmitteln and P2703, shows it for copying and tries
-''' to open an e-mail with it. It sets nothing the caller reads; P90 ends the program afterwards.
+''' Activation request by e-mail (CIDArt "M"). It collects and builds the request text as Form39
+''' does and then tries to open an e-mail with it. It sets nothing the caller reads; P90 ends the
+''' program afterwards.
 ''' </summary>
 Public Class Form38
 
-    Private Sub Form38_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-
-        ComboBox1.SelectedIndex = 0
-        TextBox6.Text = ""
-
-    End Sub
-
-    ''' <summary>
-    ''' P2703 takes characters 1 to 11 of the licence number, so it needs at least 11; every
-    ''' other field must be filled.
-    ''' </summary>
-    Private Sub P01_EingabenPruefen(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged, TextBox2.TextChanged, TextBox3.TextChanged, TextBox4.TextChanged, TextBox5.TextChanged
-
-        Button1.Enabled = Len(Trim(TextBox1.Text)) >= 11 And Trim(TextBox2.Text) <> "" And Trim(TextBox3.Text) <> "" _
-                          And Trim(TextBox4.Text) <> "" And Trim(TextBox5.Text) <> ""
-
-    End Sub
-
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-
-        Dim CIDA As String = ""
-        Dim MailTxt As String = ""
-
-        ' P2702 turns each character into a Byte, so characters outside the ANSI range fail here.
-        Try
-            P2701_FSCodeErmitteln(CIDA)
-            P2703_MailTextErstellen(Trim(TextBox1.Text), CChar(Mid(ComboBox1.Text, 1, 1)), Trim(TextBox2.Text), _
-                                    Trim(TextBox3.Text), Trim(TextBox4.Text), Trim(TextBox5.Text), CIDA, MailTxt)
-        Catch ex As Exception
-            P98_FehlerBehandlungGrundstellen()
-            Fehl_Art = "E"c
-            Fehl_Code = "E-F05-BT101"
-            Fehl_Detail = False
-            P99_FehlerBehandlung()
-            Exit Sub
-        End Try
-
-        TextBox6.Text = CIDTxt & vbCrLf & MailTxt
+    Protected Overrides Sub P02_AnforderungWeitergeben()
 
         Try
             Process.Start("mailto:?subject=" & Uri.EscapeDataString("" & CIDTxt) & "&body=" & Uri.EscapeDataString(TextBox6.Text))
@@ -54,12 +17,6 @@ Public Class Form38
             Fehl_Detail = True
             P99_FehlerBehandlung()
         End Try
-
-    End Sub
-
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-
-        Close()
 
     End Sub
 

@@ -43,7 +43,12 @@ Public Class Form39
         End Try
 
         TextBox6.Text = CIDTxt & vbCrLf & MailTxt
+        P02_AnforderungWeitergeben()
 
+    End Sub
+
+    ''' <summary>Hands the request text in TextBox6 on; here it is only shown (Form38 adds the e-mail).</summary>
+    Protected Overridable Sub P02_AnforderungWeitergeben()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
