@@ -449,7 +449,8 @@ Partial Public Class PlanEx_Main
                 ' other orientation it needs one directly east. Otherwise error 9 is listed.
                 If GlAnl_GleisSymbol(X16, Y) = 3 Then                   'Weichen-Symbol in den Spalten gefunden
                     If GlAnl_Ausrichtung(X16, Y) = 0 Or GlAnl_Ausrichtung(X16, Y) = 1 Then 'Weiche ist nach Süd oder Nord ausgerichtet
-                        If (GlAnl_GleisSymbol(X16 - 1, Y) = 0) Or (GlAnl_GleisSymbol(X16 - 1, Y) = 12) Or (GlAnl_GleisSymbol(X16 - 1, Y) = 14) Then                     'Nachbar links 0, 12 oder 14 ist erlaubt
+                        ' On the grid's edge the edge checks (6, 7) report the track leaving it.
+                        If X16 = 0 OrElse ((GlAnl_GleisSymbol(X16 - 1, Y) = 0) Or (GlAnl_GleisSymbol(X16 - 1, Y) = 12) Or (GlAnl_GleisSymbol(X16 - 1, Y) = 14)) Then                     'Nachbar links 0, 12 oder 14 ist erlaubt
                             k = 0       'ok, der Vorfall ist abgehandelt
                         Else            'Nachbar links: Fehler aufgetreten, nun tragen wir den Fehler ein in den GleisStatus
                             GlAnl_FehlerNr(X16, Y) = 9
@@ -460,7 +461,7 @@ Partial Public Class PlanEx_Main
                             KzSaveStop = True                   'Verletzung
                         End If
                     Else                                    'Weiche ist nach Ost oder West ausgerichtet
-                        If (GlAnl_GleisSymbol(X16 + 1, Y) = 0) Or (GlAnl_GleisSymbol(X16 + 1, Y) = 12) Or (GlAnl_GleisSymbol(X16 + 1, Y) = 14) Then
+                        If X16 = 100 OrElse ((GlAnl_GleisSymbol(X16 + 1, Y) = 0) Or (GlAnl_GleisSymbol(X16 + 1, Y) = 12) Or (GlAnl_GleisSymbol(X16 + 1, Y) = 14)) Then
                             k = 0       'ok, der Vorfall ist abgehandelt
                         Else
                             'Fehler aufgetreten, nun tragen wir den Fehler ein in den GleisStatus

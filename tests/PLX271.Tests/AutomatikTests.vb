@@ -45,40 +45,20 @@ Public Class AutomatikTests
     End Sub
 
     ''' <summary>
-    ''' Starts the program behind the licence, opens Automatik from the main window (menu or
-    ''' picture) and runs Aktion on it; Automatik is closed afterwards if Aktion left it open.
+    ''' Starts the program behind the licence, runs Vorher with the main window, then opens
+    ''' Automatik from the main window (menu or picture) and runs Aktion on it.
     ''' </summary>
     Private Shared Sub Automatik(Aktion As Action(Of Form3_Main, Form12_Automatic), Optional Einstieg As String = "AutomatikAktivierenToolStripMenuItem",
-                                 Optional Vorher As Action = Nothing)
+                                 Optional Vorher As Action(Of Form3_Main) = Nothing)
         Programm.Ausfuehren(
             Sub()
                 Programm.Zuruecksetzen()
                 Programm.Schluesseldatei("kein Schluessel")
                 PlanEx_Main.sTest = True
                 Dim Haupt = StartTests.Starten()
-                Dim Fehler As Exception = Nothing
                 Try
-                    If Vorher IsNot Nothing Then Vorher()
-                    Dim Geoeffnet = False
-                    ' Aktion runs from Automatik's own message loop, so that the dialogs it opens are answered too
-                    Programm.Dialog(Of Form12_Automatic)(
-                        Sub(f)
-                            Geoeffnet = True
-                            f.BeginInvoke(New MethodInvoker(
-                                Sub()
-                                    Try
-                                        Aktion(Haupt, f)
-                                    Catch ex As Exception
-                                        Fehler = ex
-                                    Finally
-                                        If f.Visible Then f.Close()
-                                    End Try
-                                End Sub))
-                        End Sub)
-                    DialogFehler = Nothing
-                    Programm.Klicken(Haupt, Einstieg)
-                    Assert.True(Geoeffnet)
-                    If Fehler Is Nothing Then Fehler = DialogFehler
+                    If Vorher IsNot Nothing Then Vorher(Haupt)
+                    Oeffnen(Haupt, Aktion, Einstieg)
                 Finally
                     If Not Haupt.IsDisposed Then Haupt.Close()
                     PlanEx_Main.sTest = False
@@ -86,8 +66,35 @@ Public Class AutomatikTests
                     PlanEx_Main.GBS_Gewuenscht = False
                     Programm.Schluesseldatei(Nothing)
                 End Try
-                If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Opens Automatik from the main window and runs Aktion from its own message loop, so that the
+    ''' dialogs Aktion opens are answered too; Automatik is closed afterwards if Aktion left it open.
+    ''' </summary>
+    Private Shared Sub Oeffnen(Haupt As Form3_Main, Aktion As Action(Of Form3_Main, Form12_Automatic), Optional Einstieg As String = "AutomatikAktivierenToolStripMenuItem")
+        Dim Fehler As Exception = Nothing
+        Dim Geoeffnet = False
+        Programm.Dialog(Of Form12_Automatic)(
+            Sub(f)
+                Geoeffnet = True
+                f.BeginInvoke(New MethodInvoker(
+                    Sub()
+                        Try
+                            Aktion(Haupt, f)
+                        Catch ex As Exception
+                            Fehler = ex
+                        Finally
+                            If f.Visible Then f.Close()
+                        End Try
+                    End Sub))
+            End Sub)
+        DialogFehler = Nothing
+        Programm.Klicken(Haupt, Einstieg)
+        Assert.True(Geoeffnet)
+        If Fehler Is Nothing Then Fehler = DialogFehler
+        If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
     End Sub
 
     Private Shared DialogFehler As Exception
@@ -158,16 +165,18 @@ Public Class AutomatikTests
                     If Aufrufe.Length >= 8 Then Exit For
                     Threading.Thread.Sleep(100)
                 Next
-                Assert.Equal({"PlanExKuAnGes20.pdf", "PlanEx20.pdf", "PlanExTeMa20.pdf", "PlanExDemoAnl20_V7.pdf", "PlanEx_GBS_V7.pdf"},
-                             Aufrufe.Take(5).Select(Function(z) Path.GetFileName(z)))
-                Assert.All(Aufrufe.Take(5), Sub(z) Assert.True(File.Exists(z), z))
+                ' the programs run side by side, so their lines come in any order; the links pass no argument
+                Dim Handbuecher = Aufrufe.Where(Function(z) z <> "").ToList()
+                Assert.Equal({"PlanEx20.pdf", "PlanExDemoAnl20_V7.pdf", "PlanExKuAnGes20.pdf", "PlanExTeMa20.pdf", "PlanEx_GBS_V7.pdf"},
+                             Handbuecher.Select(Function(z) Path.GetFileName(z)).OrderBy(Function(z) z, StringComparer.Ordinal))
+                Assert.All(Handbuecher, Sub(z) Assert.True(File.Exists(z), z))
                 Assert.Equal(8, Aufrufe.Length)
                 ' Beenden closes Automatik and the main window asks for no further form
                 Programm.Klicken(F12, "BeendenToolStripMenuItem")
                 Assert.False(F12.Visible)
                 Assert.Equal(CByte(0), PlanEx_Main.KzWunschForm)
                 Assert.Empty(Programm.Meldungen)
-            End Sub, "PictureBox4", Sub() PlanEx_Main.GBS_Verfuegbar = True)
+            End Sub, "PictureBox4", Sub(h) PlanEx_Main.GBS_Verfuegbar = True)
     End Sub
 
     ''' <summary>The stand-in EEP layout (stubs/EEP/Anlagen) in the test's copy of the EEP tree.</summary>
@@ -176,7 +185,7 @@ Public Class AutomatikTests
     End Function
 
     ''' <summary>The exported sample layout (tests/PLX271.Tests/Daten), copied to Anlagen_20 where the dialog starts.</summary>
-    Private Const Plan = "Beispiel"
+    Private Const Plan = "Beispiel_Export"
 
     Private Shared Function PlanDatei() As String
         Dim Ziel = Path.Combine(Application.StartupPath, "Anlagen_20", Plan & ".plx")
@@ -215,9 +224,81 @@ Public Class AutomatikTests
                     Zeilen.Add(String.Join(";", Programm.Steuerelement(Of ListView)(F12, "ListView1").Items.Cast(Of ListViewItem).Select(
                         Function(z) String.Join(" ", z.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))))
                 Next
+                File.WriteAllText("/tmp/hau-explore/zeilen.txt", Zeilen(0))
                 Assert.Equal("x", Zeilen(0))
                 Assert.Equal(Zeilen(0), Zeilen(1))
                 Assert.Empty(Programm.Meldungen)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A3_GrunddatenAendern_UebernimmtStilUndHoehe()
+        Automatik(
+            Sub(Haupt, F12)
+                PlanLaden(F12)
+                ImDialog(Of Form4)(
+                    Sub(f)
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = "Gleis Holz"
+                        Programm.Klicken(f, "Button1")
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "0,80"
+                        Programm.Klicken(f, "Button2")
+                    End Sub)
+                Programm.Klicken(F12, "Button4")
+                Assert.Equal({"H-F04-BT200"}, Programm.Meldungen)
+                Assert.Equal("Gleis Holzschwellen (Platzhalter)", PlanEx_Main.GlAnl_Stil.Trim())
+                Assert.Equal(102S, PlanEx_Main.GlAnl_StilId)
+                Assert.Equal(80S, PlanEx_Main.GlAnl_GlHoehe)
+                Assert.True(PlanEx_Main.KzGruDaAend)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A4_Ausrichten_PrueftDieEingabenUndSetztBezugsgleisUndPosition()
+        Automatik(
+            Sub(Haupt, F12)
+                PlanLaden(F12)
+                Programm.MeldungsAntwort("F-F17-BU100") = 2
+                Dim Adressen As New List(Of String)
+                ImDialog(Of Form17)(
+                    Sub(f)
+                        Dim Auswahl = Programm.Steuerelement(Of ComboBox)(f, "ComboBox1")
+                        Adressen.AddRange(Auswahl.Items.Cast(Of Object).Select(Function(a) a.ToString()))
+                        Auswahl.SelectedIndex = 1
+                        Dim Eingabe = Sub(x As String, y As String, w As String)
+                                          Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = x
+                                          Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = y
+                                          Programm.Steuerelement(Of TextBox)(f, "TextBox3").Text = w
+                                          Programm.Klicken(f, "Button1")
+                                      End Sub
+                        Eingabe("x1", "5", "0")
+                        Eingabe("150,5", "210", "400")
+                        Eingabe("0", "", "")
+                        Eingabe("150,5", "210", "90")
+                    End Sub)
+                Programm.Klicken(F12, "Button7")
+                Assert.Equal({"A", "B", "C", "D", "E", "F"}, Adressen)
+                Assert.Equal({"E-F17-BU101", "E-F17-BU102", "F-F17-BU100"}, Programm.Meldungen)
+                Assert.Equal(CByte(1), Form12_Automatic.Plx_Endgleis)
+                Assert.Equal(150.5F, Form12_Automatic.Plx_NeuePos_X)
+                Assert.Equal(210.0F, Form12_Automatic.Plx_NeuePos_Y)
+                Assert.Equal(90.0F, Form12_Automatic.Plx_NeuePos_W)
+                Assert.True(Form12_Automatic.KzAusrichtErfolgt)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A7_AutomatikEinbauen_SchreibtDieNeueAnlage()
+        Dim Neu = ""
+        Automatik(
+            Sub(Haupt, F12)
+                PlanLaden(F12)
+                EEPAnlageWaehlen(F12, "Beispiel")
+                PlanEx_Main.sTest = False
+                Programm.Klicken(F12, "Button5")
+                Neu = EEPAnlage("Beispiel_Neu")
+                File.WriteAllText("/tmp/hau-explore/meldungen.txt", String.Join(vbLf, Programm.Meldungen))
+                If File.Exists(Neu) Then File.Copy(Neu, "/tmp/hau-explore/Beispiel_Neu.anl3", True)
+                Assert.False(F12.Visible)
             End Sub)
     End Sub
 

@@ -465,10 +465,10 @@ Public Class DienstplanTests
 
     <Fact>
     Public Sub GBS_AusschlussUndAnalogie()
-        PlanEx_Main.GBS_Verfuegbar = True
         Try
             ImDienstplan(
                 Sub(f8)
+                    PlanEx_Main.GBS_Verfuegbar = True   ' GBS is licensed separately: the test's own switch
                     Einlesen(f8, Beispiel())
                     Assert.True(Programm.Steuerelement(Of ToolStripMenuItem)(f8, "GBSDienstplanAnalogieToolStripMenuItem").Available)
                     Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")
@@ -507,6 +507,119 @@ Public Class DienstplanTests
                         Assert.False(f8.Visible)
                     End Sub, Haupt)
                 Assert.Contains("F-F08-P9900", Programm.Meldungen)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Details_Form9_FilterGeschwindigkeitUndWiderspruch()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Programm.MeldungsAntwort("F-F08-P4001") = 1
+                Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
+                Programm.Meldungen.Clear()
+                Zelle(f8, 1, 3)
+                Zelle(f8, 3, 3)                         ' A → C
+                For Each Geschwindigkeit In {"500", "x", "0"}
+                    Dim Kmh = Geschwindigkeit
+                    Antwort(Of Form9)(
+                        Sub(f9)
+                            If Kmh = "500" Then Programm.Klicken(f9, "Button3") ' no feature chosen yet
+                            For Each Knopf In {"Button4", "Button5", "Button6"}
+                                Programm.Klicken(f9, Knopf)
+                            Next
+                            Programm.Steuerelement(Of TextBox)(f9, "TextBox8").Text = Kmh
+                            Programm.Klicken(f9, "Button3")
+                        End Sub)
+                    Programm.Klicken(f8, "Button4")
+                Next
+                Assert.Equal({"E-F09-B0301", "E-F09-BU38C", "E-F09-BU38B"}, Programm.Meldungen.ToArray())
+                Assert.Equal(1, CInt(PlanEx_Main.DiPla_Index))
+                ' the same start, target and trains once more: P71 finds the contradiction
+                Programm.Meldungen.Clear()
+                Zelle(f8, 1, 3)
+                Zelle(f8, 3, 3)
+                DetailsBestaetigen()
+                Programm.Klicken(f8, "Button4")
+                Assert.Single(Programm.Meldungen)
+                Assert.StartsWith("E-C01-P71", Programm.Meldungen(0))
+                Assert.Equal(1, CInt(PlanEx_Main.DiPla_Index))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Speichern_Pruefungen_P26_P29_P31_P32_VerhindernDasSchreiben()
+        ImDienstplan(
+            Sub(f8)
+                Dim Datei = Beispiel()
+                Einlesen(f8, Datei)
+                File.Delete(Datei)
+                ' P26: D→B and then B→D block each other
+                PlanEx_Main.DiPla_StartGleis(3) = 1 : PlanEx_Main.DiPla_ZielGleise(3, 0) = 3
+                Programm.Klicken(f8, "PictureBox3")
+                PlanEx_Main.DiPla_StartGleis(3) = 5 : PlanEx_Main.DiPla_ZielGleise(3, 0) = 1
+                ' P29: the first target D a head track, the second F not
+                PlanEx_Main.GlAnl_GleisSymbol(7, 3) = 3
+                Programm.Klicken(f8, "PictureBox3")
+                PlanEx_Main.GlAnl_GleisSymbol(7, 3) = 12
+                ' P31: a start on a head track (A) that no line has as target
+                PlanEx_Main.GlAnl_GleisSymbol(1, 3) = 3
+                Programm.Klicken(f8, "PictureBox3")
+                PlanEx_Main.GlAnl_GleisSymbol(1, 3) = 0
+                ' P32: D→B with reversal, F→B without, same trains
+                PlanEx_Main.DiPla_RichtUmkehr(2) = True
+                Programm.Klicken(f8, "PictureBox3")
+                Assert.Equal({"A-F08-P2401", "E-F08-P2402", "E-F08-P2403", "E-F08-P2404"}, Programm.Meldungen.ToArray())
+                Assert.False(File.Exists(Datei))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RoutenSuche_ZweiterWegWeicheVorschreibenUndVerlegen_Abweisungen()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Zelle(f8, 7, 3, MouseButtons.Right)     ' Adresse verlegen nur ohne Dienstplan
+                Programm.MeldungsAntwort("F-F08-P4001") = 1
+                Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
+                Zelle(f8, 1, 3, MouseButtons.Right)     ' Endgleis: Adresse nicht verlegbar
+                Zelle(f8, 2, 3, MouseButtons.Right)     ' keine Adresse
+                Zelle(f8, 3, 3)
+                Zelle(f8, 7, 3)                         ' C → D über die Weiche (5,3) gerade
+                Assert.Equal({4, 5, 6}, Enumerable.Range(0, 3).Select(Function(i) CInt(PlanEx_Main.DiPla_Weg_X(0, 0, i))))
+                Assert.Equal("M"c, PlanEx_Main.DiPla_Weg_W(0, 0, 1))
+                Programm.Klicken(f8, "Button7")         ' 2.Weg: es gibt nur den einen
+                Assert.False(PlanEx_Main.DiPla_ZweitWeg(0))
+                Zelle(f8, 5, 3)                         ' Weiche abzweigend vorschreiben: D unerreichbar
+                Assert.Equal(255, CInt(PlanEx_Main.DiPla_ZielGleise(0, 0)))
+                Programm.Klicken(f8, "Button6")
+                Zelle(f8, 1, 3)
+                Zelle(f8, 13, 3)                        ' A → B: C liegt als Adresse im Weg
+                Assert.Equal({"E-F08-PB812", "F-F08-P4001", "E-F08-PB815", "E-F08-PB814", "E-F08-P1700", "A-F08-P11F4", "A-F08-P11F3"}, Programm.Meldungen.ToArray())
+                Assert.Equal(0, CInt(PlanEx_Main.DiPla_Index))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HilfeUndLinks_StartenLeserUndBrowser()
+        ImDienstplan(
+            Sub(f8)
+                Dim Protokoll = Path.Combine(Path.GetTempPath(), "plx271-dienstplan-aufrufe.txt")
+                Dim Skript = Path.Combine(Path.GetTempPath(), "plx271-dienstplan-aufruf.sh")
+                File.WriteAllText(Skript, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & Protokoll & """" & vbLf)
+                Process.Start("chmod", "+x " & Skript).WaitForExit()
+                File.Delete(Protokoll)
+                PlanEx_Main.Pfad_PDF = Skript
+                PlanEx_Main.Pfad_DarkTr = Skript
+                For Each Menue In {"KurzanleitungToolStripMenuItem", "HandbuchToolStripMenuItem", "TechnicalManualToolStripMenuItem", "DemoAnlagenToolStripMenuItem", "DarkTrainToolStripMenuItem"}
+                    Programm.Klicken(f8, Menue)
+                Next
+                For i = 1 To 50
+                    If File.Exists(Protokoll) AndAlso File.ReadAllLines(Protokoll).Length >= 5 Then Exit For
+                    Threading.Thread.Sleep(100)
+                Next
+                Assert.Equal({"", "PlanEx20.pdf", "PlanExDemoAnl20.pdf", "PlanExKuAnGes20.pdf", "PlanExTeMa20.pdf"},
+                             File.ReadAllLines(Protokoll).Select(Function(z) Path.GetFileName(z)).OrderBy(Function(z) z, StringComparer.Ordinal))
             End Sub)
     End Sub
 

@@ -492,6 +492,12 @@ Public Class EditorTests
                 Antwort(Of Form2_EditNeu)(
                     Sub(d)
                         Programm.Steuerelement(Of TextBox)(d, "TextBox1").Text = "Bahnhof"
+                        Programm.Steuerelement(Of TextBox)(d, "TextBox9").Text = "Gleis Holz"
+                        Programm.Klicken(d, "Button4")
+                        Programm.Steuerelement(Of TextBox)(d, "TextBox3").Text = "1,25"
+                        Programm.Steuerelement(Of RadioButton)(d, "RadioButton5").Checked = True
+                        Dim Signal = Programm.Steuerelement(Of ComboBox)(d, "ComboBox2")
+                        Signal.SelectedIndex = Signal.Items.IndexOf("HP012_Licht")
                         Programm.Klicken(d, "Button1")
                     End Sub)
                 Programm.Klicken(f, "NeuePlanExAnlageToolStripMenuItem")
@@ -499,7 +505,12 @@ Public Class EditorTests
                 Assert.Equal("Bahnhof", PlanEx_Main.GlAnl_Name)
                 Assert.Equal("Bahnhof", Text(f, "GroupBox4"))
                 Assert.Equal(255, CInt(PlanEx_Main.GlAnl_GleisSymbol(10, 10)))
+                Assert.StartsWith("Gleis Holzschwellen", PlanEx_Main.GlAnl_Stil)
+                Assert.Equal("102", PlanEx_Main.GlAnl_StilId.Trim)
                 Assert.Equal(PlanEx_Main.GlAnl_Stil, Text(f, "TextBox8"))
+                Assert.Equal(125, CInt(PlanEx_Main.GlAnl_GlHoehe))
+                Assert.Equal(1, CInt(PlanEx_Main.BauAuspraegung))
+                Assert.Equal("HP012_Licht", PlanEx_Main.SigName_E)
                 Assert.False(PlanEx_Main.KzSymbolFehler)
             End Sub)
     End Sub
@@ -538,13 +549,24 @@ Public Class EditorTests
             End Sub)
     End Sub
 
-    ''' <summary>Rechnen checks the geometry with P95; Vorschlagen finds values P95 accepts; Grundstellung and Abbruch.</summary>
+    ''' <summary>
+    ''' The plan-square tab; Rechnen checks the geometry with P95, Vorschlagen finds values P95
+    ''' accepts; Grundstellung and Abbruch.
+    ''' </summary>
     <Fact>
     Public Sub N5_RechnenVorschlagenGrundstellungAbbruch()
         ImEditor(
             Sub(f)
                 Antwort(Of Form2_EditNeu)(
                     Sub(d)
+                        ' plan-square tab: the angle for a wished square length of 30 m
+                        Programm.Steuerelement(Of RadioButton)(d, "RadioButton2").Checked = True
+                        Programm.Steuerelement(Of TextBox)(d, "TextBox13").Text = "30"
+                        Pruefen(d, "TextBox13")
+                        Programm.Klicken(d, "Button10")
+                        Dim a = CDbl(Form2_EditNeu.Gleis_Abstand)
+                        Assert.Equal(Math.Asin(a / Math.Sqrt(900 + a * a)) * 180 / Math.PI, CDbl(Text(d, "TextBox15")), 3)
+
                         Dim Abstand = Programm.Steuerelement(Of TextBox)(d, "TextBox10")
                         GetType(Form2_EditNeu).GetMethod("TextBox10_Enter", Alle).Invoke(d, {Abstand, EventArgs.Empty})
                         Programm.Klicken(d, "Button5")
@@ -649,7 +671,7 @@ Public Class EditorTests
     <InlineData(1, "0:10,10 0:11,10 0:12,10 14:11,12")>
     <InlineData(2, "0:10,10")>
     <InlineData(4, "2:10,0")>
-    <InlineData(6, "2:0,10")>
+    <InlineData(6, "3:0,10")>
     <InlineData(8, "0:10,10 2:11,10 0:12,10")>
     <InlineData(9, "3/2:10,10 2:11,10")>
     <InlineData(10, "14:10,10 14:11,10")>

@@ -104,12 +104,12 @@ Public Class ExportTests
         Return Path.Combine(Programm.EEP, "Blocks", "Track_objects_Track", "PlanEx_Anlagen", "Beispiel")
     End Function
 
-    ''' <summary>The contact table as P53 reads it from Kontakt= records (index 1..Tak_Index).</summary>
-    Private Shared Function Kontakte() As List(Of String)
+    ''' <summary>The contact table 0..Bis; the file keeps the position in the track to 2 decimals.</summary>
+    Private Shared Function Kontakte(Bis As Integer) As List(Of String)
         Dim Liste As New List(Of String)
-        For i = 1 To PlanEx_Main.Tak_Index
+        For i = 0 To Bis
             Liste.Add(String.Join("|", PlanEx_Main.Tak_Typ(i), PlanEx_Main.Tak_ZielTyp(i), PlanEx_Main.Tak_ZielNr(i), PlanEx_Main.Tak_ZielAdresse(i),
-                                  PlanEx_Main.Tak_KontaktAdresseTyp(i), PlanEx_Main.Tak_KontaktAdresse(i), PlanEx_Main.Tak_AdrInGleis(i),
+                                  PlanEx_Main.Tak_KontaktAdresseTyp(i), PlanEx_Main.Tak_KontaktAdresse(i), PlanEx_Main.Tak_AdrInGleis(i).ToString("0.00"),
                                   PlanEx_Main.Tak_Funktion(i), PlanEx_Main.Tak_AnfangOderEnde(i), PlanEx_Main.Tak_Verzoegerung(i)))
         Next
         Return Liste
@@ -152,11 +152,12 @@ Public Class ExportTests
                 ' the layout file is rewritten with contacts and lanterns; P53 reads the contacts back unchanged
                 Dim Anlage = File.ReadAllLines(PlanEx_Main.GlAnl_PfadName)
                 Assert.Contains(Anlage, Function(z) z.StartsWith("LaterneNr="))
-                Dim Geschrieben = Kontakte()
+                ' the export counts its contacts in Tak_Index (0..Tak_Index-1); P53 leaves the last Nr there
+                Dim Geschrieben = Kontakte(PlanEx_Main.Tak_Index - 1)
                 Assert.Equal(Anlage.Count(Function(z) z.StartsWith("Kontakt=")), Geschrieben.Count)
                 DateiWaehlen(Programm.Steuerelement(Of FileDialog)(f, "OpenFileDialog1"), PlanEx_Main.GlAnl_PfadName)
                 Programm.Klicken(f, "PlanExAnlageEinlesenToolStripMenuItem")
-                Assert.Equal(Geschrieben, Kontakte())
+                Assert.Equal(Geschrieben, Kontakte(PlanEx_Main.Tak_Index))
                 Assert.Empty(Programm.Meldungen)
             End Sub)
     End Sub
@@ -181,6 +182,112 @@ Public Class ExportTests
                     ' contacts and the rewritten layout file come only with BauAuspraegung 0
                     Assert.False(File.Exists(Anlage))
                 Next
+            End Sub)
+    End Sub
+
+    ''' <summary>The start/target pairs of the GBS switch routes the last export found.</summary>
+    Private Shared Function GbsStrassen() As List(Of String)
+        Dim Liste As New List(Of String)
+        For i = 0 To PlanEx_Main.GBS_WeiStra_Ind - 1
+            If PlanEx_Main.GBS_WeiStra_Start(i) <> 255 Then Liste.Add(PlanEx_Main.GBS_WeiStra_Start(i) & "-" & PlanEx_Main.GBS_WeiStra_Ziel(i))
+        Next
+        Return Liste
+    End Function
+
+    <Fact>
+    Public Sub Export_MitGbs_GbsBlockUndPlan_DanachAnzeigenUndAusschlussBeimNaechstenExport()
+        Dienstplan(
+            Sub(f)
+                BeispielLaden(f)
+                ' a GBS licence makes the start build the GBS symbol table
+                PlanEx_Main.P47_GBS_SymbolTabelleAufbauen(False)
+                PlanEx_Main.BauAuspraegung = 0
+                Programm.Dialog(Of Form29)(
+                    Sub(d)
+                        Programm.Steuerelement(Of RadioButton)(d, "RadioButton1").Checked = True
+                        Programm.Klicken(d, "Button1")
+                    End Sub)
+                Dim Liste = Exportieren(f)
+                Assert.Empty(Programm.Meldungen)
+                Assert.True(PlanEx_Main.GBS_Gewuenscht)
+                Dim Gbs = Path.Combine(Programm.EEP, "Blocks", "Track_objects_waterway", "PlanEx_GBS", "Beispiel", "Beispiel_GBS.bl9")
+                Assert.True(File.Exists(Gbs))
+                Assert.EndsWith("PlanEx_GBS\Beispiel\ Beispiel_GBS.bl9", Liste.Last())
+                Dim Kopfdaten = Kopf(Gbs)
+                Assert.Equal({9, Kopfdaten(5), 0}, {Kopfdaten(0), Kopfdaten(4), Kopfdaten(6)})
+                Dim Anlage = File.ReadAllLines(PlanEx_Main.GlAnl_PfadName)
+                Assert.Contains("GBSGewuenscht=J", Anlage)
+                Assert.Contains(Anlage, Function(z) z.StartsWith("GBSPlan="))
+
+                ' after the export: node and conflict displays, control sections (Form34), GBS routes (Form36)
+                Assert.NotEqual("------------", PlanEx_Main.GlAnl_Knoten(5, 3))
+                Programm.Klicken(f, "Button3")
+                Programm.Klicken(f, "Button15")
+                Dim Groesse As Drawing.Size
+                Programm.DialogSchliessen(Of Form34)(Sub(d) Groesse = Programm.Steuerelement(Of PictureBox)(d, "PictureBox1").Size)
+                Programm.Klicken(f, "SteuerStreckenAnzeigenToolStripMenuItem")
+                Assert.Equal(New Drawing.Size((Form33.SteuStr_X_High + 1) * 35, (Form33.SteuStr_Y_High + 1) * 35), Groesse)
+                Dim Vorher = GbsStrassen()
+                Assert.NotEmpty(Vorher)
+                Dim Zeilen = 0
+                PlanEx_Main.AllgWeiAus_Ind = 0
+                Programm.DialogSchliessen(Of Form36)(
+                    Sub(d)
+                        Dim Lv = Programm.Steuerelement(Of ListView)(d, "ListView1")
+                        Zeilen = Lv.Items.Count
+                        Lv.Items(0).Focused = True
+                        Lv.Items(0).Selected = True
+                        Programm.Klicken(d, "Button2")
+                    End Sub)
+                Programm.Klicken(f, "GBSWeichenstraßenToolStripMenuItem")
+                Assert.Equal(Vorher.Count, Zeilen)
+                Assert.Empty(Programm.Meldungen)
+
+                ' the next export (Form29 asks again) leaves the excluded route out (P68C)
+                Programm.Dialog(Of Form29)(Sub(d) Programm.Klicken(d, "Button1"))
+                Exportieren(f)
+                Assert.Equal(Vorher.Skip(1), GbsStrassen())
+                PlanEx_Main.AllgWeiAus_Ind = 0
+            End Sub, Gbs:=True)
+    End Sub
+
+    <Fact>
+    Public Sub Export_Pruefungen_EinfahrtOhneAusfahrt_KopfgleisAmTrenngleis_WiderspruchInForm27()
+        Dienstplan(
+            Sub(f)
+                Dim Export = False
+                Programm.Dialog(Of Form33)(Sub(d) Export = True)
+                ' lines 3 and 4 removed: targets D and F are entered but never left (P33); "Nein" stops
+                BeispielLaden(f)
+                PlanEx_Main.DiPla_Index = 2
+                Programm.MeldungsAntwort("W-F08-P0205") = 2
+                Programm.Klicken(f, "GroupBox2")
+                Assert.Equal({"W-F08-P0205"}, Programm.Meldungen)
+                ' an end track (symbol 3) open towards a separator (13): Form33 stops before any block (P89)
+                Programm.Meldungen.Clear()
+                BeispielLaden(f)
+                PlanEx_Main.GlAnl_GleisSymbol(12, 3) = 3 : PlanEx_Main.GlAnl_Ausrichtung(12, 3) = 2
+                PlanEx_Main.GlAnl_GleisSymbol(13, 3) = 13
+                If Directory.Exists(Bloecke()) Then Directory.Delete(Bloecke(), True)
+                Programm.Klicken(f, "GroupBox2")
+                Assert.Equal({"E-F33-P0101"}, Programm.Meldungen)
+                Assert.False(Directory.Exists(Bloecke()))
+                ' two lines from the same start for all trains contradict each other (P71): Form27 lists them
+                Programm.Meldungen.Clear()
+                BeispielLaden(f)
+                PlanEx_Main.DiPla_StartGleis(3) = PlanEx_Main.DiPla_StartGleis(2)
+                Dim Zeilen As New List(Of String)
+                Programm.DialogSchliessen(Of Form27)(
+                    Sub(d)
+                        For Each Eintrag As ListViewItem In Programm.Steuerelement(Of ListView)(d, "ListView1").Items
+                            Zeilen.Add(Eintrag.Text & "/" & Eintrag.SubItems(2).Text)
+                        Next
+                    End Sub)
+                Programm.Klicken(f, "GroupBox2")
+                Assert.Equal({"3/4"}, Zeilen)
+                Assert.False(Programm.Steuerelement(Of GroupBox)(f, "GroupBox2").Enabled)
+                Assert.False(Export)
+                Assert.Empty(Programm.Meldungen)
             End Sub)
     End Sub
 
@@ -219,6 +326,9 @@ Public Class ExportTests
             Sub()
                 Programm.Zuruecksetzen()
                 ' one GBS route from track 30 ('e') to track 2 ('C') over one switch step
+                ' the route tables as the export leaves them (P68); restored afterwards
+                Dim Alt = {PlanEx_Main.GBS_WeiStra_Start, PlanEx_Main.GBS_WeiStra_Ziel, PlanEx_Main.GBS_WeiStep_X, PlanEx_Main.GBS_WeiStep_Y}
+                Dim AltErst = PlanEx_Main.GBS_WeiStra_ErstStep, AltDim = PlanEx_Main.GBS_WeiStep_Dim
                 PlanEx_Main.GBS_WeiStra_Start = New Byte(0) {} : PlanEx_Main.GBS_WeiStra_Ziel = New Byte(0) {}
                 PlanEx_Main.GBS_WeiStra_ErstStep = New Short(0) {}
                 PlanEx_Main.GBS_WeiStep_X = New Byte(2) {} : PlanEx_Main.GBS_WeiStep_Y = New Byte(2) {}
@@ -249,6 +359,9 @@ Public Class ExportTests
                 End Using
                 PlanEx_Main.AllgWeiAus_Ind = 0
                 PlanEx_Main.GBS_WeiStra_Ind = 0
+                PlanEx_Main.GBS_WeiStra_Start = Alt(0) : PlanEx_Main.GBS_WeiStra_Ziel = Alt(1)
+                PlanEx_Main.GBS_WeiStep_X = Alt(2) : PlanEx_Main.GBS_WeiStep_Y = Alt(3)
+                PlanEx_Main.GBS_WeiStra_ErstStep = AltErst : PlanEx_Main.GBS_WeiStep_Dim = AltDim
             End Sub)
     End Sub
 
