@@ -778,6 +778,9 @@ Lab_181_P35_Tueftle:
         Me.Refresh()
 
         ' Dialog-Formular anzeigen.
+        ' Form33 reports a failed export in PlanEx_Main.KzFehler, read below: a flag left from an
+        ' earlier message must not count.
+        PlanEx_Main.KzFehler = False
         Dim U_Dialog As Form33
         U_Dialog = New Form33
 

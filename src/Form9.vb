@@ -150,6 +150,7 @@ Public Class Form9
         RadioButton4.Checked = True         ' ohne Richtungs-Umkehr
         RadioButton6.Checked = True         ' ohne Priorität
         PlanEx_Main.DiPla_RoutenFilter(PlanEx_Main.DiPla_Index) = False
+        PlanEx_Main.DiPla_StartZiel_OK = False              ' erst die fehlerfreie Übernahme (Button3) bestätigt die Zeile
         PlanEx_Main.DiPla_KzSoundH(PlanEx_Main.DiPla_Index) = False         ' ohne Sound-Funktion
         PlanEx_Main.DiPla_KzSoundF(PlanEx_Main.DiPla_Index) = False         ' ohne Sound-Funktion
         ' Verzoegerung is set alongside, because TextBox1_Validating only runs once the box loses
@@ -888,7 +889,7 @@ Eintragen:
             PlanEx_Main.DiPla_StartZiel_OK = True
         End If
         ' Only the path without any error sets DiPla_StartZiel_OK to True. After a speed or signal
-        ' error it is left as it was.
+        ' error it stays False, as Form9_Load set it.
         GoTo Weiter
 ' Only this message carries an insert, the signal number in Fehl_Inserts(0), hence Fehl_Detail
 ' True.

@@ -29,6 +29,8 @@ Partial Public Class PlanEx_Main
         ' Plans left over from a previous layout are cleared first, so nothing from the old layout
         ' mixes with the file being read.
         P55_DienstPlanLoeschen(True)
+        ' The lamp records (LaterneNr) are counted afresh for each file read.
+        Lat_Ind = 0
         KzRel1X_Anlage = False
         ExportErfolgt = False
         Sr = File.OpenText(P53_AnlaName)

@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Xml.Linq
 
 ''' <summary>
 ''' Automatik (Form12_Automatic and its dialogs): the rules the build rests on, through the form's
@@ -200,8 +201,8 @@ Public Class AutomatikTests
     End Sub
 
     ''' <summary>A2 as the user does it: Button2 and the stand-in EEP layout.</summary>
-    Private Shared Sub EEPAnlageWaehlen(F12 As Form12_Automatic, Name As String)
-        DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage(Name))
+    Private Shared Sub EEPAnlageWaehlen(F12 As Form12_Automatic, Anlage As String)
+        DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), Anlage)
         Programm.Klicken(F12, "Button2")
     End Sub
 
@@ -218,14 +219,15 @@ Public Class AutomatikTests
                 For Each Einstieg In {"Button1", "AnlageEinlesenToolStripMenuItem"}
                     Setzen(F12, "GBS_HoeheOben", 0.0F)
                     PlanLaden(F12, Einstieg)
-                    Assert.Equal("Schaltplan der Anlage " & Plan, Programm.Steuerelement(Of GroupBox)(F12, "GroupBox4").Text)
+                    Assert.Equal("Schaltplan der Anlage Beispiel", Programm.Steuerelement(Of GroupBox)(F12, "GroupBox4").Text)
                     Assert.True(Programm.Steuerelement(Of Boolean)(F12, "KzAusricht"))
                     Assert.Equal((PlanEx_Main.GBS_AnzZeilen + 2) * 173.20508F + PlanEx_Main.GBS_Hoehe, Programm.Steuerelement(Of Single)(F12, "GBS_HoeheOben"))
                     Zeilen.Add(String.Join(";", Programm.Steuerelement(Of ListView)(F12, "ListView1").Items.Cast(Of ListViewItem).Select(
-                        Function(z) String.Join(" ", z.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))))
+                        Function(z) String.Join(" ", z.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text.Replace(vbNullChar, ""))))))
                 Next
-                File.WriteAllText("/tmp/hau-explore/zeilen.txt", Zeilen(0))
-                Assert.Equal("x", Zeilen(0))
+                ' one row per line with one target; line 2 (C to D or F) with a summary row and a row per target
+                Assert.Equal("001 A C 1 ***** nein 5 nein ;002 C  1 ***** nein 5 nein siehe Ziel-Zeilen;002 C D       2(M);" &
+                             "002 C F       2(S);003 D B 1 ***** nein 5 nein ;004 F B 1 ***** nein 5 nein ", Zeilen(0))
                 Assert.Equal(Zeilen(0), Zeilen(1))
                 Assert.Empty(Programm.Meldungen)
             End Sub)
@@ -286,20 +288,116 @@ Public Class AutomatikTests
             End Sub)
     End Sub
 
+    ''' <summary>A1, A2 and A7 as the user does them: the sample layout, the stand-in EEP layout, the green button.</summary>
+    Private Shared Sub Einbauen(F12 As Form12_Automatic)
+        PlanLaden(F12)
+        EEPAnlageWaehlen(F12, EEPAnlage("Beispiel"))
+        ' behind the licence the build runs as without the test switch (P96 included)
+        PlanEx_Main.sTest = False
+        Programm.Klicken(F12, "Button5")
+    End Sub
+
     <Fact>
-    Public Sub A7_AutomatikEinbauen_SchreibtDieNeueAnlage()
-        Dim Neu = ""
+    Public Sub A7_Einbauen_SchreibtKontakteSignaleUndSchaltautoInDieNeueAnlage()
         Automatik(
             Sub(Haupt, F12)
+                ' the EEP layout lies in a folder with a dot in its name
+                Dim Ordner = Path.Combine(Programm.EEP, "Anlagen", "EEP7.2")
+                Directory.CreateDirectory(Ordner)
+                File.Copy(EEPAnlage("Beispiel"), Path.Combine(Ordner, "Beispiel.anl3"), True)
                 PlanLaden(F12)
-                EEPAnlageWaehlen(F12, "Beispiel")
+                ' align the plan: address A (track 1) to 150.5 m / 210 m
+                ImDialog(Of Form17)(
+                    Sub(f)
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = "150,5"
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "210"
+                        Programm.Klicken(f, "Button1")
+                    End Sub)
+                Programm.Klicken(F12, "Button7")
+                EEPAnlageWaehlen(F12, Path.Combine(Ordner, "Beispiel.anl3"))
+                Dim Pause = False
+                Programm.Dialog(Of Form18)(Sub(f) Pause = True)
                 PlanEx_Main.sTest = False
                 Programm.Klicken(F12, "Button5")
-                Neu = EEPAnlage("Beispiel_Neu")
-                File.WriteAllText("/tmp/hau-explore/meldungen.txt", String.Join(vbLf, Programm.Meldungen))
-                If File.Exists(Neu) Then File.Copy(Neu, "/tmp/hau-explore/Beispiel_Neu.anl3", True)
+                Assert.Empty(Programm.Meldungen)
+                Assert.True(Pause)
                 Assert.False(F12.Visible)
+
+                Dim Neu = XDocument.Load(Path.Combine(Ordner, "Beispiel_Neu.anl3"))
+                Dim Gleise = Neu.Descendants("Gleis").ToList()
+                ' the two version-stamp tracks are taken out
+                Assert.Equal(173, Gleise.Count)
+                ' track 1: the user's style and height, moved to the aligned position
+                Dim Pos = Gleise(0).Descendants("Vektor").First(Function(v) v.Value = "Pos")
+                Assert.Equal({"100", "15050", "21000", "60"}, {CStr(Gleise(0).@stil), Pos.@x, Pos.@y, Pos.@z})
+                ' contact targets are numbered on from the highest in the input (33)
+                Dim Ziele = Neu.Descendants("KontaktZiel").Select(Function(k) CInt(k.Value)).
+                    Concat(Neu.Descendants("Kontakt").Select(Function(k) CInt(k.@KontaktZiel))).ToList()
+                Assert.Equal(61, Ziele.Max())
+                Assert.DoesNotContain(Ziele, Function(z) z = 0)
+                Assert.Equal(Enumerable.Range(34, 28), Neu.Descendants("Kontakt").Select(Function(k) CInt(k.@KontaktZiel)).Distinct().OrderBy(Function(z) z))
+                ' a switch condition (control switch 2, Key_Id 36, "right") and its signal
+                Assert.Contains(Neu.Descendants("Kontakt"), Function(k) k.@SignalData = "65572")
+                Assert.Contains(Neu.Descendants("Meldung"), Function(m) m.@Key_Id = "36" AndAlso m.Element("KontaktZiel").Value = "56")
+                ' the lamp of track 3 ("V")
+                Assert.Equal("3", CStr(Gleise(2).Element("Weiche").@data))
+                ' the switching car on control track 48, numbered after "#SchaltAuto;002"
+                Dim Auto = Neu.Descendants("Zugverband").Last()
+                Assert.Equal({"#SchaltAuto;003", "5", "79"}, {CStr(Auto.@name), Auto.@ZugID, Auto.Element("Gleisort").@gleisID})
+                ' Options keep their sounds and the element after them stays
+                Assert.Equal({"Options", "Kamera"}, Neu.Root.Elements().Skip(4).Select(Function(e) e.Name.LocalName))
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A8_KontakteErmitteln_ListetDieKontakteEinerKeyId()
+        Automatik(
+            Sub(Haupt, F12)
+                EEPAnlageWaehlen(F12, EEPAnlage("Beispiel_Neu"))
+                Dim Liste As New List(Of String)
+                ImDialog(Of Form19)(
+                    Sub(f)
+                        For Each Eingabe In {"x", "999", "4", "36"}
+                            Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = Eingabe
+                            Programm.Klicken(f, "Button1")
+                        Next
+                        Liste.Add(Programm.Steuerelement(Of Label)(f, "Label2").Text)
+                        Liste.AddRange(Programm.Steuerelement(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).
+                                       Select(Function(z) z.Text & "/" & z.SubItems(1).Text))
+                        Programm.Klicken(f, "Button2")
+                    End Sub)
+                Programm.Klicken(F12, "KontakteErmittelnToolStripMenuItem")
+                Assert.Equal({"E-F19-P9900", "H-F19-P9901", "H-F19-P9902"}, Programm.Meldungen)
+                Assert.Equal({"Kontaktziel-Nr.: 56", "5/2862", "83/100", "122/100"}, Liste)
+            End Sub, Vorher:=Sub(h) Oeffnen(h, Sub(hh, f) Einbauen(f)))
+    End Sub
+
+    <Fact>
+    Public Sub A9_AnmeldeKontakte_NachDemEinbauImNaechstenAufruf()
+        Automatik(
+            Sub(Haupt, F12)
+                Dim Zeilen As New List(Of String)
+                ImDialog(Of Form26)(
+                    Sub(f)
+                        Zeilen.AddRange(Programm.Steuerelement(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).
+                                        Select(Function(z) String.Join(" ", z.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))))
+                        Programm.Klicken(f, "Button1")
+                    End Sub)
+                Programm.Klicken(F12, "InfoZuDenAnmeldeKontaktenToolStripMenuItem")
+                Assert.Equal({"A Rufname XAEJN001"}, Zeilen)
+            End Sub,
+            Vorher:=Sub(h) Oeffnen(h,
+                Sub(hh, f)
+                    ' before a build the info only beeps
+                    Programm.Klicken(f, "InfoZuDenAnmeldeKontaktenToolStripMenuItem")
+                    PlanLaden(f)
+                    ' the contact of line A that registers the train by its name (filter "AI$")
+                    PlanEx_Main.Tak_Filter(14) = "AI$XAEJN001"
+                    EEPAnlageWaehlen(f, EEPAnlage("Beispiel"))
+                    PlanEx_Main.sTest = False
+                    Programm.Klicken(f, "Button5")
+                    Assert.Empty(Programm.Meldungen)
+                End Sub))
     End Sub
 
     <Fact>

@@ -272,8 +272,13 @@ Public Class DienstplanTests
                 Einlesen(f8, Beispiel())
                 Antwort(Of Form15)(
                     Sub(f)
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = "a"
+                        Programm.Klicken(f, "Button1")
                         Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = "9"
                         Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "1"
+                        Programm.Klicken(f, "Button1")
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = "1"
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "9"
                         Programm.Klicken(f, "Button1")
                         Programm.Steuerelement(Of TextBox)(f, "TextBox1").Text = "2"
                         Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "2"
@@ -283,7 +288,7 @@ Public Class DienstplanTests
                         Programm.Klicken(f, "Button1")
                     End Sub)
                 Programm.Klicken(f8, "PictureBox10")
-                Assert.Equal({"E-F15-TB101", "E-F15-BU101"}, Programm.Meldungen.ToArray())
+                Assert.Equal({"E-F15-P0101", "E-F15-TB101", "E-F15-TB102", "E-F15-BU101"}, Programm.Meldungen.ToArray())
                 Assert.Equal({2, 3, 0, 5}, Starts())
                 Assert.Equal(2, CInt(PlanEx_Main.DiPla_ZielGleise(2, 0)))
                 Assert.Equal(4, CInt(PlanEx_Main.DiPla_Index))
@@ -476,7 +481,11 @@ Public Class DienstplanTests
                     Assert.True(PlanEx_Main.StaZi_GBS_Ausschluss(0))
                     Zelle(f8, 1, 3)                     ' und wieder zugelassen
                     Assert.False(PlanEx_Main.StaZi_GBS_Ausschluss(0))
+                    Zelle(f8, 1, 3)
                     Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")
+                    Programm.Klicken(f8, "PictureBox3")  ' speichern und wieder einlesen: der Ausschluss bleibt
+                    Einlesen(f8, Path.Combine(Application.StartupPath, "Anlagen_20", "Beispiel.plx"))
+                    Assert.True(PlanEx_Main.StaZi_GBS_Ausschluss(0))
                     Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")
                     Assert.True(PlanEx_Main.GlAnl_GBS_DiPlaAnalogie)
                 End Sub)
@@ -518,25 +527,35 @@ Public Class DienstplanTests
                 Programm.MeldungsAntwort("F-F08-P4001") = 1
                 Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
                 Programm.Meldungen.Clear()
+                ' A → C: first without any feature, then all features
                 Zelle(f8, 1, 3)
-                Zelle(f8, 3, 3)                         ' A → C
-                For Each Geschwindigkeit In {"500", "x", "0"}
+                Zelle(f8, 3, 3)
+                Antwort(Of Form9)(
+                    Sub(f9)
+                        Programm.Klicken(f9, "Button3")
+                        For Each Knopf In {"Button4", "Button5", "Button6", "Button3"}
+                            Programm.Klicken(f9, Knopf)
+                        Next
+                    End Sub)
+                Programm.Klicken(f8, "Button4")
+                Assert.Equal(1, CInt(PlanEx_Main.DiPla_Index))
+                ' C → D with a speed above 400, then one that is no number: the line is not taken
+                Zelle(f8, 3, 3)
+                Zelle(f8, 7, 3)
+                For Each Geschwindigkeit In {"500", "x"}
                     Dim Kmh = Geschwindigkeit
                     Antwort(Of Form9)(
                         Sub(f9)
-                            If Kmh = "500" Then Programm.Klicken(f9, "Button3") ' no feature chosen yet
-                            For Each Knopf In {"Button4", "Button5", "Button6"}
-                                Programm.Klicken(f9, Knopf)
-                            Next
                             Programm.Steuerelement(Of TextBox)(f9, "TextBox8").Text = Kmh
                             Programm.Klicken(f9, "Button3")
                         End Sub)
                     Programm.Klicken(f8, "Button4")
+                    Assert.Equal(1, CInt(PlanEx_Main.DiPla_Index))
                 Next
                 Assert.Equal({"E-F09-B0301", "E-F09-BU38C", "E-F09-BU38B"}, Programm.Meldungen.ToArray())
-                Assert.Equal(1, CInt(PlanEx_Main.DiPla_Index))
-                ' the same start, target and trains once more: P71 finds the contradiction
+                ' A → C once more with the same trains: P71 finds the contradiction
                 Programm.Meldungen.Clear()
+                Programm.Klicken(f8, "Button6")
                 Zelle(f8, 1, 3)
                 Zelle(f8, 3, 3)
                 DetailsBestaetigen()

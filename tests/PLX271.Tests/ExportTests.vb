@@ -29,6 +29,7 @@ Public Class ExportTests
                 Dim Fehler As Exception = Nothing
                 Try
                     PlanEx_Main.GBS_Verfuegbar = Gbs
+                    PlanEx_Main.GBS_Gewuenscht = False
                     Dim Geoeffnet = False
                     ' The window's work runs after the watcher's answer has returned, so the
                     ' watcher can answer the dialogs it opens.
@@ -52,6 +53,7 @@ Public Class ExportTests
                     Assert.True(Geoeffnet)
                 Finally
                     PlanEx_Main.GBS_Verfuegbar = False
+                    PlanEx_Main.GBS_Gewuenscht = False
                     If Not Haupt.IsDisposed Then Haupt.Close()
                     PlanEx_Main.sTest = False
                     Programm.Schluesseldatei(Nothing)
@@ -75,9 +77,14 @@ Public Class ExportTests
         Uhr.Start()
     End Sub
 
-    ''' <summary>Loads the sample layout with its duty plan through the window's Datei menu.</summary>
+    ''' <summary>
+    ''' Loads the sample layout with its duty plan through the window's Datei menu, from the
+    ''' program's layout folder (where an export rewrites it).
+    ''' </summary>
     Private Shared Sub BeispielLaden(f As Form8_DienstPlan)
-        DateiWaehlen(Programm.Steuerelement(Of FileDialog)(f, "OpenFileDialog1"), Path.Combine(Application.StartupPath, "Daten", "Beispiel.plx"))
+        Dim Anlage = Path.Combine(Application.StartupPath, "Anlagen_20", "Beispiel.plx")
+        File.Copy(Path.Combine(Application.StartupPath, "Daten", "Beispiel.plx"), Anlage, True)
+        DateiWaehlen(Programm.Steuerelement(Of FileDialog)(f, "OpenFileDialog1"), Anlage)
         Programm.Klicken(f, "PlanExAnlageEinlesenToolStripMenuItem")
         Assert.Equal("Beispiel", PlanEx_Main.GlAnl_Name)
         Assert.Equal(4, PlanEx_Main.DiPla_Index)
@@ -163,7 +170,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub Export_Bau1UndBau2_Bau1OhneKontakte_Bau2NurGleisbloecke()
+    Public Sub Export_Bau1UndBau2_Bau1OhneKontakte_Bau2NurGleisbloecke_TrenngleisTeiltBloecke()
         Dienstplan(
             Sub(f)
                 BeispielLaden(f)
@@ -182,6 +189,20 @@ Public Class ExportTests
                     ' contacts and the rewritten layout file come only with BauAuspraegung 0
                     Assert.False(File.Exists(Anlage))
                 Next
+                ' block split: a separator (13) ends a block at its column, the next block starts after it
+                PlanEx_Main.GlAnl_GleisSymbol(14, 3) = 13 : PlanEx_Main.GlAnl_Ausrichtung(14, 3) = 0
+                PlanEx_Main.GlAnl_GleisSymbol(15, 3) = 0 : PlanEx_Main.GlAnl_Ausrichtung(15, 3) = 0
+                PlanEx_Main.Glx_High = 15
+                PlanEx_Main.P61_EinzelGleisNumerierung()
+                Directory.Delete(Bloecke(), True)
+                Exportieren(f)
+                Assert.Equal({"Beispiel_01.bl6", "Beispiel_02.bl6"}, Directory.GetFiles(Bloecke()).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d))
+                Dim Erster = Kopf(Path.Combine(Bloecke(), "Beispiel_01.bl6"))
+                Dim Zweiter = Kopf(Path.Combine(Bloecke(), "Beispiel_02.bl6"))
+                Assert.Equal({Erster(4), 0}, {Erster(5), Erster(6)})
+                Assert.Equal({1, 1, 0}, {Zweiter(4), Zweiter(5), Zweiter(6)})
+                PlanEx_Main.P59_AnzGleiseAktualisieren()
+                Assert.Equal(PlanEx_Main.GlAnl_AnzGleiseAkt, Erster(4) + Zweiter(4))
             End Sub)
     End Sub
 
