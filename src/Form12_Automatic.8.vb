@@ -641,9 +641,6 @@ Partial Public Class Form12_Automatic
                 P01_DetailAnzeigeVorbereiten()
                 P02_DetailsAnzeigen()
                 Me.Refresh()
-                ' P92 only ever raises HoechsteZugID, so this reset is what drops the previous
-                ' layout's value.
-                HoechsteZugID = 0
 
                 '
                 ' Setzen Schalter Ausrichtung ist erfolgt.
@@ -729,6 +726,8 @@ Partial Public Class Form12_Automatic
         ' Loeschen Zugtabelle Anlauf 1.
         '
         ZugInd = 0
+        ' P92 only ever raises HoechsteZugID, so this reset drops the previous layout's value.
+        HoechsteZugID = 0
 
         '
         ' Einlesevorgang.

@@ -2,8 +2,9 @@ Imports System.Reflection
 Imports System.Xml.Linq
 
 ''' <summary>
-''' Automatik (Form12_Automatic and its dialogs): the rules the build rests on, through the form's
-''' own procedures.
+''' Automatik (Form12_Automatic and its dialogs Form17-20, 24, 26): its jobs A1-A13 from the main window
+''' on the sample layout (tests/PLX271.Tests/Daten/Beispiel_Export.plx) and the stand-in EEP layout
+''' (stubs/EEP/Anlagen/Beispiel.anl3), then the rules the build rests on, through the form's own procedures.
 ''' </summary>
 <Collection("Programm")>
 Public Class AutomatikTests
@@ -140,51 +141,6 @@ Public Class AutomatikTests
         Return Skript
     End Function
 
-    <Fact>
-    Public Sub A10BisA13_BeendenHandbuecherInfoUndLinks()
-        Automatik(
-            Sub(Haupt, F12)
-                Dim Protokoll = Path.Combine(Path.GetTempPath(), "plx271-automatik-aufrufe.txt")
-                PlanEx_Main.Pfad_PDF = Protokollant(Protokoll)
-                PlanEx_Main.Pfad_DarkTr = PlanEx_Main.Pfad_PDF : PlanEx_Main.Pfad_Shop = PlanEx_Main.Pfad_PDF : PlanEx_Main.Pfad_FM = PlanEx_Main.Pfad_PDF
-                For Each Menue In {"KurzanleitungToolStripMenuItem", "HandbuchToolStripMenuItem", "TechnicalManualToolStripMenuItem",
-                                   "DemoAnlagenToolStripMenuItem", "GBSHandbuchToolStripMenuItem", "DarkTrainToolStripMenuItem",
-                                   "EEPShopToolStripMenuItem", "LorvivansHomePageToolStripMenuItem"}
-                    Programm.Klicken(F12, Menue)
-                Next
-                Dim Info = False
-                Programm.Dialog(Of Form22)(
-                    Sub(f)
-                        Info = True
-                        f.Close()
-                    End Sub)
-                Programm.Klicken(F12, "InfoToolStripMenuItem")
-                Assert.True(Info)
-                Dim Aufrufe As String() = {}
-                For i = 1 To 50
-                    If File.Exists(Protokoll) Then Aufrufe = File.ReadAllLines(Protokoll)
-                    If Aufrufe.Length >= 8 Then Exit For
-                    Threading.Thread.Sleep(100)
-                Next
-                ' the programs run side by side, so their lines come in any order; the links pass no argument
-                Dim Handbuecher = Aufrufe.Where(Function(z) z <> "").ToList()
-                Assert.Equal({"PlanEx20.pdf", "PlanExDemoAnl20_V7.pdf", "PlanExKuAnGes20.pdf", "PlanExTeMa20.pdf", "PlanEx_GBS_V7.pdf"},
-                             Handbuecher.Select(Function(z) Path.GetFileName(z)).OrderBy(Function(z) z, StringComparer.Ordinal))
-                Assert.All(Handbuecher, Sub(z) Assert.True(File.Exists(z), z))
-                Assert.Equal(8, Aufrufe.Length)
-                ' Beenden closes Automatik and the main window asks for no further form
-                Programm.Klicken(F12, "BeendenToolStripMenuItem")
-                Assert.False(F12.Visible)
-                Assert.Equal(CByte(0), PlanEx_Main.KzWunschForm)
-                Assert.Empty(Programm.Meldungen)
-            End Sub, "PictureBox4", Sub(h) PlanEx_Main.GBS_Verfuegbar = True)
-    End Sub
-
-    ''' <summary>The stand-in EEP layout (stubs/EEP/Anlagen) in the test's copy of the EEP tree.</summary>
-    Private Shared Function EEPAnlage(Name As String) As String
-        Return Path.Combine(Programm.EEP, "Anlagen", Name & ".anl3")
-    End Function
-
     ''' <summary>The exported sample layout (tests/PLX271.Tests/Daten), copied to Anlagen_20 where the dialog starts.</summary>
     Private Const Plan = "Beispiel_Export"
 
@@ -192,6 +148,11 @@ Public Class AutomatikTests
         Dim Ziel = Path.Combine(Application.StartupPath, "Anlagen_20", Plan & ".plx")
         File.Copy(Path.Combine(Application.StartupPath, "Daten", Plan & ".plx"), Ziel, True)
         Return Ziel
+    End Function
+
+    ''' <summary>The stand-in EEP layout (stubs/EEP/Anlagen) in the test's copy of the EEP tree.</summary>
+    Private Shared Function EEPAnlage(Name As String) As String
+        Return Path.Combine(Programm.EEP, "Anlagen", Name & ".anl3")
     End Function
 
     ''' <summary>A1 as the user does it: Button1 (or the menu) and the sample layout in the file dialog.</summary>
@@ -204,6 +165,15 @@ Public Class AutomatikTests
     Private Shared Sub EEPAnlageWaehlen(F12 As Form12_Automatic, Anlage As String)
         DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), Anlage)
         Programm.Klicken(F12, "Button2")
+    End Sub
+
+    ''' <summary>A1, A2 and A7 as the user does them: the sample layout, the stand-in EEP layout, the green button.</summary>
+    Private Shared Sub Einbauen(F12 As Form12_Automatic)
+        PlanLaden(F12)
+        EEPAnlageWaehlen(F12, EEPAnlage("Beispiel"))
+        ' behind the licence the build runs as without the test switch (P96 included)
+        PlanEx_Main.sTest = False
+        Programm.Klicken(F12, "Button5")
     End Sub
 
     <Fact>
@@ -230,6 +200,31 @@ Public Class AutomatikTests
                              "002 C F       2(S);003 D B 1 ***** nein 5 nein ;004 F B 1 ***** nein 5 nein ", Zeilen(0))
                 Assert.Equal(Zeilen(0), Zeilen(1))
                 Assert.Empty(Programm.Meldungen)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A2_EEPAnlageWaehlen_FuelltDieZugListe_UngueltigesSchaltautoSchliesst()
+        Automatik(
+            Sub(Haupt, F12)
+                For Each Einstieg In {"Button2", "EEPAnlageAuswählenToolStripMenuItem"}
+                    PlanEx_Main.GlAnl_EEPAnlage = Nothing
+                    DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage("Beispiel"))
+                    Programm.Klicken(F12, Einstieg)
+                    Assert.Equal(EEPAnlage("Beispiel"), PlanEx_Main.GlAnl_EEPAnlage)
+                    Assert.Equal("Beispiel", Programm.Steuerelement(Of TextBox)(F12, "TextBox1").Text)
+                    Assert.Equal(1S, PlanEx_Main.ZugInd)
+                    Assert.Equal("#XAEJN001", PlanEx_Main.ZugTab(0))
+                    Assert.Equal(4S, Programm.Steuerelement(Of Short)(F12, "HoechsteZugID"))
+                    Assert.Equal(CByte(3), Programm.Steuerelement(Of Byte)(F12, "HoechsteSchAutoNr"))
+                    Assert.True(Programm.Steuerelement(Of Boolean)(F12, "KzZuege"))
+                Next
+                ' a switching car whose number is no number: A-F12-BU200, Automatik closes
+                File.WriteAllText(EEPAnlage("Schaltauto"), "<sutrackp><Fuhrpark FuhrparkID=""1""><Zugverband ZugID=""1"" name=""#SchaltAuto;x1"" /></Fuhrpark></sutrackp>")
+                DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage("Schaltauto"))
+                Programm.Klicken(F12, "Button2")
+                Assert.Equal({"A-F12-BU200"}, Programm.Meldungen)
+                Assert.False(F12.Visible)
             End Sub)
     End Sub
 
@@ -288,13 +283,43 @@ Public Class AutomatikTests
             End Sub)
     End Sub
 
-    ''' <summary>A1, A2 and A7 as the user does them: the sample layout, the stand-in EEP layout, the green button.</summary>
-    Private Shared Sub Einbauen(F12 As Form12_Automatic)
-        PlanLaden(F12)
-        EEPAnlageWaehlen(F12, EEPAnlage("Beispiel"))
-        ' behind the licence the build runs as without the test switch (P96 included)
-        PlanEx_Main.sTest = False
-        Programm.Klicken(F12, "Button5")
+    <Fact>
+    Public Sub A5_A6_ZugEinfuegenUndAusschliessen()
+        Automatik(
+            Sub(Haupt, F12)
+                ' before an EEP layout is chosen the button only beeps
+                Programm.Klicken(F12, "Button8")
+                DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage("Beispiel"))
+                Programm.Klicken(F12, "Button2")
+                Dim Liste As New List(Of String)
+                ImDialog(Of Form20)(
+                    Sub(f)
+                        Dim Zeilen = Function() Programm.Steuerelement(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(z) z.SubItems(2).Text).ToList()
+                        ' an incomplete name is refused
+                        Programm.Steuerelement(Of RadioButton)(f, "RadioButton5").Checked = True
+                        Programm.Klicken(f, "Button1")
+                        ' freight (F), direction A, electric (E), J, N, number 34
+                        For Each Knopf In {"RadioButton15", "RadioButton21", "RadioButton16", "RadioButton22"}
+                            Programm.Steuerelement(Of RadioButton)(f, Knopf).Checked = True
+                        Next
+                        Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "34"
+                        f.GetType().GetMethod("OnMouseLeave", Alle).Invoke(Programm.Steuerelement(Of TextBox)(f, "TextBox2"), {EventArgs.Empty})
+                        Programm.Klicken(f, "Button1")
+                        Liste.AddRange(Zeilen())
+                        ' exclude the new train again: select its row, then "ausschließen"
+                        Dim Zeile = Programm.Steuerelement(Of ListView)(f, "ListView1").Items(0)
+                        Zeile.Focused = True
+                        Zeile.Selected = True
+                        Programm.Klicken(f, "Button3")
+                        Liste.Add("|")
+                        Liste.AddRange(Zeilen())
+                        Programm.Klicken(f, "Button2")
+                    End Sub)
+                Programm.Klicken(F12, "Button8")
+                Assert.Equal({"#FAEJN034", "#XAEJN001", "|", "#XAEJN001"}, Liste)
+                Assert.Equal(1S, PlanEx_Main.ZugInd)
+                Assert.Equal({"E-F20-BU100"}, Programm.Meldungen)
+            End Sub)
     End Sub
 
     <Fact>
@@ -305,6 +330,8 @@ Public Class AutomatikTests
                 Dim Ordner = Path.Combine(Programm.EEP, "Anlagen", "EEP7.2")
                 Directory.CreateDirectory(Ordner)
                 File.Copy(EEPAnlage("Beispiel"), Path.Combine(Ordner, "Beispiel.anl3"), True)
+                ' the EEP layout first, then the plan: the switching car still follows the highest ZugID
+                EEPAnlageWaehlen(F12, Path.Combine(Ordner, "Beispiel.anl3"))
                 PlanLaden(F12)
                 ' align the plan: address A (track 1) to 150.5 m / 210 m
                 ImDialog(Of Form17)(
@@ -314,7 +341,6 @@ Public Class AutomatikTests
                         Programm.Klicken(f, "Button1")
                     End Sub)
                 Programm.Klicken(F12, "Button7")
-                EEPAnlageWaehlen(F12, Path.Combine(Ordner, "Beispiel.anl3"))
                 Dim Pause = False
                 Programm.Dialog(Of Form18)(Sub(f) Pause = True)
                 PlanEx_Main.sTest = False
@@ -401,67 +427,43 @@ Public Class AutomatikTests
     End Sub
 
     <Fact>
-    Public Sub A2_EEPAnlageWaehlen_FuelltDieZugListe_UngueltigesSchaltautoSchliesst()
+    Public Sub A10BisA13_BeendenHandbuecherInfoUndLinks()
         Automatik(
             Sub(Haupt, F12)
-                For Each Einstieg In {"Button2", "EEPAnlageAuswählenToolStripMenuItem"}
-                    PlanEx_Main.GlAnl_EEPAnlage = Nothing
-                    DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage("Beispiel"))
-                    Programm.Klicken(F12, Einstieg)
-                    Assert.Equal(EEPAnlage("Beispiel"), PlanEx_Main.GlAnl_EEPAnlage)
-                    Assert.Equal("Beispiel", Programm.Steuerelement(Of TextBox)(F12, "TextBox1").Text)
-                    Assert.Equal(1S, PlanEx_Main.ZugInd)
-                    Assert.Equal("#XAEJN001", PlanEx_Main.ZugTab(0))
-                    Assert.Equal(4S, Programm.Steuerelement(Of Short)(F12, "HoechsteZugID"))
-                    Assert.Equal(CByte(3), Programm.Steuerelement(Of Byte)(F12, "HoechsteSchAutoNr"))
-                    Assert.True(Programm.Steuerelement(Of Boolean)(F12, "KzZuege"))
+                Dim Protokoll = Path.Combine(Path.GetTempPath(), "plx271-automatik-aufrufe.txt")
+                PlanEx_Main.Pfad_PDF = Protokollant(Protokoll)
+                PlanEx_Main.Pfad_DarkTr = PlanEx_Main.Pfad_PDF : PlanEx_Main.Pfad_Shop = PlanEx_Main.Pfad_PDF : PlanEx_Main.Pfad_FM = PlanEx_Main.Pfad_PDF
+                For Each Menue In {"KurzanleitungToolStripMenuItem", "HandbuchToolStripMenuItem", "TechnicalManualToolStripMenuItem",
+                                   "DemoAnlagenToolStripMenuItem", "GBSHandbuchToolStripMenuItem", "DarkTrainToolStripMenuItem",
+                                   "EEPShopToolStripMenuItem", "LorvivansHomePageToolStripMenuItem"}
+                    Programm.Klicken(F12, Menue)
                 Next
-                ' a switching car whose number is no number: A-F12-BU200, Automatik closes
-                File.WriteAllText(EEPAnlage("Schaltauto"), "<sutrackp><Fuhrpark FuhrparkID=""1""><Zugverband ZugID=""1"" name=""#SchaltAuto;x1"" /></Fuhrpark></sutrackp>")
-                DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage("Schaltauto"))
-                Programm.Klicken(F12, "Button2")
-                Assert.Equal({"A-F12-BU200"}, Programm.Meldungen)
-                Assert.False(F12.Visible)
-            End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub A5_A6_ZugEinfuegenUndAusschliessen()
-        Automatik(
-            Sub(Haupt, F12)
-                ' before an EEP layout is chosen the button only beeps
-                Programm.Klicken(F12, "Button8")
-                DateiWaehlen(Programm.Steuerelement(Of OpenFileDialog)(F12, "OpenFileDialog2"), EEPAnlage("Beispiel"))
-                Programm.Klicken(F12, "Button2")
-                Dim Liste As New List(Of String)
-                ImDialog(Of Form20)(
+                Dim Info = False
+                Programm.Dialog(Of Form22)(
                     Sub(f)
-                        Dim Zeilen = Function() Programm.Steuerelement(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(z) z.SubItems(2).Text).ToList()
-                        ' an incomplete name is refused
-                        Programm.Steuerelement(Of RadioButton)(f, "RadioButton5").Checked = True
-                        Programm.Klicken(f, "Button1")
-                        ' freight (F), direction A, electric (E), J, N, number 34
-                        For Each Knopf In {"RadioButton15", "RadioButton21", "RadioButton16", "RadioButton22"}
-                            Programm.Steuerelement(Of RadioButton)(f, Knopf).Checked = True
-                        Next
-                        Programm.Steuerelement(Of TextBox)(f, "TextBox2").Text = "34"
-                        f.GetType().GetMethod("OnMouseLeave", Alle).Invoke(Programm.Steuerelement(Of TextBox)(f, "TextBox2"), {EventArgs.Empty})
-                        Programm.Klicken(f, "Button1")
-                        Liste.AddRange(Zeilen())
-                        ' exclude the new train again: select its row, then "ausschließen"
-                        Dim Zeile = Programm.Steuerelement(Of ListView)(f, "ListView1").Items(0)
-                        Zeile.Focused = True
-                        Zeile.Selected = True
-                        Programm.Klicken(f, "Button3")
-                        Liste.Add("|")
-                        Liste.AddRange(Zeilen())
-                        Programm.Klicken(f, "Button2")
+                        Info = True
+                        f.Close()
                     End Sub)
-                Programm.Klicken(F12, "Button8")
-                Assert.Equal({"#FAEJN034", "#XAEJN001", "|", "#XAEJN001"}, Liste)
-                Assert.Equal(1S, PlanEx_Main.ZugInd)
-                Assert.Equal({"E-F20-BU100"}, Programm.Meldungen)
-            End Sub)
+                Programm.Klicken(F12, "InfoToolStripMenuItem")
+                Assert.True(Info)
+                Dim Aufrufe As String() = {}
+                For i = 1 To 50
+                    If File.Exists(Protokoll) Then Aufrufe = File.ReadAllLines(Protokoll)
+                    If Aufrufe.Length >= 8 Then Exit For
+                    Threading.Thread.Sleep(100)
+                Next
+                ' the programs run side by side, so their lines come in any order; the links pass no argument
+                Dim Handbuecher = Aufrufe.Where(Function(z) z <> "").ToList()
+                Assert.Equal({"PlanEx20.pdf", "PlanExDemoAnl20_V7.pdf", "PlanExKuAnGes20.pdf", "PlanExTeMa20.pdf", "PlanEx_GBS_V7.pdf"},
+                             Handbuecher.Select(Function(z) Path.GetFileName(z)).OrderBy(Function(z) z, StringComparer.Ordinal))
+                Assert.All(Handbuecher, Sub(z) Assert.True(File.Exists(z), z))
+                Assert.Equal(8, Aufrufe.Length)
+                ' Beenden closes Automatik and the main window asks for no further form
+                Programm.Klicken(F12, "BeendenToolStripMenuItem")
+                Assert.False(F12.Visible)
+                Assert.Equal(CByte(0), PlanEx_Main.KzWunschForm)
+                Assert.Empty(Programm.Meldungen)
+            End Sub, "PictureBox4", Sub(h) PlanEx_Main.GBS_Verfuegbar = True)
     End Sub
 
     <Fact>
@@ -535,6 +537,15 @@ Public Class AutomatikTests
                     Assert.True(Aufruf(F12, "P19_ReferenzenAbgleich", PlanEx_Main.GlAnl_EEPAnlage, False)(1))
                     Assert.Equal({"A-F12-P1901"}, Programm.Meldungen)
                     Assert.Equal("2", PlanEx_Main.Fehl_Inserts(0))
+                    ' a sound contact takes its condition by the switch number too (value 0 = "right"),
+                    ' from the street-signal table
+                    Programm.Steuerelement(Of String())(F12, "StreSigNr")(0) = "0012"
+                    Programm.Steuerelement(Of Short())(F12, "StreSigId")(0) = 7
+                    Setzen(F12, "EEP_SoundName", New String() {""})
+                    TakEintrag(1, "O"c, "G"c, 1, 1, "O"c)
+                    PlanEx_Main.Tak_BedSchaltNr(1) = 12
+                    Aufruf(F12, "P49_KontakteSounds", 1S)
+                    Assert.Equal("65543", Programm.Steuerelement(Of String())(F12, "UmkParmValue")(25))
                     ' a switch number without a row in the tables: A-F12-P4601 and no condition
                     Programm.Zuruecksetzen()
                     PlanEx_Main.Tak_BedSchaltNr(1) = 99

@@ -63,9 +63,11 @@ Public Class DienstplanTests
     Friend Shared Sub ImDienstplan(Aktion As Action(Of Form8_DienstPlan), Optional Haupt As Form3_Main = Nothing)
         Dim Lauf = Sub(h As Form3_Main)
                        Dim Fehler As Exception = Nothing
+                       Dim Fenster As Form8_DienstPlan = Nothing
                        Programm.Dialog(Of Form8_DienstPlan)(
                            Sub(f8) Spaeter(
                                Sub()
+                                   Fenster = f8
                                    Try
                                        Aktion(f8)
                                    Catch ex As Exception
@@ -75,6 +77,11 @@ Public Class DienstplanTests
                                    If Not f8.IsDisposed AndAlso f8.Visible Then f8.Close()
                                End Sub))
                        Programm.Klicken(h, "PictureBox2")
+                       ' a closed modal window is not disposed: free it and its plan picture (native memory)
+                       If Fenster IsNot Nothing AndAlso Haupt Is Nothing Then
+                           Programm.Steuerelement(Of PictureBox)(Fenster, "PictureBox8").Image.Dispose()
+                           Fenster.Dispose()
+                       End If
                        If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
                    End Sub
         If Haupt Is Nothing Then
@@ -416,7 +423,7 @@ Public Class DienstplanTests
                 Programm.Klicken(f8, "Button13")        ' Anzeigefenster -
                 Assert.Equal(Hoehe, Liste.Height)
                 Dim Stufe = PlanEx_Main.ZoomStufe
-                Programm.Klicken(f8, If(Stufe < 3, "PictureBox7", "PictureBox6"))
+                Programm.Klicken(f8, If(Stufe > 0, "PictureBox6", "PictureBox7"))   ' zoom minus (smaller plan picture)
                 Assert.NotEqual(Stufe, PlanEx_Main.ZoomStufe)
                 Dim Weichen = Programm.Steuerelement(Of Boolean)(f8, "KzWeichenAnzeige")
                 Programm.Klicken(f8, "Button14")        ' Weichen-Nummern
