@@ -576,6 +576,9 @@ Public Class AutomatikTests
                     Assert.True(Ergebnis(0))
                     Assert.Equal("West", Ergebnis(1))
                 Finally
+                    ' a load sets a contact's route only where the record has one
+                    PlanEx_Main.Tak_Route(1) = Nothing
+                    PlanEx_Main.Tak_Route(2) = Nothing
                     F12.Dispose()
                 End Try
             End Sub)

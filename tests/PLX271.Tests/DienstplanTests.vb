@@ -77,10 +77,14 @@ Public Class DienstplanTests
                                    If Not f8.IsDisposed AndAlso f8.Visible Then f8.Close()
                                End Sub))
                        Programm.Klicken(h, "PictureBox2")
-                       ' a closed modal window is not disposed: free it and its plan picture (native memory)
-                       If Fenster IsNot Nothing AndAlso Haupt Is Nothing Then
-                           Programm.Steuerelement(Of PictureBox)(Fenster, "PictureBox8").Image.Dispose()
-                           Fenster.Dispose()
+                       ' closed modal windows are not disposed: free the duty plan and the editor of this
+                       ' main window with their 5151x5151 plan pictures (native memory) when the test owns it
+                       If Haupt Is Nothing Then
+                           For Each Fenster2 In {Fenster, Programm.Steuerelement(Of Form)(h, "Form_Edit")}
+                               If Fenster2 Is Nothing Then Continue For
+                               Programm.Steuerelement(Of PictureBox)(Fenster2, "PictureBox8").Image?.Dispose()
+                               Fenster2.Dispose()
+                           Next
                        End If
                        If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
                    End Sub

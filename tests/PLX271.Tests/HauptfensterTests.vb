@@ -14,6 +14,7 @@ Public Class HauptfensterTests
                     Aktion(Haupt)
                 Finally
                     If Not Haupt.IsDisposed Then Haupt.Close()
+                    Programm.Freigeben(Haupt)
                     PlanEx_Main.sTest = False
                     Programm.Schluesseldatei(Nothing)
                 End Try

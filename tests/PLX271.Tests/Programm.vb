@@ -158,6 +158,20 @@ Public Module Programm
         End If
     End Sub
 
+    ''' <summary>
+    ''' Frees a main window with the editors it created: closed modal windows are not disposed, and
+    ''' their 5151 x 5151 plan pictures hold native memory.
+    ''' </summary>
+    Public Sub Freigeben(Haupt As Form)
+        For Each Name In {"Form_Edit", "Form_DienstPlan", "Form_Automatic"}
+            Dim Fenster = Steuerelement(Of Form)(Haupt, Name)
+            Dim Plan = Fenster.GetType().GetProperty("PictureBox8", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+            If Plan IsNot Nothing Then DirectCast(Plan.GetValue(Fenster), PictureBox).Image?.Dispose()
+            Fenster.Dispose()
+        Next
+        Haupt.Dispose()
+    End Sub
+
     ''' <summary>Writes Plx271.fsc next to the program (the text is never a valid key), or deletes it.</summary>
     Public Sub Schluesseldatei(Text As String)
         Dim Datei = Path.Combine(Application.StartupPath, "Plx271.fsc")

@@ -35,6 +35,7 @@ Public Class StartTests
                 Assert.True(Anfrage)
                 Assert.Equal("M"c, PlanEx_Main.CIDArt)
                 Assert.True(Haupt.IsDisposed)
+                Programm.Freigeben(Haupt)
             End Sub)
     End Sub
 
@@ -57,6 +58,7 @@ Public Class StartTests
                     Assert.False(Editor.Visible)
                 Finally
                     Haupt.Close()
+                    Programm.Freigeben(Haupt)
                     Programm.Schluesseldatei(Nothing)
                 End Try
             End Sub)
@@ -78,6 +80,7 @@ Public Class StartTests
                     Assert.NotEmpty(PlanEx_Main.Sounds)
                 Finally
                     Haupt.Close()
+                    Programm.Freigeben(Haupt)
                     PlanEx_Main.sTest = False
                     Programm.Schluesseldatei(Nothing)
                 End Try
