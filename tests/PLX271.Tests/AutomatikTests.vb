@@ -63,6 +63,7 @@ Public Class AutomatikTests
                     Oeffnen(Haupt, Aktion, Einstieg)
                 Finally
                     If Not Haupt.IsDisposed Then Haupt.Close()
+                    Programm.Freigeben(Haupt)
                     PlanEx_Main.sTest = False
                     PlanEx_Main.GBS_Verfuegbar = False
                     PlanEx_Main.GBS_Gewuenscht = False

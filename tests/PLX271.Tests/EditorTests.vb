@@ -37,6 +37,7 @@ Public Class EditorTests
                     Next
                     Uhren.Clear()
                     Haupt.Close()
+                    Programm.Freigeben(Haupt)
                     PlanEx_Main.sTest = False
                     Programm.Schluesseldatei(Nothing)
                 End Try

@@ -55,6 +55,7 @@ Public Class ExportTests
                     PlanEx_Main.GBS_Verfuegbar = False
                     PlanEx_Main.GBS_Gewuenscht = False
                     If Not Haupt.IsDisposed Then Haupt.Close()
+                    Programm.Freigeben(Haupt)
                     PlanEx_Main.sTest = False
                     Programm.Schluesseldatei(Nothing)
                 End Try
