@@ -11,12 +11,6 @@ Public Class AutomatikTests
 
     Private Const Alle = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
 
-    ''' <summary>Calls a procedure of the form; ByRef arguments come back in the array.</summary>
-    Private Shared Function Aufruf(Objekt As Object, Name As String, ParamArray Argumente() As Object) As Object()
-        Objekt.GetType().GetMethod(Name, Alle).Invoke(Objekt, Argumente)
-        Return Argumente
-    End Function
-
     Private Shared Sub Setzen(Objekt As Object, Name As String, Wert As Object)
         Objekt.GetType().GetField(Name, Alle).SetValue(Objekt, Wert)
     End Sub
@@ -117,20 +111,6 @@ Public Class AutomatikTests
                         f.Close()
                     End Try
                 End Sub)))
-    End Sub
-
-    ''' <summary>Answers the file dialog's next showing with Datei, as the user types the name and clicks Open.</summary>
-    Private Shared Sub DateiWaehlen(Dialog As FileDialog, Datei As String)
-        Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler Uhr.Tick,
-            Sub()
-                Dim Fenster = DirectCast(GetType(CommonDialog).GetField("form", Alle).GetValue(Dialog), Form)
-                If Fenster Is Nothing OrElse Not Fenster.Visible Then Return
-                Uhr.Stop()
-                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Alle).GetValue(Dialog), ComboBox).Text = Datei
-                DirectCast(GetType(FileDialog).GetField("openSaveButton", Alle).GetValue(Dialog), Button).PerformClick()
-            End Sub
-        Uhr.Start()
     End Sub
 
     ''' <summary>A program that writes its first argument into a protocol file: stands for the PDF reader and the browser.</summary>

@@ -33,22 +33,6 @@ Public Class DienstplanTests
         Uhr.Start()
     End Sub
 
-    ''' <summary>Answers the next showing of a file dialog with a path (Mono's FileDialog: name box and open/save button).</summary>
-    Friend Shared Sub DateiWaehlen(Dialog As FileDialog, Pfad As String)
-        Const Intern = BindingFlags.Instance Or BindingFlags.NonPublic
-        Dim Uhr As New Timer With {.Interval = 200}
-        AddHandler Uhr.Tick,
-            Sub()
-                Dim Fenster = DirectCast(GetType(CommonDialog).GetField("form", Intern).GetValue(Dialog), Form)
-                If Fenster Is Nothing OrElse Not Fenster.Visible Then Return
-                Uhr.Stop()
-                Uhr.Dispose()
-                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Intern).GetValue(Dialog), ComboBox).Text = Pfad
-                DirectCast(GetType(FileDialog).GetField("openSaveButton", Intern).GetValue(Dialog), Button).PerformClick()
-            End Sub
-        Uhr.Start()
-    End Sub
-
     ''' <summary>Copies the sample layout Daten\Beispiel.plx into Anlagen_20\ and returns its path there.</summary>
     Friend Shared Function Beispiel() As String
         Dim Datei = Path.Combine(Application.StartupPath, "Anlagen_20", "Beispiel.plx")

@@ -9,12 +9,6 @@ Public Class ExportTests
 
     Private Const Alle = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
 
-    ''' <summary>Calls a procedure of an object; ByRef arguments come back in the array.</summary>
-    Private Shared Function Aufruf(Objekt As Object, Name As String, ParamArray Argumente() As Object) As Object()
-        Objekt.GetType().GetMethod(Name, Alle).Invoke(Objekt, Argumente)
-        Return Argumente
-    End Function
-
     ''' <summary>
     ''' Starts the program behind the licence, opens the Dienstplan window from the main window's
     ''' menu and runs Aktion on it; the window is closed afterwards without saving.
@@ -63,20 +57,6 @@ Public Class ExportTests
             End Sub)
     End Sub
 
-
-    ''' <summary>Answers the file dialog's next showing with Datei, as the user types the name and clicks Open.</summary>
-    Private Shared Sub DateiWaehlen(Dialog As FileDialog, Datei As String)
-        Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler Uhr.Tick,
-            Sub()
-                Dim Fenster = DirectCast(GetType(CommonDialog).GetField("form", Alle).GetValue(Dialog), Form)
-                If Fenster Is Nothing OrElse Not Fenster.Visible Then Return
-                Uhr.Stop()
-                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Alle).GetValue(Dialog), ComboBox).Text = Datei
-                DirectCast(GetType(FileDialog).GetField("openSaveButton", Alle).GetValue(Dialog), Button).PerformClick()
-            End Sub
-        Uhr.Start()
-    End Sub
 
     ''' <summary>
     ''' Loads the sample layout with its duty plan through the window's Datei menu, from the

@@ -148,6 +148,28 @@ Public Module Programm
         Return DirectCast(Objekt.GetType().GetField(Name, Alle).GetValue(Objekt), T)
     End Function
 
+    ''' <summary>Answers the next showing of a file dialog with a path (Mono's FileDialog: name box and open/save button).</summary>
+    Public Sub DateiWaehlen(Dialog As FileDialog, Pfad As String)
+        Const Intern = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler Uhr.Tick,
+            Sub()
+                Dim Fenster = DirectCast(GetType(CommonDialog).GetField("form", Intern).GetValue(Dialog), Form)
+                If Fenster Is Nothing OrElse Not Fenster.Visible Then Return
+                Uhr.Stop()
+                Uhr.Dispose()
+                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Intern).GetValue(Dialog), ComboBox).Text = Pfad
+                DirectCast(GetType(FileDialog).GetField("openSaveButton", Intern).GetValue(Dialog), Button).PerformClick()
+            End Sub
+        Uhr.Start()
+    End Sub
+
+    ''' <summary>Calls a procedure of an object; ByRef arguments come back in the array.</summary>
+    Public Function Aufruf(Objekt As Object, Name As String, ParamArray Argumente() As Object) As Object()
+        Objekt.GetType().GetMethod(Name, BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Objekt, Argumente)
+        Return Argumente
+    End Function
+
     ''' <summary>Clicks a control as the user does (a menu item, button or picture box).</summary>
     Public Sub Klicken(Objekt As Object, Name As String)
         Dim Element = Steuerelement(Of Object)(Objekt, Name)
