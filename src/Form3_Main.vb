@@ -22,6 +22,9 @@ Public Class Form3_Main
 
         '-------------------------------------------------------
         Me.Visible = False
+        ' Maximized only once start-up is through (below): Mono's Show maximizes the window after
+        ' Load and throws ObjectDisposedException when Load has closed it.
+        Me.WindowState = FormWindowState.Normal
         '-------------------------------------------------------
 
         Dim FormB As New Form41
@@ -687,6 +690,7 @@ Lbl5:
             '---------------------------------------------------------------
             FormC.Close()
             Application.DoEvents()
+            Me.WindowState = FormWindowState.Maximized
             Me.Visible = True
             '---------------------------------------------------------------
 

@@ -428,7 +428,7 @@ Public Class AutomatikTests
                 Programm.Klicken(F12, "InfoToolStripMenuItem")
                 Assert.True(Info)
                 Dim Aufrufe As String() = {}
-                For i = 1 To 50
+                For i = 1 To 1200
                     If File.Exists(Protokoll) Then Aufrufe = File.ReadAllLines(Protokoll)
                     If Aufrufe.Length >= 8 Then Exit For
                     Threading.Thread.Sleep(100)

@@ -628,7 +628,7 @@ Public Class DienstplanTests
                 For Each Menue In {"KurzanleitungToolStripMenuItem", "HandbuchToolStripMenuItem", "TechnicalManualToolStripMenuItem", "DemoAnlagenToolStripMenuItem", "DarkTrainToolStripMenuItem"}
                     Programm.Klicken(f8, Menue)
                 Next
-                For i = 1 To 50
+                For i = 1 To 1200
                     If File.Exists(Protokoll) AndAlso File.ReadAllLines(Protokoll).Length >= 5 Then Exit For
                     Threading.Thread.Sleep(100)
                 Next

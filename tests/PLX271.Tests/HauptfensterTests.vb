@@ -31,7 +31,7 @@ Public Class HauptfensterTests
     End Function
 
     Private Shared Function Zeilen(Protokoll As String, Anzahl As Integer) As String()
-        For i = 1 To 50
+        For i = 1 To 1200
             If File.Exists(Protokoll) AndAlso File.ReadAllLines(Protokoll).Length >= Anzahl Then Exit For
             Threading.Thread.Sleep(100)
         Next

@@ -19,7 +19,10 @@ Public Module Programm
     Public ReadOnly MeldungsAntwort As New Dictionary(Of String, Integer)
     Public EEP As String
 
-    ''' <summary>Runs Aktion on the UI thread and waits for it; its exception fails the test.</summary>
+    ''' <summary>
+    ''' Runs Aktion on the UI thread and waits for it; its exception fails the test. The guard catches
+    ''' a hang, not a slow machine: one export with GBS takes about a minute on a busy one.
+    ''' </summary>
     Public Sub Ausfuehren(Aktion As Action)
         Starten()
         Dim Fertig As New ManualResetEvent(False)
@@ -34,7 +37,7 @@ Public Module Programm
                     Fertig.Set()
                 End Try
             End Sub))
-        If Not Fertig.WaitOne(90000) Then
+        If Not Fertig.WaitOne(TimeSpan.FromMinutes(10)) Then
             Throw New TimeoutException("UI-Aktion hängt; Meldungen: " & String.Join(",", Meldungen) & "; offen: " &
                 String.Join(",", Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).Select(Function(f) f.GetType().Name)))
         End If

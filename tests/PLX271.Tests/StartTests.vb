@@ -3,15 +3,12 @@
 Public Class StartTests
 
     ''' <summary>
-    ''' Starts the main window as the program does; Load runs inside Show. A Load that ends the
-    ''' program closes the form, which Mono's Show then reports (Application.Run does not).
+    ''' Starts the main window as the program does (Application.Run shows it); Load runs inside
+    ''' Show. A Load that ends the program closes the form, and Show must then end quietly.
     ''' </summary>
     Friend Shared Function Starten() As Form3_Main
         Dim Haupt As New Form3_Main
-        Try
-            Haupt.Show()
-        Catch ex As ObjectDisposedException When Haupt.IsDisposed
-        End Try
+        Haupt.Show()
         Return Haupt
     End Function
 
