@@ -656,8 +656,12 @@ Partial Public Class Form1_EditMain
                 GlAnl_PfadName = Pfad_PlanEx & "Anlagen_20\" & GlAnl_Name & ".plx"
                 Call P51_AnlagenDateiSchreiben(Me)
                 ' A plan check with errors (Form7) saved nothing: the layout is kept for the next
-                ' session instead of being reset below.
-                If KzSaveStop = True Then Exit Sub
+                ' session instead of being reset below, and the end mark keeps FormClosing (after
+                ' Beenden's Close) from asking a second time.
+                If KzSaveStop = True Then
+                    KzProgrammEnde = True
+                    Exit Sub
+                End If
             End If
             ' Choosing "Nein" discards the edits and returns here, before KzWunschForm and
             ' KzProgrammEnde are set below.

@@ -160,6 +160,16 @@ Public Class Form2_EditNeu
         'Fehlerhaft eingegebene Werte korrigieren
         'wird hier und in TextBx_hh_Validating bearbeitet
         'hier komplett alle Textboxen erneut prüfen...
+        ' A number box whose Validating handler refused its text (empty, or no number) still holds
+        ' it: the handler reports it again and nothing is taken over, before the conversions below.
+        For Each Feld As TextBox In {TextBox2, TextBox3, TextBox4, TextBox6, TextBox7, TextBox8, TextBox10, TextBox11, TextBox12}
+            Try
+                Zahl = Feld.Text
+            Catch
+                Me.GetType().GetMethod(Feld.Name & "_Validating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Me, {Feld, New System.ComponentModel.CancelEventArgs})
+                Exit Sub
+            End Try
+        Next
         ' A corrected value is shown first; the next click takes it over.
         Dim KzKorrigiert As Boolean
         P01_Validierung(KzKorrigiert)

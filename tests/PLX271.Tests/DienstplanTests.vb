@@ -413,6 +413,8 @@ Public Class DienstplanTests
                 Dim Stufe = PlanEx_Main.ZoomStufe
                 Programm.Klicken(f8, If(Stufe > 0, "PictureBox6", "PictureBox7"))   ' zoom minus (smaller plan picture)
                 Assert.NotEqual(Stufe, PlanEx_Main.ZoomStufe)
+                ' the drawn plan picture is 32-bit: Mono paints a 24-bit one black
+                Assert.Equal(32, Drawing.Image.GetPixelFormatSize(Programm.Steuerelement(Of PictureBox)(f8, "PictureBox8").Image.PixelFormat))
                 Dim Weichen = Programm.Steuerelement(Of Boolean)(f8, "KzWeichenAnzeige")
                 Programm.Klicken(f8, "Button14")        ' Weichen-Nummern
                 Assert.NotEqual(Weichen, Programm.Steuerelement(Of Boolean)(f8, "KzWeichenAnzeige"))

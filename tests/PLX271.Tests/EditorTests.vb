@@ -460,6 +460,8 @@ Public Class EditorTests
                     End While
                     Assert.Equal(51, CInt(PlanEx_Main.GrPlanQua))
                     Assert.Equal(5151, Bild.Width)
+                    ' the drawn plan picture is 32-bit: Mono paints a 24-bit one black
+                    Assert.Equal(32, Drawing.Image.GetPixelFormatSize(Bild.Image.PixelFormat))
                     Programm.Klicken(f, "PictureBox6")
                     Assert.Equal(3, CInt(PlanEx_Main.ZoomStufe))
                     While PlanEx_Main.ZoomStufe > 0
@@ -547,6 +549,24 @@ Public Class EditorTests
                     End Sub)
                 Programm.Klicken(f, "PictureBox1")
                 Assert.Equal(New String() {"E-F02-TB401", "E-F02-TB701", "E-F02-TB801", "E-F02-P0100", "H-F02-PB001"}, Programm.Meldungen.ToArray)
+            End Sub)
+    End Sub
+
+    ''' <summary>A number box its check refused (here: emptied) is refused by Übernehmen with the same message.</summary>
+    <Fact>
+    Public Sub N7_UebernehmenMitAbgewiesenemZahlfeld()
+        ImEditor(
+            Sub(f)
+                Antwort(Of Form2_EditNeu)(
+                    Sub(d)
+                        Programm.Steuerelement(Of TextBox)(d, "TextBox2").Text = ""
+                        Pruefen(d, "TextBox2")
+                        Programm.Klicken(d, "Button1")
+                        Assert.True(d.Visible)
+                        Assert.Equal(New String() {"E-F02-TB200", "E-F02-TB200"}, Programm.Meldungen.ToArray)
+                        Programm.Klicken(d, "Button3")
+                    End Sub)
+                Programm.Klicken(f, "PictureBox1")
             End Sub)
     End Sub
 
@@ -748,6 +768,23 @@ Public Class EditorTests
                 Assert.Equal(0, CInt(PlanEx_Main.GlAnl_GleisSymbol(20, 20)))
             End Sub)
         File.Delete(Datei)
+    End Sub
+
+    ''' <summary>Beenden with unsaved edits and a failing plan check: "Ja" is asked once, the list shown once.</summary>
+    <Fact>
+    Public Sub E16_BeendenMitFehlerhafterAnlageFragtEinmal()
+        ImEditor(
+            Sub(f)
+                Setzen(f, 0, 10, 10)
+                Programm.MeldungsAntwort("F-F01-P9900") = 1
+                Dim Listen As Integer
+                Programm.DialogSchliessen(Of Form7)(Sub(d) Listen += 1)
+                Programm.DialogSchliessen(Of Form7)(Sub(d) Listen += 1)
+                Programm.Klicken(f, "BeendenToolStripMenuItem")
+                Assert.False(f.Visible)
+                Assert.Equal(1, Programm.Meldungen.Where(Function(m) m = "F-F01-P9900").Count())
+                Assert.Equal(1, Listen)
+            End Sub)
     End Sub
 
     ''' <summary>The switch saves first; a plan with errors stays in the editor, a valid one goes on to the duty plan.</summary>
