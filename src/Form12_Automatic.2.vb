@@ -211,7 +211,6 @@ Partial Public Class Form12_Automatic
         P01_DetailAnzeigeVorbereiten()
         P02_DetailsAnzeigen()
 
-        HoechsteZugID = 0
         KzAusrichtErfolgt = False
 
         KontakteErmittelnToolStripMenuItem.ForeColor = Color.Gray

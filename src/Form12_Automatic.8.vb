@@ -726,6 +726,7 @@ Partial Public Class Form12_Automatic
         ' Loeschen Zugtabelle Anlauf 1.
         '
         ZugInd = 0
+        ReDim ZugTab(ZugDim)
         ' P92 only ever raises HoechsteZugID, so this reset drops the previous layout's value.
         HoechsteZugID = 0
 

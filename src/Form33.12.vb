@@ -392,6 +392,8 @@ Partial Public Class Form33
         'von oben nach unten und innerhalb einer Zeile von links nach rechts.
         Dim Indexweiche As Int16 = 0
         Dim Symbolnr As Byte
+        ReDim PlanEx_Main.WeiGleisNr(PlanEx_Main.WeiGleisNrDim)
+        ReDim PlanEx_Main.WeiGleisGrust(PlanEx_Main.WeiGleisNrDim)
         For y As Byte = 0 To SteuStr_Y_High '   y = 0, 1, 2... (1,2... lfd. Gleisbelegung in y-Richtung)
             For x As Byte = 0 To SteuStr_X_High '   x = 0, 1, 2... (1,2... lfd. Gleisbelegung in x-Richtung)
                 Symbolnr = SteuStreck_Symbol(x, y)

@@ -309,6 +309,10 @@ M02_Exit:
             Gleis_Abstand = PlanEx_Main.GlAnl_Abstand
             Gleis_Winkel = PlanEx_Main.GlAnl_Winkel
             Gleis_Radius = PlanEx_Main.GlAnl_Radius
+            ' The check set the shared switch lengths from the refused values: set them again from
+            ' the stored ones; the refusal stands.
+            PlanEx_Main.P65_BlockParameterLesen(Gleis_Winkel, Gleis_Abstand, Gleis_Radius, 0)
+            PlanEx_Main.KzSymbolFehler = True
         Else
             'Gleisstileid ermitteln
             PlanEx_Main.GlAnl_Stil = ComboBox1.Text

@@ -231,6 +231,30 @@ Public Class AutomatikTests
     End Sub
 
     <Fact>
+    Public Sub A3_AbgewieseneGrunddaten_LassenDieWeichenlaengenDerGeltendenDaten()
+        Automatik(
+            Sub(Haupt, F12)
+                PlanLaden(F12)
+                Dim Vorher = PlanEx_Main.Weichen_Lng_Gerade_Lang
+                ' spacing 3, angle 19, radius 1000: each box accepts its value, the combination is refused
+                ImDialog(Of Form4)(
+                    Sub(f)
+                        For Each Eingabe In {"TextBox3=3", "TextBox4=19", "TextBox5=1000"}
+                            Dim Feld = Programm.Steuerelement(Of TextBox)(f, Eingabe.Split("="c)(0))
+                            Feld.Text = Eingabe.Split("="c)(1)
+                            GetType(Control).GetMethod("OnValidating", Alle).Invoke(Feld, {New ComponentModel.CancelEventArgs()})
+                        Next
+                        Programm.Klicken(f, "Button2")
+                        Programm.Klicken(f, "Button3")
+                    End Sub)
+                Programm.Klicken(F12, "Button4")
+                Assert.Equal({"E-F04-P0100"}, Programm.Meldungen)
+                Assert.False(PlanEx_Main.KzGruDaAend)
+                Assert.Equal(Vorher, PlanEx_Main.Weichen_Lng_Gerade_Lang)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub A4_Ausrichten_PrueftDieEingabenUndSetztBezugsgleisUndPosition()
         Automatik(
             Sub(Haupt, F12)
@@ -261,6 +285,26 @@ Public Class AutomatikTests
                 Assert.Equal(210.0F, Form12_Automatic.Plx_NeuePos_Y)
                 Assert.Equal(90.0F, Form12_Automatic.Plx_NeuePos_W)
                 Assert.True(Form12_Automatic.KzAusrichtErfolgt)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A5_ZweiteEEPAnlage_Form20ListetNurDerenZuege()
+        Automatik(
+            Sub(Haupt, F12)
+                File.WriteAllText(EEPAnlage("Bahnhof_Nord"), "<sutrackp><Fuhrpark FuhrparkID=""1""><Zugverband ZugID=""1"" name=""#GBDJN012"" />" &
+                                  "<Zugverband ZugID=""2"" name=""#PCSNJ007"" /></Fuhrpark></sutrackp>")
+                EEPAnlageWaehlen(F12, EEPAnlage("Bahnhof_Nord"))
+                EEPAnlageWaehlen(F12, EEPAnlage("Beispiel"))
+                Dim Liste As New List(Of String)
+                ImDialog(Of Form20)(
+                    Sub(f)
+                        Liste.AddRange(Programm.Steuerelement(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(z) z.SubItems(2).Text))
+                        Programm.Klicken(f, "Button2")
+                    End Sub)
+                Programm.Klicken(F12, "Button8")
+                Assert.Equal({"#XAEJN001"}, Liste)
+                Assert.Equal(1S, PlanEx_Main.ZugInd)
             End Sub)
     End Sub
 
@@ -354,6 +398,26 @@ Public Class AutomatikTests
                 ' Options keep their sounds and the element after them stays
                 Assert.Equal({"Options", "Kamera"}, Neu.Root.Elements().Skip(4).Select(Function(e) e.Name.LocalName))
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A7_Einbauen_NachBeendenUndWiederOeffnen_SetztDasSchaltautoEin()
+        Automatik(
+            Sub(Haupt, F12)
+                ' plan and EEP layout stay chosen from the first opening
+                File.Delete(EEPAnlage("Beispiel_Neu"))
+                PlanEx_Main.sTest = False
+                Programm.Klicken(F12, "Button5")
+                Assert.Empty(Programm.Meldungen)
+                Dim Auto = XDocument.Load(EEPAnlage("Beispiel_Neu")).Descendants("Zugverband").Last()
+                Assert.Equal({"#SchaltAuto;003", "5"}, {CStr(Auto.@name), Auto.@ZugID})
+            End Sub,
+            Vorher:=Sub(h) Oeffnen(h,
+                Sub(hh, f)
+                    PlanLaden(f)
+                    EEPAnlageWaehlen(f, EEPAnlage("Beispiel"))
+                    Programm.Klicken(f, "BeendenToolStripMenuItem")
+                End Sub))
     End Sub
 
     <Fact>

@@ -187,6 +187,29 @@ Public Class ExportTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Export_Zweimal_ZweiterExportSchreibtNurSeineWeichenUndDieAnlageLaesstSichLaden()
+        Dienstplan(
+            Sub(f)
+                BeispielLaden(f)
+                PlanEx_Main.BauAuspraegung = 0
+                Exportieren(f)
+                ' lines 3 and 4 deleted (their targets D and F stay without a start: "Ja", export anyway)
+                PlanEx_Main.DiPla_Index = 2
+                Programm.MeldungsAntwort("W-F08-P0205") = 1
+                Exportieren(f)
+                Assert.Equal({"W-F08-P0205"}, Programm.Meldungen)
+                ' every switch default lies within the control sections of this export
+                Dim Anlage = File.ReadAllLines(PlanEx_Main.GlAnl_PfadName)
+                Dim Anzahl = CInt(Anlage.Single(Function(z) z.StartsWith("AnzStrassenSKM=")).Substring(15))
+                Assert.All(Anlage.Where(Function(z) z.StartsWith("WchenGrdStMFuer=")), Sub(z) Assert.InRange(CInt(z.Substring(16, 5)), 0, Anzahl))
+                DateiWaehlen(Programm.Steuerelement(Of FileDialog)(f, "OpenFileDialog1"), PlanEx_Main.GlAnl_PfadName)
+                Programm.Klicken(f, "PlanExAnlageEinlesenToolStripMenuItem")
+                Assert.Equal(2, PlanEx_Main.DiPla_Index)
+                Assert.Equal({"W-F08-P0205"}, Programm.Meldungen)
+            End Sub)
+    End Sub
+
     ''' <summary>The start/target pairs of the GBS switch routes the last export found.</summary>
     Private Shared Function GbsStrassen() As List(Of String)
         Dim Liste As New List(Of String)
@@ -250,6 +273,31 @@ Public Class ExportTests
                 Exportieren(f)
                 Assert.Equal(Vorher.Skip(1), GbsStrassen())
                 PlanEx_Main.AllgWeiAus_Ind = 0
+            End Sub, Gbs:=True)
+    End Sub
+
+    <Fact>
+    Public Sub Export_MitGbs_JederGbsPlanEintragTraegtDenNamenSeinesSymbols()
+        Dienstplan(
+            Sub(f)
+                BeispielLaden(f)
+                PlanEx_Main.P47_GBS_SymbolTabelleAufbauen(False)
+                PlanEx_Main.BauAuspraegung = 0
+                Programm.Dialog(Of Form29)(
+                    Sub(d)
+                        Programm.Steuerelement(Of RadioButton)(d, "RadioButton1").Checked = True
+                        Programm.Klicken(d, "Button1")
+                    End Sub)
+                Exportieren(f)
+                Assert.Empty(Programm.Meldungen)
+                ' the name starts in column 65, where the record's template holds "x" (and a record
+                ' without a name keeps the first letter of the name before)
+                Dim Namen = File.ReadAllLines(PlanEx_Main.GlAnl_PfadName).Where(Function(z) z.StartsWith("GBSPlan=")).
+                    Select(Function(z) z.Substring(64).Trim()).ToList()
+                Assert.Equal({"Anschaltgleis", "Reset", "Status", "Logo"}, Namen.Take(4))
+                Dim Tabelle = File.ReadAllLines(Path.Combine(Application.StartupPath, "Einstellungen", "GBS_Parm_V7.txt")).
+                    Where(Function(z) Not z.StartsWith("-")).Select(Function(z) z.Substring(4, 45).Trim()).ToList()
+                Assert.All(Namen, Sub(n) Assert.Contains(n, Tabelle))
             End Sub, Gbs:=True)
     End Sub
 
