@@ -57,7 +57,6 @@ Public Class ExportTests
             End Sub)
     End Sub
 
-
     ''' <summary>
     ''' Loads the sample layout with its duty plan through the window's Datei menu, from the
     ''' program's layout folder (where an export rewrites it).
@@ -243,6 +242,13 @@ Public Class ExportTests
                 Dim Anlage = File.ReadAllLines(PlanEx_Main.GlAnl_PfadName)
                 Assert.Contains("GBSGewuenscht=J", Anlage)
                 Assert.Contains(Anlage, Function(z) z.StartsWith("GBSPlan="))
+                ' each GBSPlan record carries its symbol's name from the table, from column 65, where the
+                ' record's template holds "x" (and a record without a name keeps the first letter of the one before)
+                Dim Namen = Anlage.Where(Function(z) z.StartsWith("GBSPlan=")).Select(Function(z) z.Substring(64).Trim()).ToList()
+                Assert.Equal({"Anschaltgleis", "Reset", "Status", "Logo"}, Namen.Take(4))
+                Dim Tabelle = File.ReadAllLines(Path.Combine(Application.StartupPath, "Einstellungen", "GBS_Parm_V7.txt")).
+                    Where(Function(z) Not z.StartsWith("-")).Select(Function(z) z.Substring(4, 45).Trim()).ToList()
+                Assert.All(Namen, Sub(n) Assert.Contains(n, Tabelle))
 
                 ' after the export: node and conflict displays, control sections (Form34), GBS routes (Form36)
                 Assert.NotEqual("------------", PlanEx_Main.GlAnl_Knoten(5, 3))
@@ -273,31 +279,6 @@ Public Class ExportTests
                 Exportieren(f)
                 Assert.Equal(Vorher.Skip(1), GbsStrassen())
                 PlanEx_Main.AllgWeiAus_Ind = 0
-            End Sub, Gbs:=True)
-    End Sub
-
-    <Fact>
-    Public Sub Export_MitGbs_JederGbsPlanEintragTraegtDenNamenSeinesSymbols()
-        Dienstplan(
-            Sub(f)
-                BeispielLaden(f)
-                PlanEx_Main.P47_GBS_SymbolTabelleAufbauen(False)
-                PlanEx_Main.BauAuspraegung = 0
-                Programm.Dialog(Of Form29)(
-                    Sub(d)
-                        Programm.Steuerelement(Of RadioButton)(d, "RadioButton1").Checked = True
-                        Programm.Klicken(d, "Button1")
-                    End Sub)
-                Exportieren(f)
-                Assert.Empty(Programm.Meldungen)
-                ' the name starts in column 65, where the record's template holds "x" (and a record
-                ' without a name keeps the first letter of the name before)
-                Dim Namen = File.ReadAllLines(PlanEx_Main.GlAnl_PfadName).Where(Function(z) z.StartsWith("GBSPlan=")).
-                    Select(Function(z) z.Substring(64).Trim()).ToList()
-                Assert.Equal({"Anschaltgleis", "Reset", "Status", "Logo"}, Namen.Take(4))
-                Dim Tabelle = File.ReadAllLines(Path.Combine(Application.StartupPath, "Einstellungen", "GBS_Parm_V7.txt")).
-                    Where(Function(z) Not z.StartsWith("-")).Select(Function(z) z.Substring(4, 45).Trim()).ToList()
-                Assert.All(Namen, Sub(n) Assert.Contains(n, Tabelle))
             End Sub, Gbs:=True)
     End Sub
 
