@@ -494,6 +494,7 @@ Lab_181_P35_Tueftle:
 
         Dim U_Dialog As Form5
         Dim aStrZi As Byte
+        Dim BauVorgabe As Byte = Vor_Bauausprae
 
         ' The question is asked only for a loaded layout other than "[Neu]". An empty name skips
         ' it, because an empty string equals Nothing.
@@ -514,6 +515,8 @@ Lab_181_P35_Tueftle:
 
         U_Dialog = New Form5
         U_Dialog.ShowDialog()
+        ' A build type changed in Form5 applies to the layout in hand.
+        If Vor_Bauausprae <> BauVorgabe Then BauAuspraegung = Vor_Bauausprae
 
         ' Plans are deleted after the dialog closes, whatever was chosen in it. Unlike in P40, the
         ' 52 signal entries are always cleared.

@@ -265,16 +265,17 @@ Partial Public Class Form8_DienstPlan
     End Sub
     Private Sub GBSDienstplanAnalogieToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GBSDienstplanAnalogieToolStripMenuItem.Click
 
-        ' The analogy switch also sets KzWeiStrAus. With analogy off, the next exclusion-menu
-        ' click takes the switch-off branch.
+        ' The analogy switch makes the exclusion menu usable (analogy off) or not (analogy on);
+        ' the exclusion marking is left off.
         If GlAnl_GBS_DiPlaAnalogie = True Then
             GBSDienstplanAnalogieToolStripMenuItem.Text = "GBS-DiPlan-Analogie ist aus - EINSCHALTEN"
             GlAnl_GBS_DiPlaAnalogie = False
-            KzWeiStrAus = True
+            KzGBSWeiStrAus = True
             GBSWeichenstraßenAusschließenToolStripMenuItem.ForeColor = Color.Black
         Else
             GBSDienstplanAnalogieToolStripMenuItem.Text = "GBS-DiPlan-Analogie ist ein - AUSSCHALTEN"
             GlAnl_GBS_DiPlaAnalogie = True
+            KzGBSWeiStrAus = False
             KzWeiStrAus = False
             GBSWeichenstraßenAusschließenToolStripMenuItem.ForeColor = Color.LightGray
         End If

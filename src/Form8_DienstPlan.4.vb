@@ -44,7 +44,7 @@ Partial Public Class Form8_DienstPlan
         End If
         'Wählbar ist ZeichnungsName, sobald eine Adresse bestimmt war
         If DiPla_Index = 0 And (GlAnl_Name = Nothing Or GlAnl_Name = "") Then Exit Sub
-        ' The previous cell is kept so the switch-setting branch can return to it.
+        ' The previous cell is kept; the layout file holds it as PosxAlt/PosyAlt.
         Posx_Alt = Posx
         Posy_Alt = Posy
         ' Integer division turns pixels into grid cells; e.g. e.X = 253 with GrPlanQua = 10 gives
@@ -122,12 +122,12 @@ Partial Public Class Form8_DienstPlan
                 If KzFehler = True Then Exit Sub    'Fehlerbehandlung bereits ausgeführt !
                 P16_WeichenStrMarkEntfernen()
                 ' Steps the target index back by one, so the slot of the last target is planned
-                ' again when control reaches P62.
+                ' again to that target's cell when control reaches P62.
                 DiPla_IndexZielGl -= 1
                 KzWegZwei = False
                 KzWeicheSchaltErl = True
-                Posx = Posx_Alt
-                Posy = Posy_Alt
+                Posx = StaZi_Gleis_X(DiPla_ZielGleise(DiPla_Index, DiPla_IndexZielGl))
+                Posy = StaZi_Gleis_Y(DiPla_ZielGleise(DiPla_Index, DiPla_IndexZielGl))
                 GoTo P62
             End If
             '-------------------------------------------------------------------------
@@ -147,22 +147,6 @@ Partial Public Class Form8_DienstPlan
             '      Es soll entweder eine weitere Startadresse definiert werden
             '      oder weitere Zieladr. ausgewählt bzw. die Ziele werden berechnet
             '-------------------------------------------------------------------------
-            KzDiePlOk = False
-            KzDiePlLoesch = False
-            KzDiePlUeb = False
-            KzDiePlAend = False
-            Button4.ForeColor = Grau
-            Button5.Image = Sym_DieZeiAend_Deakt
-            KzWegZwei = False
-            Button7.ForeColor = Grau
-            Button8.Image = Sym_StaZiLoesch_Deakt
-            Button9.ForeColor = Grau
-            KzFolgeZiel = False
-            KzFahrStrWahl = True
-            Button10.Image = FahrStrAkt_L
-            Button11.Image = FahrStrAkt_M
-            Button12.Image = FahrStrAkt_R
-            'Action-Button 14 braucht nicht verändert zu werden WeichenAnzeigeInaktiv
             '-------------------------------------------------------------------------
             '              Das letzte Gleissymbol wird nicht grau gezeichnet
             '              sondern immer in aktueller Farbe !
@@ -197,6 +181,23 @@ Partial Public Class Form8_DienstPlan
                     Exit Sub
                 End If
             End If
+            ' The buttons are reset only once the start is taken: a refused click leaves the line as it was.
+            KzDiePlOk = False
+            KzDiePlLoesch = False
+            KzDiePlUeb = False
+            KzDiePlAend = False
+            Button4.ForeColor = Grau
+            Button5.Image = Sym_DieZeiAend_Deakt
+            KzWegZwei = False
+            Button7.ForeColor = Grau
+            Button8.Image = Sym_StaZiLoesch_Deakt
+            Button9.ForeColor = Grau
+            KzFolgeZiel = False
+            KzFahrStrWahl = True
+            Button10.Image = FahrStrAkt_L
+            Button11.Image = FahrStrAkt_M
+            Button12.Image = FahrStrAkt_R
+            'Action-Button 14 braucht nicht verändert zu werden WeichenAnzeigeInaktiv
             P08_SymbolMarkieren("L", GlAnl_StartZiel(Posx, Posy))
             '... und Darstellung in grau anzeigen --> P09_SymbolNormalisieren
             GlAnl_Start(Posx, Posy) = 1         'Markiert Start-Gleis in GBS-Anlage
@@ -355,6 +356,7 @@ Bedingungen_Weichenschaltmarkierung_erfuellt:
             KzWegZwei = False
             Button7.ForeColor = Grau
             Button9.ForeColor = Grau
+            KzFolgeZiel = False
             KzFahrStrWahl = True
             ' Each route button shows its off image when its flag is set, otherwise its active
             ' image.

@@ -384,6 +384,7 @@ FilterListeFertig:
             Fehl_Art = "A"c
             Fehl_Code = "A-F08-P2200"              'Datei nicht vorhanden
             P99_FehlerBehandlung()
+            GlAnl_PfadName = Nothing
             Exit Sub
 
         End If
@@ -742,9 +743,9 @@ FilterListeFertig:
 
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' P22 runs before P21 so that GlAnl_PfadName and GlAnl_Name come from the newly
-            ' chosen file.
+            ' chosen file; a path outside Anlagen_20 writes nothing.
             P22_SaveFileDialog1()
-            P21_DienstPlanSpeichern()
+            If GlAnl_PfadName <> Nothing Then P21_DienstPlanSpeichern()
         End If
 
     End Sub

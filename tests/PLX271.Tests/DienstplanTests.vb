@@ -615,6 +615,109 @@ Public Class DienstplanTests
     End Sub
 
     <Fact>
+    Public Sub AbgewiesenerKlick_ZieleBleibenBestaetigbar()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Programm.MeldungsAntwort("F-F08-P4001") = 1
+                Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
+                Programm.Meldungen.Clear()
+                Zelle(f8, 1, 3)                         ' A
+                Zelle(f8, 3, 3)                         ' Ziel C
+                Zelle(f8, 1, 3)                         ' A als Ziel: abgewiesen, die Zeile bleibt
+                DetailsBestaetigen()
+                Programm.Klicken(f8, "Button4")         ' Ziel(e) OK
+                Assert.Equal({"E-F08-PB807"}, Programm.Meldungen.ToArray())
+                Assert.Equal(1, CInt(PlanEx_Main.DiPla_Index))
+                Assert.Equal(2, CInt(PlanEx_Main.DiPla_ZielGleise(0, 0)))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WeicheVorschreiben_NachAbgewiesenemKlick_PlantZumZiel()
+        ImDienstplan(
+            Sub(f8)
+                Einlesen(f8, Beispiel())
+                Programm.MeldungsAntwort("F-F08-P4001") = 1
+                Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
+                Programm.Klicken(f8, "PictureBox3")     ' speichern: A ist kein Startgleis mehr (P34)
+                Programm.Meldungen.Clear()
+                Zelle(f8, 11, 3)                        ' E
+                Zelle(f8, 1, 3)                         ' Ziel A, gerade über D
+                Zelle(f8, 12, 3)                        ' keine Weiche: abgewiesen
+                Zelle(f8, 9, 3)                         ' Weiche abzweigend vorschreiben: über F nach A
+                Dim Weg = Enumerable.Range(0, PlanEx_Main.DiPla_Weg_X.GetLength(2)).Select(Function(i) CInt(PlanEx_Main.DiPla_Weg_X(0, 0, i)) & "," & CInt(PlanEx_Main.DiPla_Weg_Y(0, 0, i))).ToArray()
+                Assert.Equal({"E-F08-P3500"}, Programm.Meldungen.ToArray())
+                Assert.Equal(0, CInt(PlanEx_Main.DiPla_ZielGleise(0, 0)))
+                Assert.Contains("8,4", Weg)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GBS_Analogie_SchaltetDasAusschliessenMenue()
+        Try
+            ImDienstplan(
+                Sub(f8)
+                    PlanEx_Main.GBS_Verfuegbar = True   ' GBS is licensed separately: the test's own switch
+                    Einlesen(f8, Beispiel())
+                    Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")          ' Analogie ein
+                    Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")  ' gesperrt
+                    Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")          ' Analogie aus
+                    Zelle(f8, 1, 3)                     ' A: Startgleis, kein Ausschluss
+                    Assert.False(PlanEx_Main.StaZi_GBS_Ausschluss(0))
+                    Assert.Equal(0, CInt(PlanEx_Main.DiPla_StartGleis(4)))
+                End Sub)
+        Finally
+            PlanEx_Main.GBS_Verfuegbar = False
+            PlanEx_Main.GlAnl_GBS_DiPlaAnalogie = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SpeichernUnter_AusserhalbAnlagen20_SchreibtNichts()
+        ImDienstplan(
+            Sub(f8)
+                Dim Datei = Beispiel()
+                Einlesen(f8, Datei)
+                File.Delete(Datei)
+                Dim Ordner = Path.Combine(Path.GetTempPath(), "plx271-anderer-ordner")
+                Directory.CreateDirectory(Ordner)
+                Dim Kopie = Path.Combine(Ordner, "Kopie.plx")
+                File.Delete(Kopie)
+                DateiWaehlen(Programm.Steuerelement(Of SaveFileDialog)(f8, "SaveFileDialog1"), Kopie)
+                Programm.Klicken(f8, "PictureBox4")
+                Assert.Contains("A-F08-P2200", Programm.Meldungen)
+                Assert.False(File.Exists(Datei))
+                Assert.False(File.Exists(Kopie))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ProgrammEinstellungen_BauTypGiltFuerDieAnlage()
+        Dim Datei = Path.Combine(Application.StartupPath, "Einstellungen", "Parameter_20.txt")
+        Dim Vorher = File.ReadAllText(Datei)
+        Dim Vorgabe = PlanEx_Main.Vor_Bauausprae
+        Try
+            ImDienstplan(
+                Sub(f8)
+                    Einlesen(f8, Beispiel())
+                    Programm.MeldungsAntwort("W-F08-P4100") = 1
+                    Antwort(Of Form5)(
+                        Sub(d)
+                            Programm.Steuerelement(Of ComboBox)(d, "ComboBox3").SelectedIndex = 2
+                            Programm.Klicken(d, "Button1")
+                        End Sub)
+                    Programm.Klicken(f8, "PictureBox5")
+                    Assert.Equal(2, CInt(PlanEx_Main.BauAuspraegung))
+                End Sub)
+        Finally
+            File.WriteAllText(Datei, Vorher)
+            PlanEx_Main.Vor_Bauausprae = Vorgabe
+            PlanEx_Main.BauAuspraegung = 0
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub HilfeUndLinks_StartenLeserUndBrowser()
         ImDienstplan(
             Sub(f8)
