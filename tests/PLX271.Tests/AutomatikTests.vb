@@ -527,6 +527,7 @@ Public Class AutomatikTests
                 TakEintrag(2, "X"c, "M"c, 2, 3, "X"c)
                 ' P20 compares each G track with the alignment track (address A, in square 0/0 here);
                 ' P32 collects the sounds of the one duty-plan row
+                Form12_Automatic.Plx_Endgleis = 0
                 PlanEx_Main.StaZi_Gleis_X(0) = 0 : PlanEx_Main.StaZi_Gleis_Y(0) = 0
                 PlanEx_Main.DiPla_Index = 1 : PlanEx_Main.DiPla_KzSoundH(0) = False : PlanEx_Main.DiPla_KzSoundF(0) = False
                 Dim F12 As New Form12_Automatic
