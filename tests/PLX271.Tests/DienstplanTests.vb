@@ -90,6 +90,13 @@ Public Class DienstplanTests
         Programm.Dialog(Of T)(Sub(f) f.BeginInvoke(New MethodInvoker(Sub() Aktion(f))))
     End Sub
 
+    ''' <summary>Reads the sample and deletes its whole duty plan ("Ja" to F-F08-P4001).</summary>
+    Private Shared Sub BeispielOhnePlan(f8 As Form8_DienstPlan)
+        Einlesen(f8, Beispiel())
+        Programm.MeldungsAntwort("F-F08-P4001") = 1
+        Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
+    End Sub
+
     ''' <summary>Form9 "Details zum Dienst-Plan": all standard features chosen, then "bestätigen und übernehmen".</summary>
     Friend Shared Sub DetailsBestaetigen()
         Antwort(Of Form9)(
@@ -128,9 +135,7 @@ Public Class DienstplanTests
     Public Sub ZeilePlanen_StartZielUndDetails_NachGanzemDienstplanLoeschen()
         ImDienstplan(
             Sub(f8)
-                Einlesen(f8, Beispiel())
-                Programm.MeldungsAntwort("F-F08-P4001") = 1
-                Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
+                BeispielOhnePlan(f8)
                 Assert.Equal(0, CInt(PlanEx_Main.DiPla_Index))
                 Zelle(f8, 1, 3)                         ' A: Startgleis
                 Zelle(f8, 3, 3)                         ' C: Zielgleis, Weg über (2,3)
@@ -520,9 +525,7 @@ Public Class DienstplanTests
     Public Sub Details_Form9_FilterGeschwindigkeitUndWiderspruch()
         ImDienstplan(
             Sub(f8)
-                Einlesen(f8, Beispiel())
-                Programm.MeldungsAntwort("F-F08-P4001") = 1
-                Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
+                BeispielOhnePlan(f8)
                 Programm.Meldungen.Clear()
                 ' A → C: first without any feature, then all features
                 Zelle(f8, 1, 3)
@@ -620,9 +623,7 @@ Public Class DienstplanTests
     Public Sub AbgewiesenerKlick_ZieleBleibenBestaetigbar()
         ImDienstplan(
             Sub(f8)
-                Einlesen(f8, Beispiel())
-                Programm.MeldungsAntwort("F-F08-P4001") = 1
-                Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
+                BeispielOhnePlan(f8)
                 Programm.Meldungen.Clear()
                 Zelle(f8, 1, 3)                         ' A
                 Zelle(f8, 3, 3)                         ' Ziel C
@@ -639,9 +640,7 @@ Public Class DienstplanTests
     Public Sub WeicheVorschreiben_NachAbgewiesenemKlick_PlantZumZiel()
         ImDienstplan(
             Sub(f8)
-                Einlesen(f8, Beispiel())
-                Programm.MeldungsAntwort("F-F08-P4001") = 1
-                Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
+                BeispielOhnePlan(f8)
                 Programm.Klicken(f8, "PictureBox3")     ' speichern: A ist kein Startgleis mehr (P34)
                 Programm.Meldungen.Clear()
                 Zelle(f8, 11, 3)                        ' E
