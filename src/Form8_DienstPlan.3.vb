@@ -266,7 +266,8 @@ Partial Public Class Form8_DienstPlan
     Private Sub GBSDienstplanAnalogieToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GBSDienstplanAnalogieToolStripMenuItem.Click
 
         ' The analogy switch makes the exclusion menu usable (analogy off) or not (analogy on);
-        ' the exclusion marking is left off.
+        ' an exclusion mode still on ends as the exclusion menu's own "off" branch ends it.
+        If GlAnl_GBS_DiPlaAnalogie = False And KzWeiStrAus = True Then GBSWeichenstraßenAusschließenToolStripMenuItem_Click(sender, e)
         If GlAnl_GBS_DiPlaAnalogie = True Then
             GBSDienstplanAnalogieToolStripMenuItem.Text = "GBS-DiPlan-Analogie ist aus - EINSCHALTEN"
             GlAnl_GBS_DiPlaAnalogie = False

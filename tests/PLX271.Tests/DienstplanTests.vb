@@ -661,7 +661,10 @@ Public Class DienstplanTests
                 Sub(f8)
                     PlanEx_Main.GBS_Verfuegbar = True   ' GBS is licensed separately: the test's own switch
                     Einlesen(f8, Beispiel())
-                    Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")          ' Analogie ein
+                    Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")  ' Ausschluss ein
+                    Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")          ' Analogie ein: beendet ihn
+                    Assert.Equal(Drawing.Color.LightSteelBlue, Programm.Steuerelement(Of GroupBox)(f8, "GroupBox5").BackColor)
+                    Assert.False(Programm.Steuerelement(Of Boolean)(f8, "KzSperreDetailAnz"))
                     Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")  ' gesperrt
                     Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")          ' Analogie aus
                     Zelle(f8, 1, 3)                     ' A: Startgleis, kein Ausschluss
