@@ -20,6 +20,15 @@ Partial Public Class Form1_EditMain
 	Dim WechselText3 As String = " Mit 'OK' wechseln Sie in die gewünschte Funktion - mit 'Abbrechen' bleiben Sie hier."
 	Dim WechselText4 As String = " Wenn Sie beabsichtigen, in die gewünschte Funktion zu wechseln, sollten Sie diese Anlage hier vorher noch sichern! Mit 'Ja' sichern Sie diese Anlage und wechseln in die gewünschte Funktion -  mit 'Nein' wechseln Sie ohne Sicherung in die gewünschte Funktion -  mit 'Abbrechen' bleiben Sie hier."
 	
+	''' <summary>
+	''' Under Mono the form's Refresh does not repaint PictureBox8 inside Panel1, so a plan change
+	''' would not show until something else repaints it; it is refreshed here too.
+	''' </summary>
+	Public Overrides Sub Refresh()
+		MyBase.Refresh()
+		PictureBox8.Refresh()
+	End Sub
+	
 	Protected Overrides Sub OnLoad(ByVal e As EventArgs)
 		
 		With OpenFileDialog1

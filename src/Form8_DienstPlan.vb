@@ -118,4 +118,13 @@ Partial Public Class Form8_DienstPlan
     Friend WithEvents Button6 As System.Windows.Forms.Button
     Friend WithEvents Button7 As System.Windows.Forms.Button
 
+    ''' <summary>
+    ''' Under Mono the form's Refresh does not repaint PictureBox8 inside Panel1, so a plan change
+    ''' would not show until something else repaints it; it is refreshed here too.
+    ''' </summary>
+    Public Overrides Sub Refresh()
+        MyBase.Refresh()
+        PictureBox8.Refresh()
+    End Sub
+
 End Class

@@ -311,9 +311,13 @@ Public Class EditorTests
                 Setzen(f, 0, 50, 50)
                 Dim Richtungen = {("Button37", 49, 49), ("Button34", 50, 49), ("Button38", 51, 49), ("Button33", 49, 50),
                                   ("Button35", 51, 50), ("Button39", 49, 51), ("Button36", 50, 51), ("Button40", 51, 51)}
+                Dim Gezeichnet As Integer
+                AddHandler Programm.Steuerelement(Of PictureBox)(f, "PictureBox8").Paint, Sub() Gezeichnet += 1
                 For Each r In Richtungen
                     Markieren(f, 50, 50)
+                    Gezeichnet = 0
                     Programm.Klicken(f, r.Item1)
+                    Assert.True(Gezeichnet > 0, "the copy shows on the plan at once")
                     Assert.Equal(0, CInt(PlanEx_Main.GlAnl_GleisSymbol(r.Item2, r.Item3)))
                     Assert.Equal(PlanEx_Main.GlAnl_Ausrichtung(50, 50), PlanEx_Main.GlAnl_Ausrichtung(r.Item2, r.Item3))
                     Assert.Equal(r.Item2, CInt(PlanEx_Main.Posx))
