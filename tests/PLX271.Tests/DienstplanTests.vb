@@ -97,6 +97,21 @@ Public Class DienstplanTests
         Programm.Klicken(f8, "GanzenDienstplanLöschenToolStripMenuItem")
     End Sub
 
+    ''' <summary>The duty plan on the sample with GBS (licensed separately: the test's own switch); both switches are reset afterwards.</summary>
+    Private Shared Sub MitGBS(Aktion As Action(Of Form8_DienstPlan))
+        Try
+            ImDienstplan(
+                Sub(f8)
+                    PlanEx_Main.GBS_Verfuegbar = True
+                    Einlesen(f8, Beispiel())
+                    Aktion(f8)
+                End Sub)
+        Finally
+            PlanEx_Main.GBS_Verfuegbar = False
+            PlanEx_Main.GlAnl_GBS_DiPlaAnalogie = False
+        End Try
+    End Sub
+
     ''' <summary>Form9 "Details zum Dienst-Plan": all standard features chosen, then "bestätigen und übernehmen".</summary>
     Friend Shared Sub DetailsBestaetigen()
         Antwort(Of Form9)(
@@ -472,29 +487,22 @@ Public Class DienstplanTests
 
     <Fact>
     Public Sub GBS_AusschlussUndAnalogie()
-        Try
-            ImDienstplan(
-                Sub(f8)
-                    PlanEx_Main.GBS_Verfuegbar = True   ' GBS is licensed separately: the test's own switch
-                    Einlesen(f8, Beispiel())
-                    Assert.True(Programm.Steuerelement(Of ToolStripMenuItem)(f8, "GBSDienstplanAnalogieToolStripMenuItem").Available)
-                    Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")
-                    Zelle(f8, 1, 3)                     ' A wird ausgeschlossen
-                    Assert.True(PlanEx_Main.StaZi_GBS_Ausschluss(0))
-                    Zelle(f8, 1, 3)                     ' und wieder zugelassen
-                    Assert.False(PlanEx_Main.StaZi_GBS_Ausschluss(0))
-                    Zelle(f8, 1, 3)
-                    Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")
-                    Programm.Klicken(f8, "PictureBox3")  ' speichern und wieder einlesen: der Ausschluss bleibt
-                    Einlesen(f8, Path.Combine(Application.StartupPath, "Anlagen_20", "Beispiel.plx"))
-                    Assert.True(PlanEx_Main.StaZi_GBS_Ausschluss(0))
-                    Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")
-                    Assert.True(PlanEx_Main.GlAnl_GBS_DiPlaAnalogie)
-                End Sub)
-        Finally
-            PlanEx_Main.GBS_Verfuegbar = False
-            PlanEx_Main.GlAnl_GBS_DiPlaAnalogie = False
-        End Try
+        MitGBS(
+            Sub(f8)
+                Assert.True(Programm.Steuerelement(Of ToolStripMenuItem)(f8, "GBSDienstplanAnalogieToolStripMenuItem").Available)
+                Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")
+                Zelle(f8, 1, 3)                     ' A wird ausgeschlossen
+                Assert.True(PlanEx_Main.StaZi_GBS_Ausschluss(0))
+                Zelle(f8, 1, 3)                     ' und wieder zugelassen
+                Assert.False(PlanEx_Main.StaZi_GBS_Ausschluss(0))
+                Zelle(f8, 1, 3)
+                Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")
+                Programm.Klicken(f8, "PictureBox3")  ' speichern und wieder einlesen: der Ausschluss bleibt
+                Einlesen(f8, Path.Combine(Application.StartupPath, "Anlagen_20", "Beispiel.plx"))
+                Assert.True(PlanEx_Main.StaZi_GBS_Ausschluss(0))
+                Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")
+                Assert.True(PlanEx_Main.GlAnl_GBS_DiPlaAnalogie)
+            End Sub)
     End Sub
 
     <Fact>
@@ -656,25 +664,18 @@ Public Class DienstplanTests
 
     <Fact>
     Public Sub GBS_Analogie_SchaltetDasAusschliessenMenue()
-        Try
-            ImDienstplan(
-                Sub(f8)
-                    PlanEx_Main.GBS_Verfuegbar = True   ' GBS is licensed separately: the test's own switch
-                    Einlesen(f8, Beispiel())
-                    Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")  ' Ausschluss ein
-                    Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")          ' Analogie ein: beendet ihn
-                    Assert.Equal(Drawing.Color.LightSteelBlue, Programm.Steuerelement(Of GroupBox)(f8, "GroupBox5").BackColor)
-                    Assert.False(Programm.Steuerelement(Of Boolean)(f8, "KzSperreDetailAnz"))
-                    Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")  ' gesperrt
-                    Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")          ' Analogie aus
-                    Zelle(f8, 1, 3)                     ' A: Startgleis, kein Ausschluss
-                    Assert.False(PlanEx_Main.StaZi_GBS_Ausschluss(0))
-                    Assert.Equal(0, CInt(PlanEx_Main.DiPla_StartGleis(4)))
-                End Sub)
-        Finally
-            PlanEx_Main.GBS_Verfuegbar = False
-            PlanEx_Main.GlAnl_GBS_DiPlaAnalogie = False
-        End Try
+        MitGBS(
+            Sub(f8)
+                Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")  ' Ausschluss ein
+                Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")          ' Analogie ein: beendet ihn
+                Assert.Equal(Drawing.Color.LightSteelBlue, Programm.Steuerelement(Of GroupBox)(f8, "GroupBox5").BackColor)
+                Assert.False(Programm.Steuerelement(Of Boolean)(f8, "KzSperreDetailAnz"))
+                Programm.Klicken(f8, "GBSWeichenstraßenAusschließenToolStripMenuItem")  ' gesperrt
+                Programm.Klicken(f8, "GBSDienstplanAnalogieToolStripMenuItem")          ' Analogie aus
+                Zelle(f8, 1, 3)                     ' A: Startgleis, kein Ausschluss
+                Assert.False(PlanEx_Main.StaZi_GBS_Ausschluss(0))
+                Assert.Equal(0, CInt(PlanEx_Main.DiPla_StartGleis(4)))
+            End Sub)
     End Sub
 
     <Fact>
