@@ -268,6 +268,7 @@ FilterFertig:
         ' Numbering starts from this layout's highest ids, not from an earlier build of this window.
         EEP_KoZiel_High = 0 : EEP_KeyId_High = 0 : SchaSig_Index = 0 : StreSig_Index = 0
         ' Execution of reading XML-File
+        Try
         While ReadXML.Read()
             ' This counts every node read and is not reset here.
             AnzReads = AnzReads + 1
@@ -395,7 +396,9 @@ FilterFertig:
                     End While
             End Select
         End While
-        ReadXML.Close()
+        Finally
+            ReadXML.Close()
+        End Try
 
         ' The last track has no following "Gleis" node, so it is flushed once more here after the
         ' loop.

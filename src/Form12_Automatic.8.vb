@@ -733,6 +733,7 @@ Partial Public Class Form12_Automatic
         '
         ' Einlesevorgang.
         '
+        Try
         While reader1.Read
 
             ' End tags match too. They carry no attributes, so the inner loops do nothing for
@@ -791,10 +792,12 @@ Partial Public Class Form12_Automatic
 
         End While
 
+        Finally
         '
         ' Schliessen File.
         '
         reader1.Close()
+        End Try
 
         '
         ' Ende End Private Sub P92_ZuegeErmitteln().

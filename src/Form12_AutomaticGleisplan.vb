@@ -305,6 +305,7 @@ Partial Public Class Form12_Automatic
 		AnzReads = 0
 
     '*** Einleitung der Ausgabesequenz -----------------------------------------------
+		Try
 		XmlWrite.WriteStartDocument()
 		
     '*** Schleife bis Ende des Files --------------------
@@ -438,7 +439,9 @@ Partial Public Class Form12_Automatic
 		End While
 		
     '*** Abschuß der Sequenz
+		Finally
 		XmlRead.Close()
 		XmlWrite.Close()
+		End Try
 	End Sub
 End Class
