@@ -37,6 +37,7 @@ Partial Public Class Form12_Automatic
         Dim XmlKzLeer As Boolean = XmlReaderPLx.IsEmptyElement
         AnzReads = 0
         Plx_VersNr = Nothing
+        Try
         XmlWriter.WriteStartDocument()
         Do While XmlReaderPLx.Read
             AnzReads = AnzReads + 1
@@ -63,6 +64,7 @@ Partial Public Class Form12_Automatic
                                 Select Case Xml_NodeType(x)
                                     Case 1 'XmlNodeType.Element
                                         XmlWriter.WriteStartElement(Xml_Name(x))
+                                        If Xml_NodeType(x + 1) <> 2 And Xml_KzLeer(x) Then XmlWriter.WriteEndElement()
                                     Case 2 'XmlNodeType.Attribute
                                         XmlWriter.WriteAttributeString(Xml_Name(x), Xml_Value(x))
                                         ' An empty element produces no EndElement node, so it is
@@ -152,8 +154,10 @@ Partial Public Class Form12_Automatic
                     End If
             End Select
         Loop
+        Finally
         XmlReaderPLx.Close()
         XmlWriter.Close()
+        End Try
     End Sub
     '== Platz in der Tab.bereitstellen
     Private Sub P13_NaechsterTabellenPlatz(ByRef x As Long, ByRef d As Long)
@@ -288,6 +292,7 @@ Partial Public Class Form12_Automatic
         Next Zi
         Dim XmlReaderPlx As New XmlTextReader(AdrPlxAuto)
         XmlReaderPlx.XmlResolver = Nothing
+        Try
         '== Referenzlisten lesen / bearbeiten ==
         Do While XmlReaderPlx.Read
             Select Case XmlReaderPlx.NodeType
@@ -299,9 +304,9 @@ Partial Public Class Form12_Automatic
                         End While
                     End If
                     If XmlReaderPlx.Name = "KontaktZiel" Then '== Kontakt 
-                        ' ReadElementString leaves the reader on the node after the closing tag.
-                        ' The attribute loop below then looks at that node.
-                        Gleis_2 = CShort(XmlReaderPlx.ReadElementString)
+                        ' ReadString leaves the reader on the closing tag, so the loop's next Read
+                        ' continues with the node after it.
+                        Gleis_2 = CShort(XmlReaderPlx.ReadString)
                         ZaehlRefKontaktZiel(CInt(Gleis_2)) = ZaehlRefKontaktZiel(CInt(Gleis_2)) + 1
                         RefStandortKontakt(Gleis_2) = Gleis_1
                     End If
@@ -332,7 +337,9 @@ Partial Public Class Form12_Automatic
                     End While
             End Select
         Loop
+        Finally
         XmlReaderPlx.Close()
+        End Try
         '======= Abprüfung #1  Kontaktziel_1 = Signal_1  =======
         KzFehler = False
         ' Target 0 is not checked. A target with no contact and no signal passes.
