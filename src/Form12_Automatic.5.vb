@@ -122,6 +122,7 @@ Partial Public Class Form12_Automatic
         ' A UTF8Encoding made with the default constructor writes no byte order mark, although the
         ' declaration still names UTF-8.
         Dim xmlw As XmlTextWriter = New XmlTextWriter(Dummy, Encoding8)
+        Try
 
         ' Before the first Read the reader is on no node, so this gives False. The flag is set
         ' again for each element.
@@ -243,6 +244,9 @@ Partial Public Class Form12_Automatic
                             Select Case Xml_NodeType(StLe)
                                 Case XmlNodeType.Element
                                     xmlw.WriteStartElement(Xml_Name(StLe))
+                                    If Xml_NodeType(StLe + 1) <> XmlNodeType.Attribute And Xml_KzLeer(StLe) Then
+                                        xmlw.WriteEndElement()
+                                    End If
 
                                 Case XmlNodeType.Attribute
                                     xmlw.WriteAttributeString(Xml_Name(StLe), Xml_Value(StLe))
@@ -362,8 +366,10 @@ Partial Public Class Form12_Automatic
             End Select
         End While
 
-        xmlr.Close()                              ' Schließen der Files
-        xmlw.Close()
+        Finally
+            xmlr.Close()                              ' Schließen der Files
+            xmlw.Close()
+        End Try
 
     End Sub
 
@@ -429,7 +435,7 @@ Partial Public Class Form12_Automatic
     Private Sub P32_SoundsErmitteln()
         'In dieser Routine werden die benötigten Sounds ermittelt
 
-        Dim DP, DK As Byte
+        Dim DP As Integer, DK As Byte
         Dim Kz_Name As Boolean
 
         ' Collects distinct sound names from the H and F columns into arrays counted from 1; slot
