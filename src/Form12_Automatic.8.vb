@@ -302,6 +302,7 @@ Partial Public Class Form12_Automatic
         reader1.XmlResolver = Nothing
         ' UTF8Encoding without arguments writes no byte order mark.
         Dim writer As New XmlTextWriter(Pfad_PlanEx & "TempFile\PlxTemp2.Xml", Temp1)
+        Try
         KZL = reader1.IsEmptyElement
         AnzReads = 0
 
@@ -474,11 +475,13 @@ Partial Public Class Form12_Automatic
         End While
 
 
+        Finally
         '
         ' Schliessen Temp-Dateien.
         '
         reader1.Close()
         writer.Close()
+        End Try
 
 
         '
@@ -611,8 +614,9 @@ Partial Public Class Form12_Automatic
                 P65_BlockParameterLesen(GlAnl_Winkel, GlAnl_Abstand, GlAnl_Radius, 1)
 
                 If KzGeneralStop Then
-                    ' Close does not leave this method; the steps below still run.
+                    ' Close does not leave this method, so it is left here explicitly.
                     Me.Close()
+                    Exit Sub
                 End If
 
 
@@ -623,6 +627,7 @@ Partial Public Class Form12_Automatic
                     Fehl_Detail = True
                     P99_FehlerBehandlung()
                     Me.Close()
+                    Exit Sub
                 End If
 
                 '
