@@ -109,5 +109,6 @@ HMeldung:
         KzFehler = True
         Dim FM As New Form24
         FM.ShowDialog()
+        FM.Dispose()
     End Sub
 End Class
