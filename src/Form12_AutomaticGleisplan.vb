@@ -328,6 +328,7 @@ Partial Public Class Form12_Automatic
               Select Case Xml_NodeType(i)
                 Case Xml.XmlNodeType.Element '1
                   XmlWrite.WriteStartElement(Xml_Name(i))
+                  If Xml_NodeType(i + 1) <> 2 And Xml_KzLeer(i) Then XmlWrite.WriteEndElement()
                 Case Xml.XmlNodeType.Attribute '2
                   XmlWrite.WriteAttributeString(Xml_Name(i), Xml_Value(i))
                   ' An empty element has no end node, so it is closed after its last attribute. A
