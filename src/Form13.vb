@@ -49,6 +49,7 @@ Partial Public Class Form13
 
         Dim FP As New Form14
         FP.ShowDialog()
+        FP.Dispose()
 
     End Sub
 
@@ -56,6 +57,7 @@ Partial Public Class Form13
         ' --- Balken 
         Dim FP As New Form32
         FP.ShowDialog()
+        FP.Dispose()
 
     End Sub
 

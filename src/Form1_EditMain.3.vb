@@ -562,6 +562,7 @@ Partial Public Class Form1_EditMain
         Dim MeineForm As New Form13
 
         MeineForm.ShowDialog()
+        MeineForm.Dispose()
 
     End Sub
 

@@ -407,6 +407,7 @@ Partial Public Class Form8_DienstPlan
     Private Sub P30_DetailsAnzeigen()
         Dim DienstplanInfo As New Form13
         DienstplanInfo.ShowDialog()
+        DienstplanInfo.Dispose()
     End Sub
     '#######################################################################################################################################################
     Private Sub P31_FehlendeZieleFeststellen(ByRef KzZielFehltKonflikt As Boolean, ByRef FehlerDA As Byte)
