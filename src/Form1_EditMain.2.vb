@@ -518,7 +518,7 @@ Partial Public Class Form1_EditMain
 
     Private Sub PictureBox8_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox8.MouseMove
 
-        Dim Posx1, Posy1 As Byte
+        Dim Posx1, Posy1 As Integer
 
         'Initialisierung
         Posx1 = 0

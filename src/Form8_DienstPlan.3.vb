@@ -385,9 +385,8 @@ Partial Public Class Form8_DienstPlan
     Private Sub PictureBox8_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox8.MouseMove
 
         ' Converts the pixel position to a grid cell by integer division. Example: with GrPlanQua
-        ' 10, X = 57 gives cell 5, shown as "005". GrPlanQua must be nonzero. The cell index must
-        ' fit a Byte (0-255) or the assignment throws.
-        Dim ViWeX As Byte = 0 : Dim ViWeY As Byte = 0
+        ' 10, X = 57 gives cell 5, shown as "005". GrPlanQua must be nonzero.
+        Dim ViWeX As Integer = 0 : Dim ViWeY As Integer = 0
         ViWeX = e.X \ GrPlanQua : ViWeY = e.Y \ GrPlanQua
         TextBox2.Text = Format(ViWeX, "000") : TextBox1.Text = Format(ViWeY, "000")
 
