@@ -505,7 +505,7 @@ mEnde:
     Private Sub KurzanleitungToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KurzanleitungToolStripMenuItem.Click
         'Kurzanleitung im PDF-Reader anzeigen, sofern der Reader vorhanden ist
         If File.Exists(Pfad_PDF) Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExKuAnGes20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExKuAnGes20.pdf""")
         Else
             P92_TextHandbuchReaderFehlt()
         End If
@@ -514,7 +514,7 @@ mEnde:
     Private Sub HandbuchToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HandbuchToolStripMenuItem.Click
         'Handbuch für PlanEx im PDF-Reader anzeigen, sofern der Reader vorhanden ist
         If File.Exists(Pfad_PDF) Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanEx20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanEx20.pdf""")
         Else
             P92_TextHandbuchReaderFehlt()
         End If
@@ -523,7 +523,7 @@ mEnde:
     Private Sub TechnicalManualToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TechnicalManualToolStripMenuItem.Click
         'Technisches Handbuch im PDF-Reader anzeigen, sofern der Reader vorhanden ist
         If File.Exists(Pfad_PDF) Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExTeMa20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExTeMa20.pdf""")
         Else
             P92_TextHandbuchReaderFehlt()
         End If
@@ -532,7 +532,7 @@ mEnde:
     Private Sub DemoAnlagenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DemoAnlagenToolStripMenuItem.Click
         'Beschreibung der Demo-Anlagen im PDF-Reader anzeigen, sofern der Reader vorhanden ist
         If File.Exists(Pfad_PDF) Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExDemoAnl20_V7.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExDemoAnl20_V7.pdf""")
         Else
             P92_TextHandbuchReaderFehlt()
         End If
@@ -546,7 +546,7 @@ mEnde:
     Private Sub GBSHandbuchToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GBSHandbuchToolStripMenuItem.Click
         'GBS-Handbuch anzeigen
         If File.Exists(Pfad_PDF) Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanEx_GBS_V7.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanEx_GBS_V7.pdf""")
         Else
             P92_TextHandbuchReaderFehlt()
         End If

@@ -372,7 +372,7 @@ Partial Public Class Form1_EditMain
         ' Only the PDF reader at Pfad_PDF is checked. The manual file itself is passed as an
         ' argument without an existence check.
         If File.Exists(Pfad_PDF) = True Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExKuAnGes20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExKuAnGes20.pdf""")
         Else
             Call P92_TextHandbuchReaderFehlt()
         End If
@@ -383,7 +383,7 @@ Partial Public Class Form1_EditMain
     Private Sub HandbuchToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HandbuchToolStripMenuItem.Click
 
         If File.Exists(Pfad_PDF) = True Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanEx20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanEx20.pdf""")
         Else
             Call P92_TextHandbuchReaderFehlt()
         End If
@@ -393,7 +393,7 @@ Partial Public Class Form1_EditMain
     Private Sub TechnicalManualToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TechnicalManualToolStripMenuItem.Click
 
         If File.Exists(Pfad_PDF) = True Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExTeMa20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExTeMa20.pdf""")
         Else
             Call P92_TextHandbuchReaderFehlt()
         End If
@@ -403,7 +403,7 @@ Partial Public Class Form1_EditMain
     Private Sub DemoAnlagenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DemoAnlagenToolStripMenuItem.Click
 
         If File.Exists(Pfad_PDF) = True Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExDemoAnl20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExDemoAnl20.pdf""")
         Else
             Call P92_TextHandbuchReaderFehlt()
         End If
@@ -413,7 +413,7 @@ Partial Public Class Form1_EditMain
     Private Sub GBSHandbuchToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GBSHandbuchToolStripMenuItem.Click
 
         If File.Exists(Pfad_PDF) = True Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanEx_GBS_V7.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanEx_GBS_V7.pdf""")
         Else
             Call P92_TextHandbuchReaderFehlt()
         End If
@@ -525,7 +525,10 @@ Partial Public Class Form1_EditMain
 
             Call P65_BlockParameterLesen(GlAnl_Winkel, GlAnl_Abstand, GlAnl_Radius, 1)
             ' A load that sets KzGeneralStop closes the edit form.
-            If KzGeneralStop = True Then Close()                   ' Abbruch einer Anlage
+            If KzGeneralStop = True Then                           ' Abbruch einer Anlage
+                Close()
+                Exit Sub
+            End If
 
             GroupBox4.Text = GlAnl_Name
 

@@ -946,7 +946,7 @@ Lbl1:
         If System.IO.File.Exists(Pfad_PDF) Then
             ' Starts the configured PDF reader with the manual as its argument. Without the
             ' reader, P92 reports it missing.
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExKuAnGes20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExKuAnGes20.pdf""")
         Else
             Call P92_TextHandbuchReaderFehlt()
         End If
@@ -961,7 +961,7 @@ Lbl1:
         End If
 
         If System.IO.File.Exists(Pfad_PDF) Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanEx20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanEx20.pdf""")
         Else
             Call P92_TextHandbuchReaderFehlt()
         End If
@@ -974,7 +974,7 @@ Lbl1:
         End If
 
         If System.IO.File.Exists(Pfad_PDF) Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExTeMa20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExTeMa20.pdf""")
         Else
             Call P92_TextHandbuchReaderFehlt()
         End If
@@ -987,7 +987,7 @@ Lbl1:
         End If
 
         If System.IO.File.Exists(Pfad_PDF) Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExDemoAnl20.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExDemoAnl20.pdf""")
         Else
             Call P92_TextHandbuchReaderFehlt()
         End If
@@ -1017,7 +1017,7 @@ Lbl1:
         End If
 
         If System.IO.File.Exists(Pfad_PDF) Then
-            System.Diagnostics.Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanEx_GBS_V7.pdf")
+            System.Diagnostics.Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanEx_GBS_V7.pdf""")
         Else
             Call P92_TextHandbuchReaderFehlt()
         End If
