@@ -349,7 +349,7 @@ Public Class Form28
         If Fehl_KzOpt1 = True Or Fehl_KzOpt2 = True Or Fehl_KzOpt3 = True Then
             ' Once any option is offered, Schließen is switched off. The user must pick an option
             ' or close the window, and the closing handler turns that close into option 2 unless
-            ' option 1 was chosen.
+            ' option 1 or option 3 was chosen.
             Button2.Enabled = False
         Else
             Button2.Enabled = True
@@ -443,12 +443,20 @@ Public Class Form28
             '
             e.Cancel = False
             ' The option buttons also close through this handler. So any close other than
-            ' Schließen that did not pick option 1 sets Fehl_RetOpt2, and closing with the X or
-            ' Alt+F4 reports option 2 to the caller.
-            If Fehl_RetOpt1 = False Then Fehl_RetOpt2 = True
+            ' Schließen that did not pick option 1 or option 3 sets Fehl_RetOpt2, and closing with
+            ' the X or Alt+F4 reports option 2 to the caller.
+            If Fehl_RetOpt1 = False And Fehl_RetOpt3 = False Then Fehl_RetOpt2 = True
             P99_ProgrammEnde()
         End If
 
+    End Sub
+
+    Private Sub Form28_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If PictureBox1.Image IsNot Nothing Then
+            Dim Bild As Image = PictureBox1.Image
+            PictureBox1.Image = Nothing
+            Bild.Dispose()
+        End If
     End Sub
 
 #End Region
@@ -494,8 +502,8 @@ Public Class Form28
     End Sub
 
     ''' <summary>
-    ''' Option 3 closes through the same handler, which then also sets Fehl_RetOpt2, because
-    ''' Fehl_RetOpt1 is still False.
+    ''' Option 3 is recorded before Close, so the closing handler sees it and leaves option 2
+    ''' untouched.
     ''' </summary>
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Fehl_RetOpt3 = True
