@@ -142,9 +142,9 @@ Partial Public Class Form33
 
     ' *******  4xxx Bahnsteigelement  **********************************************
     Private Sub P4104_Zweitweg_SchaltOhneZweitwegBedingung()
-        SteuStreck_Symbol(StX + 3, StY) = 0 : SteuStreck_Ausrichtung(StX + 3, StY + 1) = 0
-        SteuStreck_Symbol(StX + 4, StY) = 0 : SteuStreck_Ausrichtung(StX + 4, StY + 1) = 0
-        SteuStreck_Symbol(StX + 5, StY) = 5 : SteuStreck_Ausrichtung(StX + 5, StY + 1) = 1
+        SteuStreck_Symbol(StX + 3, StY) = 0 : SteuStreck_Ausrichtung(StX + 3, StY) = 0
+        SteuStreck_Symbol(StX + 4, StY) = 0 : SteuStreck_Ausrichtung(StX + 4, StY) = 0
+        SteuStreck_Symbol(StX + 5, StY) = 5 : SteuStreck_Ausrichtung(StX + 5, StY) = 1
     End Sub
 
     ' *******  4xxx Bahnsteigelement  **********************************************
