@@ -263,7 +263,7 @@ Partial Public Class Form33
         'Suche in der Tabelle SprArb... alle Daten die den Ausgang dieser Komponente betrifft. Nur die erste gefundene 
         'Komponente am Eingang ist von Interesse. Die Prozedur ist eine Kopie der Prozedur SprungTestel auf Seite 29 
         ' des Steuerstreckenkonzeptes. Eine zweite Schleife in x-Richtung wird nicht benötigt.
-        For index As Short = 0 To SprArbInd
+        For index As Short = 0 To SprArbInd - 1
             If x = SprArbAus_X(index) And y = SprArbAus_Y(index) Then
                 ' The track number taken from the target cell is used directly as an index into
                 ' LfdSigNrSK. P52 must therefore have run, so that this number lies in 1 to
@@ -271,6 +271,7 @@ Partial Public Class Form33
                 VerbEnd_ID = SteuStreck_WSGleisNr(SprArbEin_X(index), SprArbEin_Y(index))
                 VerbEnd_Sig = LfdSigNrSK(VerbEnd_ID)
                 ErstFolge2 = 1
+                Exit For
             End If
         Next
     End Sub
@@ -279,11 +280,12 @@ Partial Public Class Form33
         'Suche in der Tabelle SprArb... alle Daten die den Eingang dieser Komponente betrifft. Nur die erste gefundene 
         'Komponente am Eingang ist von Interesse. Die Prozedur ist eine Kopie der Prozedur SprungTestel auf Seite 29 
         'des Steuerstreckenkonzeptes. Eine zweite Schleife in x-Richtung wird nicht benötigt.
-        For index As Short = 0 To SprArbInd
+        For index As Short = 0 To SprArbInd - 1
             If x = SprArbEin_X(index) And y = SprArbEin_Y(index) Then
                 VerbAnf_ID = SteuStreck_WSGleisNr(SprArbAus_X(index), SprArbAus_Y(index))
                 VerbAnf_Sig = LfdSigNrSK(VerbAnf_ID)
                 ErstFolge1 = 2
+                Exit For
             End If
         Next
     End Sub

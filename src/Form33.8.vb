@@ -36,6 +36,7 @@ Partial Public Class Form33
         ' still 0 at that point.
         StX = 0
         StY = 0
+        SprArbInd = 0
         Call P95_SteuStreckXErhoehen(1, DiPla_AkZiNr)
 
         ' The whole layout runs only if that first column step raised no error.
