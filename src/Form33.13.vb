@@ -39,6 +39,7 @@ Partial Public Class Form33
 
         ' FileMode.Create replaces an existing file of the same name.
         DateiGleis1 = New System.IO.FileStream(Pfadname & "\" & GlAnl_Name & "_STA.bl9", IO.FileMode.Create)
+        Try
         ' BinWriter is an Object, so each Write overload is chosen at run time from the value's
         ' type. Changing the declared type of a header field changes its width in the file.
         BinWriter = New System.IO.BinaryWriter(DateiGleis1)
@@ -123,7 +124,9 @@ Partial Public Class Form33
         End If
 
         DateiGleis1.Flush()   ' Write data to disk
+        Finally
         DateiGleis1.Close()
+        End Try
     End Sub
     Private Sub P55_GleisParameter(ByRef BlockBinary As System.IO.FileStream,
                                    ByRef Adr_Breite_imSymbol As Single,
@@ -138,7 +141,8 @@ Partial Public Class Form33
         Dim RaumEntfernalt As Single
         Dim HoeheX As Long
         Dim KzTemperaturHoeheNeu As Boolean
-        Dim AnsX, AnsY, AnsR As Byte                  '2017 ------------- Necessary for beginner ##################
+        Dim AnsX, AnsR As Byte                        '2017 ------------- Necessary for beginner ##################
+        Dim AnsY As Integer
         Dim ans_s As Byte                             '2017 ------------- Necessary for beginner ##################
         Dim nachbar_s, nachbar_r As Byte              '2017 ------------- Necessary for beginner ##################
 
@@ -155,12 +159,12 @@ Partial Public Class Form33
             cc = Convert.ToSingle(Mid(Anlage_Version, 42, 2)) * 10     'Meter - Zuweisung
             cc = cc + Convert.ToSingle(Mid(Anlage_Version, 45, 2)) * 10 'Dezimeter - Zuweisung
             cc = cc + Convert.ToSingle(Mid(Anlage_Version, 48, 2))     'Zentimeter - Zuweisung
-            ' Under a culture whose decimal separator is a comma, cc = 33 gives "100,033" and
-            ' 100.033. Elsewhere the comma reads as a group separator and the value differs. cc
+            ' Under any culture, cc = 33 gives "100.033" and
+            ' 100.033. cc
             ' must stay below 1000, since only the first three digits fit into the string.
-            Dim strNew As String = "100,   "
+            Dim strNew As String = "100.   "
             Mid(strNew, 5, 3) = cc.ToString("000")
-            cc = Convert.ToSingle(strNew)
+            cc = Convert.ToSingle(strNew, System.Globalization.CultureInfo.InvariantCulture)
             ' Example: "05" at 31 and "01", "02", "03" at 42, 45, 48 give cc = 10 + 20 + 3 = 33,
             ' RaumEntfernalt = 5 + 100.033 = 105.033 and Pos_Z = 10503.3.
             RaumEntfernalt = RaumEntfernalt + cc                       '???? Physikalisches Sinnergebnis erforderlich ?????
@@ -229,8 +233,8 @@ Partial Public Class Form33
 
                 Select Case SBlock_Ext_Anf(s, r, SymetrieIndex)      'Posotionen der Folgeblocksymbole im Strecken-Block = Richt-Sym
                     ' Codes 2, 5 and 7 mean east, west and north; any other code is taken as
-                    ' south. The And in the test below does not short-circuit, so
-                    ' SteuStreck_Symbol is read at AnsX, AnsY before the xl..xh and yl..yh checks.
+                    ' south. The And in the test below does not short-circuit, so once AnsY is
+                    ' not negative SteuStreck_Symbol is read at AnsX, AnsY before the xl..xh and yl..yh checks.
                     ' The neighbour must therefore be a valid index even when it lies outside that
                     ' range.
                     Case 2                     'Gleisanfang zeigt nach Osten (nach rechts)
@@ -252,7 +256,7 @@ Partial Public Class Form33
                 End Select
 
                 'Der gefundene Nachbarblock ist eine Strecke, die das "Austrittssignal" annehmen kann !
-                If SteuStreck_Symbol(AnsX, AnsY) <> 255 _
+                If AnsY >= 0 AndAlso SteuStreck_Symbol(AnsX, AnsY) <> 255 _
                             And SteuStreck_OhneNaba(x, y) = "N" _
                             And AnsX <= xh And AnsX >= xl _
                             And AnsY <= yh And AnsY >= yl Then
@@ -312,7 +316,7 @@ Partial Public Class Form33
                 End Select
 
                 'Der gefundene Nachbarblock ist eine Strecke, die das "Austrittssignal" annehmen kann !
-                If SteuStreck_Symbol(AnsX, AnsY) <> 255 _
+                If AnsY >= 0 AndAlso SteuStreck_Symbol(AnsX, AnsY) <> 255 _
                      And SteuStreck_OhneNaba(x, y) = "N" _
                      And AnsX <= xh And AnsX >= xl _
                      And AnsY <= yh And AnsY >= yl Then
