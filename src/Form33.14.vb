@@ -64,6 +64,7 @@ Partial Public Class Form33
 
         'Verzeichnis "Pfad" und Dateiname "_GBS.bl9" erstellen (Achtung: alte gleichnamige Datei wird überschrieben)
         BlockBinary = New System.IO.FileStream(Pfad + "\" + PlanEx_Main.GlAnl_Name + "_GBS.bl9", FileMode.Create)
+        Try
         ' BinWriter is typed Object, so every Write below is late-bound and takes its overload,
         ' and with it the number of bytes written, from the runtime type of the argument.
         BinWriter = New System.IO.BinaryWriter(BlockBinary)
@@ -221,8 +222,10 @@ Partial Public Class Form33
         TextBox2.Text = ""
 
         BlockBinary.Flush()
+        Finally
         ' und zu
         BlockBinary.Close()
+        End Try
         '
     End Sub
 
@@ -253,9 +256,9 @@ Partial Public Class Form33
             ' The Mid statement replaces at most three characters, so 155 gives "400,155". A
             ' four-digit value, up to 2079 here, keeps only its first three digits.
             Mid(ZeilenTextLaenge, 5, 3) = Temp.ToString("000")
-            ' Convert.ToSingle parses with the current culture. "400,155" is 400.155 where the
-            ' comma is the decimal separator and 400155 where it is a group separator.
-            Temp = Convert.ToSingle(ZeilenTextLaenge)
+            ' The comma is read as the decimal separator whatever the current culture, so
+            ' "400,155" is 400.155.
+            Temp = Convert.ToSingle(ZeilenTextLaenge.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
             Adr_Breite_f = Adr_Breite_f + Temp
             ' Adr_Breite_i stays 0 outside this branch, so the Gleis_ID test below can only match
             ' here, since ids start at 1.
@@ -340,7 +343,7 @@ Partial Public Class Form33
                             ErstFolge2 = 1
                         Case 0
                             VerbAnf_ID = LfdIdNr - 1
-                            VerbAnf_Sig = LfdSigNrGBS(VerbAnf_ID - 1)
+                            VerbAnf_Sig = LfdSigNrGBS(VerbAnf_ID)
                             ErstFolge1 = 2
                             VerbEnd_ID = 0 ' abschliessend kein Gleis
                             VerbEnd_Sig = 0
@@ -356,19 +359,22 @@ Partial Public Class Form33
                     Case 2
                         'Gleis vorher, Gleis nachher
                         VerbAnf_ID = LfdIdNr - 1
-                        VerbAnf_Sig = LfdSigNrGBS(VerbAnf_ID - 1)
+                        VerbAnf_Sig = LfdSigNrGBS(VerbAnf_ID)
                         VerbEnd_ID = LfdIdNr + 1
-                        VerbEnd_Sig = LfdSigNrGBS(VerbEnd_ID + 1)
+                        VerbEnd_Sig = LfdSigNrGBS(VerbEnd_ID)
                         ErstFolge1 = 1
                         ErstFolge2 = 1
                     Case Else
                         If Not (x = 1) Then ' bei Zeilenbeginn 1 hat Gleis vorher keine Adresse
                             VerbAnf_ID = LfdIdNr - 1
-                            VerbAnf_Sig = LfdSigNrGBS(VerbAnf_ID - 1)
+                            VerbAnf_Sig = LfdSigNrGBS(VerbAnf_ID)
+                        Else
+                            VerbAnf_ID = 0
+                            VerbAnf_Sig = 0
                         End If
 
                         VerbEnd_ID = LfdIdNr + 1
-                        VerbEnd_Sig = LfdSigNrGBS(VerbEnd_ID + 1)
+                        VerbEnd_Sig = LfdSigNrGBS(VerbEnd_ID)
                         ErstFolge1 = 2
                         ErstFolge2 = 1
                     End Select
