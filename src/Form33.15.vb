@@ -541,7 +541,7 @@ WeiterMitNaechstemElement:
             ' GBS_WeiStra_Ind counts every recorded pair, including those dropped during tracing.
             If .GBS_WeiStra_Ind > 255 Then
                 .P98_FehlerBehandlungGrundstellen()
-                .Fehl_Art = "E" : .Fehl_Code = "E-F33-P6808" : .Fehl_Inserts(0) = GBS_AnzWeiStra.ToString : ' GBS-Sub
+                .Fehl_Art = "E" : .Fehl_Code = "E-F33-P6808" : .Fehl_Inserts(0) = .GBS_WeiStra_Ind.ToString : ' GBS-Sub
                 .Fehl_Detail = True : .P99_FehlerBehandlung()
 
                 KzFehler = True
