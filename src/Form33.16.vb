@@ -98,6 +98,7 @@ Partial Public Class Form33
 		' KzAusschluss stays False only when a duty-plan entry for start s lists z among its eight
 		' target slots. With no entries, every pair is excluded.
 		KzAusschluss = False
+		If DiPla_Index Then
 		For i = 0 To DiPla_Index - 1
 			If DiPla_StartGleis(i) = s Then
 				For k = 0 To 7
@@ -107,6 +108,7 @@ Partial Public Class Form33
 				Next k
 			End If
 		Next i
+		End If
 		KzAusschluss = True
 		
 	End Sub
@@ -501,7 +503,11 @@ Partial Public Class Form33
 			
 			'''Kontakte im Start-Gleis erzeugen
 			Kon_KontaktAdresseTyp = "G"
-			Kon_KontaktAdresse = StartGleisNr
+			If GleisSymbol = 12 And (GleisAusr = 0 Or GleisAusr = 2) Then
+				Kon_KontaktAdresse = StartGleisNr + 2
+			Else
+				Kon_KontaktAdresse = StartGleisNr
+			End If
 			Kon_AdrInGleis = AdrInGleis
 			Kon_Richtung = ri
 			Kon_Funktion = StZustandSig
