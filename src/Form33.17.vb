@@ -533,9 +533,9 @@ Jump21:
                 P71_KontaktEinfuegen()
             End If
 
-            ' Symbol 9 is not listed here, unlike on the first path. A symbol 9 element therefore
-            ' gets a pickup contact on the second path only when KzPassWeichenSchalten is set.
-            If KzPassWeichenSchalten Or (Symbol = 8) Or (Symbol = 11) Then
+            ' Symbol 9 is listed here, as on the first path, so a symbol 9 element gets a pickup
+            ' contact on the second path whether or not KzPassWeichenSchalten is set.
+            If KzPassWeichenSchalten Or (Symbol = 8) Or (Symbol = 9) Or (Symbol = 11) Then
                 'Für den zweiten Fahrweg gibt es zwei Kontakte; ein Ensemble von KontaktResultati
                 'und ein Ensemble von KontaktPartneraufnahmen zur Ermittlung der fahrwegeinsetzenden Weichen
                 If (DiPla_Weg_V(DA, S, P_Dim) = "P") Or (Symbol = 9) Or (Symbol = 10) Then
@@ -863,7 +863,9 @@ Jump20:
                     Q = "M"
                 End If
 
-                If DiPla_ZielGleisPlus(DA) And S <> 0 Then
+                If P_Dim = H Then
+                    P79_WegEingangErmitteln(0, O, N, DiPla_Weg_R(DA, S, P_Dim), Q, D)
+                ElseIf DiPla_ZielGleisPlus(DA) And S <> 0 Then
                     P79_WegEingangErmitteln(1, O, N, DiPla_Weg_R(DA, S, P_Dim), Q, D)
                 Else
                     P79_WegEingangErmitteln(P_Dim, O, N, DiPla_Weg_R(DA, S, P_Dim), Q, D)
