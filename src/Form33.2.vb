@@ -112,6 +112,7 @@ Partial Public Class Form33
         'Neu - eine neue BIN-Datei erzeugen
         '----------------------------------------------------------------------------------------------
         Dim fs As New FileStream(Pfad_Temp & "\" & GlAnl_Name & LfdBlockNr & ".bl6", FileMode.Create)  'neue Datei erzeugen
+        Try
         Dim BlockBinary As IO.BinaryWriter = New BinaryWriter(fs)   'Binary Datei öffnen
 
         '******************************************************************
@@ -140,9 +141,12 @@ Partial Public Class Form33
         'Rahmenbreite ermitteln
         Rahmen_Breite = 400 ' in Benutzer Einheit
         For sr = xl To xh
-            ' The frame width is taken from row yl only. Empty cells and track symbols (below 14)
-            ' add one object length each. Platform symbols add all ten part lengths in hundredths.
-            If GlAnl_GleisSymbol(sr, yl) < 14 Or GlAnl_GleisSymbol(sr, yl) = 255 Then
+            ' The frame width is taken from row yl, but an empty cell counts as a platform when its
+            ' column holds one. Other empty cells and track symbols (below 14) add one object
+            ' length each. Platform symbols add all ten part lengths in hundredths.
+            BahnSteigSymbol = False
+            If GlAnl_GleisSymbol(sr, yl) = 255 Then Call P09_BahnsteigCheck(sr, yl, yh, BahnSteigSymbol)
+            If GlAnl_GleisSymbol(sr, yl) < 14 Or (GlAnl_GleisSymbol(sr, yl) = 255 And Not BahnSteigSymbol) Then
                 Rahmen_Breite = System.Convert.ToInt32(Rahmen_Breite + GlAnl_LaengeObj)
             Else
                 For po = 0 To 9
@@ -267,7 +271,9 @@ Partial Public Class Form33
 
         GroupBox1.Refresh()
         fs.Flush()
-        fs.Close()
+        Finally
+            fs.Close()
+        End Try
 
     End Sub
 
@@ -321,10 +327,10 @@ Partial Public Class Form33
             DateWinVersion += Convert.ToSingle(Mid(Anlage_Version, 48, 2))
             BlockTempString = "0,   "
             ' The Mid statement overwrites at most three characters after "0,". Example: a date
-            ' sum of 123 gives "0,123". This parses as 0.123 only where the current culture uses a
-            ' comma as decimal separator.
+            ' sum of 123 gives "0,123", which is parsed as 0.123 with a comma as decimal
+            ' separator.
             Mid(BlockTempString, 3, 3) = DateWinVersion.ToString("000")
-            DateWinVersion = Convert.ToSingle(BlockTempString)
+            DateWinVersion = Convert.ToSingle(BlockTempString, System.Globalization.CultureInfo.GetCultureInfo("de-DE"))
             'Win_Versions Datum Ende
             Wert = WinVersion + DateWinVersion
 
@@ -432,10 +438,10 @@ Partial Public Class Form33
                     Select Case GBlock_Ext_Anf(s, r, Teil)
                         Case 1 : VerbQs = CType(x + 1, Byte) : VerbRw = CType(y + 1, Byte) : FolgeItem = 0
                         Case 2 : VerbQs = CType(x + 1, Byte) : VerbRw = y : FolgeItem = 1
-                        Case 3 : VerbQs = CType(x + 1, Byte) : VerbRw = CType(y - 1, Byte) : FolgeItem = 2
+                        Case 3 : VerbQs = CType(x + 1, Byte) : VerbRw = CType((y + 255) Mod 256, Byte) : FolgeItem = 2
                         Case 4 : VerbQs = CType(x - 1, Byte) : VerbRw = CType(y + 1, Byte) : FolgeItem = 3
                         Case 5 : VerbQs = CType(x - 1, Byte) : VerbRw = y : FolgeItem = 4
-                        Case Else : VerbQs = CType(x - 1, Byte) : VerbRw = CType(y - 1, Byte) : FolgeItem = 5
+                        Case Else : VerbQs = CType(x - 1, Byte) : VerbRw = CType((y + 255) Mod 256, Byte) : FolgeItem = 5
                     End Select
 
                     ' Coordinates above 100 count as outside the grid. After that check,
@@ -484,15 +490,15 @@ Partial Public Class Form33
                     Select Case GBlock_Ext_End(s, r, Teil)
                         Case 1 : VerbQs = CType(x + 1, Byte) : VerbRw = CType(y + 1, Byte) : FolgeItem = 0
                         Case 2 : VerbQs = CType(x + 1, Byte) : VerbRw = y : FolgeItem = 1
-                        Case 3 : VerbQs = CType(x + 1, Byte) : VerbRw = CType(y - 1, Byte) : FolgeItem = 2
+                        Case 3 : VerbQs = CType(x + 1, Byte) : VerbRw = CType((y + 255) Mod 256, Byte) : FolgeItem = 2
                         Case 4 : VerbQs = CType(x - 1, Byte) : VerbRw = CType(y + 1, Byte) : FolgeItem = 3
                         Case 5 : VerbQs = CType(x - 1, Byte) : VerbRw = y : FolgeItem = 4
-                        Case Else : VerbQs = CType(x - 1, Byte) : VerbRw = CType(y - 1, Byte) : FolgeItem = 5
+                        Case Else : VerbQs = CType(x - 1, Byte) : VerbRw = CType((y + 255) Mod 256, Byte) : FolgeItem = 5
 
                     End Select
 
                     ' Part 1 of symbol 12 never gets an end connection.
-                    If VerbQs > 100 Or VerbRw = 100 Or (s = 12 And Teil = 1) Then
+                    If VerbQs > 100 Or VerbRw > 100 Or (s = 12 And Teil = 1) Then
                         VerbEnd_ID = 0
                         VerbEnd_Sig = 0
                         ErstFolge2 = 0
