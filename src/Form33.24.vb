@@ -258,9 +258,9 @@ Partial Public Class Form33
 		' throws.
 		Dim GBSTestPattern As String : GBSTestPattern = "1X0X " & "2C0X " & "1X0X " & "1X0X " & "1A0X " & "1A0X " & "1A0X " & "1A0X " & "1X2X " & "1A4X " & "1A4X " & "1X2X " & "3S0X " & "1X0X " & "1X0X "
 		For i = 0 To PlanEx_Main.GBS_WeiStep_Ind - 1
-			' The &HFF terminator leaves the whole procedure, so the occupied-track loop below
-			' never runs once it is hit.
-			If PlanEx_Main.GBS_WeiStep_X(i) = &HFFs Then Exit Sub
+			' The &HFF terminator ends the switch-step list, and the occupied-track loop below
+			' still runs once it is hit.
+			If PlanEx_Main.GBS_WeiStep_X(i) = &HFFs Then Exit For
 			If PlanEx_Main.GBS_WeiStep_X(i) <> &H80s Then
 				'in den Tabellen wurden negative X-Werte zuvor durch 128 ersetzt!
 				x = PlanEx_Main.GBS_WeiStep_X(i)
