@@ -269,7 +269,7 @@ Partial Public Class Form33
         For i = 1 To GBS_Index
             ' Zeile1 is reused for every row, so the name area is blanked to clear what is left of
             ' a longer name from the row before.
-            Mid(Zeile1, 66, 45) = "                                             "
+            Mid(Zeile1, 65, 45) = "                                             "
 
             ' The columns match the template: Nr 12-15, GBSGleis 26-30, AdrInGl 40-44, SigNr
             ' 52-55, name from 65. Index 0 is not written, and with GBS_Index = 0 no rows are
@@ -301,7 +301,7 @@ Partial Public Class Form33
         Select Case NrKreis
             Case "S"c
                 ' ------------------------------------------
-                If SigSchaltPrio_Nr > 9998 Then
+                If SteuerGleisZielNr > 9998 Then
                     P98_FehlerBehandlungGrundstellen()
                     Fehl_Art = "A"
                     Fehl_Code = "A-F33-P9801"

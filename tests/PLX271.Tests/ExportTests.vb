@@ -243,7 +243,7 @@ Public Class ExportTests
                 Assert.Contains("GBSGewuenscht=J", Anlage)
                 Assert.Contains(Anlage, Function(z) z.StartsWith("GBSPlan="))
                 ' each GBSPlan record carries its symbol's name from the table, from column 65, where the
-                ' record's template holds "x" (and a record without a name keeps the first letter of the one before)
+                ' record's template holds "x" (a record without a name is blank from column 65)
                 Dim Namen = Anlage.Where(Function(z) z.StartsWith("GBSPlan=")).Select(Function(z) z.Substring(64).Trim()).ToList()
                 Assert.Equal({"Anschaltgleis", "Reset", "Status", "Logo"}, Namen.Take(4))
                 Dim Tabelle = File.ReadAllLines(Path.Combine(Application.StartupPath, "Einstellungen", "GBS_Parm_V7.txt")).
