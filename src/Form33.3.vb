@@ -90,7 +90,7 @@ Partial Public Class Form33
                     If n = 0 Then
                         'ja
                         'Anschluß im gleichen Symbol
-                        If s = PlanEx_Main.GlAnl_GleisSymbol(tx, ty) = 13 Then
+                        If PlanEx_Main.GlAnl_GleisSymbol(tx, ty) = 13 Then
                             'keine Endstellen und Block im Symbol hinter Gleis
                             VerbAnf_ID = 0
                             VerbAnf_Sig = 0
@@ -109,8 +109,10 @@ Partial Public Class Form33
                         ans_r = 0
                         VerbAnf_ID = Gleis_ID - 1
                     End If
-                    VerbAnf_Sig = LfdSigNr(VerbAnf_ID)
-                    P10_KorrFolgeAnf(s, r, i, ans_s, ans_r, 4, ErstFolge1)
+                    If VerbAnf_ID <> 0 Then
+                        VerbAnf_Sig = LfdSigNr(VerbAnf_ID)
+                        P10_KorrFolgeAnf(s, r, i, ans_s, ans_r, 4, ErstFolge1)
+                    End If
                 End If
 
             End If
@@ -120,7 +122,7 @@ Partial Public Class Form33
                 tx = x + 1
                 ty = y
 
-                If n = 0 Then
+                If PlanEx_Main.GlSym_BahnstGlTeile(n + 1) = 0 Then
                     'Anschluß am Anfang
                     ans_s = PlanEx_Main.GlAnl_GleisSymbol(tx, ty)
                     ans_r = PlanEx_Main.GlAnl_Ausrichtung(tx, ty)
@@ -137,9 +139,8 @@ Partial Public Class Form33
                     If PlanEx_Main.GlSym_BahnstGlTeile(n + 1) = 0 Or n > 9 Then
                         VerbEnd_ID = PlanEx_Main.GlAnl_GleisNrBlock(tx, ty) + PlanEx_Main.GlNrTab(ans_s, ans_r, 1)
                     Else
-                        ' This must run after the start link. For n > 0, VerbAnf_ID is Gleis_ID -
-                        ' 1, so this points at the next piece, Gleis_ID + 1.
-                        VerbEnd_ID = VerbAnf_ID + 2
+                        ' This points at the next piece, Gleis_ID + 1.
+                        VerbEnd_ID = Gleis_ID + 1
                     End If
 
                     VerbEnd_Sig = LfdSigNr(VerbEnd_ID)
