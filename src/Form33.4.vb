@@ -413,7 +413,7 @@ DienstplaeneDurchlaufen:
                     PlanEx_Main.DiPla_IndKnoten = 0 : PlanEx_Main.DiPla_IndKnoWeg1 = 0 : PlanEx_Main.DiPla_IndKnoWeg2 = 0             'Bei den ANS-Ausfahrten müssen die Tabellen für alle Dienstpläne aktualisiert werden
                 End If
                 Do
-                    If Step_W > PlanEx_Main.DiPla_DimWeg Or PlanEx_Main.DiPla_Weg_X(i, Richtung, Step_W) = 255 Then
+                    If Step_W > PlanEx_Main.DiPla_DimWeg OrElse PlanEx_Main.DiPla_Weg_X(i, Richtung, Step_W) = 255 Then
                         Exit Do
                     End If
                     If PlanEx_Main.DiPla_Weg_X(i, Richtung, Step_W) = 128 Then
@@ -574,10 +574,10 @@ PruefeRestKnoten:
                                 Exit Do
                             End If
                             j = j + 1
-                        Loop While j < PlanEx_Main.DiPla_DimKnoWeg2
+                        Loop While j <= PlanEx_Main.DiPla_DimKnoWeg2
                     End If
                     x = x + 1
-                Loop While x < PlanEx_Main.DiPla_DimKnoWeg1
+                Loop While x <= PlanEx_Main.DiPla_DimKnoWeg1
                 ' Each conflict node is counted once per plan and direction. These counts drive
                 ' the removal below.
                 For x = 0 To PlanEx_Main.DiPla_DimKnoten
