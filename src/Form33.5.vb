@@ -89,7 +89,7 @@ Partial Public Class Form33
 	
 	
 	Private Sub P22E_PruefenObKnotenInDienstplanBenutzt(ByVal k As Short, ByRef KzKnotenBenutzt As Boolean)
-        Dim m, n, o As Byte
+        Dim m As Integer, n, o As Byte
 
         KzKnotenBenutzt = False
         For m = 0 To PlanEx_Main.DiPla_Index - 1
