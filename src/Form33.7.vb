@@ -150,10 +150,10 @@ Partial Public Class Form33
 
                                 End If
                                 v += 1
-                            Loop While v < DiPla_DimPassZieWeg2
+                            Loop While v <= DiPla_DimPassZieWeg2
                         End If
                         j += 1
-                    Loop While j < DiPla_DimPassZieWeg1
+                    Loop While j <= DiPla_DimPassZieWeg1
                 End If
 
                 For j = 0 To DiPla_DimPassZie 'Auflistung passive Gleise pro Passivziel
