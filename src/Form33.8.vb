@@ -713,7 +713,7 @@ Partial Public Class Form33
 
                             SteuStreck_BedArt(StX + 3, StY) = "G"c
                             SteuStreck_BedValue1(StX + 3, StY) = DiPla_AkZiNr
-                            SteuStreck_BedValue2(StX, StY) = 0
+                            SteuStreck_BedValue2(StX + 3, StY) = 0
                             SteuStreck_BedRicht(StX + 3, StY) = "N"c
                             SteuStreck_BedGrust(StX + 3, StY) = "N"c
                             Call P96_SteuStreckYErhoehen(2)
@@ -776,7 +776,7 @@ Partial Public Class Form33
                                 End If
                             Next i
 
-                            For i = 0 To DiPla_DimPassZieWeg2 - 1 Step 1
+                            For i = 0 To DiPla_DimPassZieWeg2 Step 1
                                 'Konfliktpassierzielüberfahrt prüfen
                                 If DiPla_KonfliktPassZieWeg2(DiPla_AkZiNr, 0, i) <> 0 Then
                                     Select Case Zaehler
