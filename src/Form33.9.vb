@@ -30,7 +30,7 @@ Partial Public Class Form33
 
     Private Sub P26_GemeinsameZielKonflikteFeststellen(ByRef d As Byte)
         Dim PassZieKonVerw() As Byte  '15.03.06 Passage ZielKonflikte (Raum Verweildauer)
-        ' The counts are indexed by passage value, so passage values and DiPla_DimPassZie must
+        ' The counts are indexed by passage value (a start/target index), so passage values must
         ' stay within 0 to 51.
         ReDim PassZieKonVerw(51)
         ' Switch counts start again from a single entry on each call, so counts from the previous
@@ -216,7 +216,7 @@ Partial Public Class Form33
         '15.03.06 nachfolgende Sequenz aktiviert
         s = 0
         KzGemPassZieKonflikt = False
-        For k = 0 To DiPla_DimPassZie Step 1  '23.05.12
+        For k = 0 To UBound(PassZieKonVerw) Step 1  '23.05.12
             ' u holds the route count from the passage counting loop, as in the node and switch
             ' steps.
             If PassZieKonVerw(k) = u Then
