@@ -732,10 +732,8 @@ Public Class Form35
                     For Index = 0 To KonfTab_Ind
                         ' The loop runs to KonfTab_Ind inclusive. That slot is always allocated by
                         ' P07 but never written, so it holds the default character and matches no
-                        ' Case. FertigMarke is tested only before each KonfTab entry. Once the
-                        ' other row has matched, its remaining entries and targets are skipped,
-                        ' but every matching slot found while checking the current entry is still
-                        ' inserted.
+                        ' Case. FertigMarke is tested before each KonfTab entry and before each
+                        ' list slot, so another row is inserted into ListView2 at most once.
                         If Not FertigMarke Then
                             ' The kind letter recorded by P07 decides which list family is
                             ' searched. A "K" entry is compared against every node list of the
@@ -750,7 +748,7 @@ Public Class Form35
                                         ' KonfTab_Nr never holds 0, because P05 records only
                                         ' non-zero entries. Empty (0) slots in the other row
                                         ' therefore cannot match.
-                                        If PlanEx_Main.DiPla_KonfliktKnoten(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
+                                        If Not FertigMarke AndAlso PlanEx_Main.DiPla_KonfliktKnoten(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
                                             Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                             Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                         End If
@@ -763,7 +761,7 @@ Public Class Form35
                                         ' are checked only at the first target instead of once per
                                         ' target.
                                         For uAufz = 0 To PlanEx_Main.DiPla_DimGemKnoten
-                                            If PlanEx_Main.DiPla_GemKnotenKonflikte(AktZeile, uAufz) = KonfTab_Nr(Index) Then
+                                            If Not FertigMarke AndAlso PlanEx_Main.DiPla_GemKnotenKonflikte(AktZeile, uAufz) = KonfTab_Nr(Index) Then
                                                 Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                                 Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                             End If
@@ -776,7 +774,7 @@ Public Class Form35
                                         ' Here the Weg1/Weg2 lists are indexed by the other row's
                                         ' target number, while P05 reads only slot 0 of that
                                         ' dimension for the conflict row.
-                                        If PlanEx_Main.DiPla_KonfliktKnoWeg1(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
+                                        If Not FertigMarke AndAlso PlanEx_Main.DiPla_KonfliktKnoWeg1(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
                                             Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                             Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                         End If
@@ -785,7 +783,7 @@ Public Class Form35
                                     ' *** Knoten/Weg-2:
                                     ' ***
                                     For uAufz = 0 To PlanEx_Main.DiPla_DimKnoWeg2
-                                        If PlanEx_Main.DiPla_KonfliktKnoWeg2(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
+                                        If Not FertigMarke AndAlso PlanEx_Main.DiPla_KonfliktKnoWeg2(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
                                             Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                             Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                         End If
@@ -795,7 +793,7 @@ Public Class Form35
                                     ' *** Weichen:
                                     ' ***
                                     For uAufz = 0 To PlanEx_Main.DiPla_DimWeichen
-                                        If PlanEx_Main.DiPla_KonfliktWeichen(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
+                                        If Not FertigMarke AndAlso PlanEx_Main.DiPla_KonfliktWeichen(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
                                             Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                             Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                         End If
@@ -805,7 +803,7 @@ Public Class Form35
                                     ' ***
                                     If pAufz = 0 Then
                                         For uAufz = 0 To PlanEx_Main.DiPla_DimGemWeichen
-                                            If PlanEx_Main.DiPla_GemWeichenKonflikte(AktZeile, uAufz) = KonfTab_Nr(Index) Then
+                                            If Not FertigMarke AndAlso PlanEx_Main.DiPla_GemWeichenKonflikte(AktZeile, uAufz) = KonfTab_Nr(Index) Then
                                                 Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                                 Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                             End If
@@ -815,13 +813,13 @@ Public Class Form35
                                     ' *** Weichen separat ABFRAGEN (Weg-1/Weg-2):
                                     ' ***
                                     For uAufz = 0 To PlanEx_Main.DiPla_DimWeichWeg1
-                                        If PlanEx_Main.DiPla_KonfliktWeichWeg1(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
+                                        If Not FertigMarke AndAlso PlanEx_Main.DiPla_KonfliktWeichWeg1(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
                                             Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                             Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                         End If
                                     Next uAufz
                                     For uAufz = 0 To PlanEx_Main.DiPla_DimWeichWeg2
-                                        If PlanEx_Main.DiPla_KonfliktWeichWeg2(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
+                                        If Not FertigMarke AndAlso PlanEx_Main.DiPla_KonfliktWeichWeg2(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
                                             Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                             Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                         End If
@@ -831,7 +829,7 @@ Public Class Form35
                                     ' *** Passier-/Zielgleise
                                     ' ***
                                     For uAufz = 0 To PlanEx_Main.DiPla_DimPassZie
-                                        If PlanEx_Main.DiPla_KonfliktPassZie(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
+                                        If Not FertigMarke AndAlso PlanEx_Main.DiPla_KonfliktPassZie(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
                                             Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                             Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                         End If
@@ -841,7 +839,7 @@ Public Class Form35
                                     ' ***
                                     If pAufz = 0 Then
                                         For uAufz = 0 To PlanEx_Main.DiPla_DimGemPassZie
-                                            If PlanEx_Main.DiPla_GemPassZieKonflikte(AktZeile, uAufz) = KonfTab_Nr(Index) Then
+                                            If Not FertigMarke AndAlso PlanEx_Main.DiPla_GemPassZieKonflikte(AktZeile, uAufz) = KonfTab_Nr(Index) Then
                                                 Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                                 Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                             End If
@@ -851,13 +849,13 @@ Public Class Form35
                                     ' *** Passier-/Zielgleise (auch für den Fall, dass ein ZWEITWEG über diese Zeile besteht):
                                     ' ***
                                     For uAufz = 0 To PlanEx_Main.DiPla_DimPassZieWeg1
-                                        If PlanEx_Main.DiPla_KonfliktPassZieWeg1(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
+                                        If Not FertigMarke AndAlso PlanEx_Main.DiPla_KonfliktPassZieWeg1(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
                                             Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                             Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                         End If
                                     Next uAufz
                                     For uAufz = 0 To PlanEx_Main.DiPla_DimPassZieWeg2
-                                        If PlanEx_Main.DiPla_KonfliktPassZieWeg2(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
+                                        If Not FertigMarke AndAlso PlanEx_Main.DiPla_KonfliktPassZieWeg2(AktZeile, pAufz, uAufz) = KonfTab_Nr(Index) Then
                                             Call P10_KonkurrenzzeileAufbereiten(AktZeile, LfdNr, iStr, iZeile, iStart, iZiele)
                                             Call P11_ZeileEinfuegen_LV2(iStr, iZeile, iStart, iZiele) : FertigMarke = True
                                         End If
