@@ -79,9 +79,9 @@ Public Class Form36
         Dim I As Short
 
         AAA = ZStart(zMark)
-        ' Every stored row with the same start letter is written to the exclusion list, including
+        ' Every shown row with the same start letter is written to the exclusion list, including
         ' the selected row itself.
-        For I = 0 To Z_Dim - 1
+        For I = 0 To Z_Ind - 1
             If ZStart(I) = AAA Then
 
                 Z = Asc(ZStart(I))
@@ -120,7 +120,7 @@ Public Class Form36
         Dim BBB As Char
 
         BBB = ZZiel(zMark)
-        For I = 0 To Z_Dim - 1
+        For I = 0 To Z_Ind - 1
             If ZZiel(I) = BBB Then
 
                 Z = Asc(ZStart(I))
