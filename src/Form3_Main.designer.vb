@@ -354,7 +354,7 @@ Partial Class Form3_Main
         '
         Me.DemoAnlagenToolStripMenuItem.Image = My.Resources.Resources.Sym_Toolbox_Info
         Me.DemoAnlagenToolStripMenuItem.Name = "DemoAnlagenToolStripMenuItem"
-        Me.DemoAnlagenToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.D), System.Windows.Forms.Keys)
+        Me.DemoAnlagenToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.D), System.Windows.Forms.Keys)
         Me.DemoAnlagenToolStripMenuItem.Size = New System.Drawing.Size(211, 22)
         Me.DemoAnlagenToolStripMenuItem.Text = "Demo-Anlagen"
         '
