@@ -412,7 +412,7 @@ Public Class Form3_Main
                 End Try
 
                 ' neue Anzahl Gleisstyles
-                GleisStileAnz = GleisStileAnz + GleisStil3DV1.Length - 1
+                GleisStileAnz = GleisStileAnz + GleisStil3DV1.Length
                 ReDim Preserve GleisStile(GleisStileAnz)
                 ReDim Preserve GleisStileId(GleisStileAnz)
 
@@ -506,7 +506,7 @@ Lbl5:
                     If SignaleF1.Length = 0 Then
                         SignaleAnz = SignaleV1.Length - 1
                     Else
-                        SignaleAnz = SignaleV1.Length - 1 + SignaleF1.Length - 1
+                        SignaleAnz = SignaleV1.Length - 1 + SignaleF1.Length
                     End If
                 End If
 
@@ -589,6 +589,7 @@ Lbl5:
                 AnzZ2 = 0
                 Dim Zeichen2 As String
                 Dim SoundsDir As New System.IO.DirectoryInfo(Pfad_EEP & "Sounds\Kontakt\")
+                Dim SoundsDirV As New System.IO.DirectoryInfo(Pfad_EEP_Unp & "Sounds\Kontakt\")
                 Dim SoundsF1 As System.IO.FileInfo()
                 Dim SoundsF2 As System.IO.FileInfo()
 
@@ -618,23 +619,17 @@ Lbl5:
                 End If
 
                 Try
-                    SoundsF2 = SignaleF.GetFiles()
+                    SoundsF2 = SoundsDirV.GetFiles()
                 Catch
-                    ' KeinEEP-Sounds-Verzeichnis gefunden
-                    Call P98_FehlerBehandlungGrundstellen()
-                    Fehl_Art = "E"
-                    Fehl_Code = "E-F03-FL006"
-                    Fehl_Detail = True
-                    Call P99_FehlerBehandlung()
-                    Me.Close()
-                    Exit Sub
+                    ' The unpacked folder is optional, as for track styles and signals.
+                    SoundsF2 = New System.IO.FileInfo() {}
                 End Try
 
                 ' Anzahl "Sounds"
                 If SoundsF2.Length = 0 Then
                     SoundsAnz = SoundsF1.Length - 1
                 Else
-                    SoundsAnz = SoundsF1.Length - 1 + SoundsF2.Length - 1
+                    SoundsAnz = SoundsF1.Length - 1 + SoundsF2.Length
                 End If
 
                 ReDim Sounds(SoundsAnz)
