@@ -103,8 +103,8 @@ M02_Exit:
     End Sub
 
     ''' <summary>
-    ''' Out-of-range input is reset to the stored height; unparsable input is reported and left as
-    ''' typed. e.Cancel is only ever set False, so focus is not held.
+    ''' Out-of-range, empty or unparsable input is reported and reset to the stored height.
+    ''' e.Cancel is only ever set False, so focus is not held.
     ''' </summary>
     Private Sub TextBox2_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TextBox2.Validating
         Dim Zahl As Decimal
@@ -115,6 +115,7 @@ M02_Exit:
             PlanEx_Main.Fehl_Code = "E-F04-TB200"
             PlanEx_Main.Fehl_Detail = False
             PlanEx_Main.P99_FehlerBehandlung()
+            TextBox2.Text = (PlanEx_Main.GlAnl_GlHoehe / 100).ToString("###0.00")
             GoTo M02_Exit
         End If
         ' Convert reads the text with the current culture; dots are turned into commas on the
@@ -141,6 +142,7 @@ M02_Exit:
             PlanEx_Main.Fehl_Code = "E-F04-TB202"
             PlanEx_Main.Fehl_Detail = False
             PlanEx_Main.P99_FehlerBehandlung()
+            TextBox2.Text = (PlanEx_Main.GlAnl_GlHoehe / 100).ToString("###0.00")
             GoTo M02_Exit
         End Try
 
@@ -163,6 +165,8 @@ M02_Exit:
             PlanEx_Main.Fehl_Code = "E-F04-TB300"
             PlanEx_Main.Fehl_Detail = False
             PlanEx_Main.P99_FehlerBehandlung()
+            TextBox3.Text = PlanEx_Main.GlAnl_Abstand.ToString("###0.00")
+            Gleis_Abstand = PlanEx_Main.GlAnl_Abstand
             GoTo M02_Exit
         End If
         For I = 1 To Len(RTrim(TextBox3.Text))
@@ -188,6 +192,8 @@ M02_Exit:
             PlanEx_Main.Fehl_Code = "E-F04-TB302"
             PlanEx_Main.Fehl_Detail = False
             PlanEx_Main.P99_FehlerBehandlung()
+            TextBox3.Text = PlanEx_Main.GlAnl_Abstand.ToString("###0.00")
+            Gleis_Abstand = PlanEx_Main.GlAnl_Abstand
             GoTo M02_Exit
         End Try
         Gleis_Abstand = Zahl
@@ -209,6 +215,8 @@ M02_Exit:
             PlanEx_Main.Fehl_Code = "E-F04-TB400"
             PlanEx_Main.Fehl_Detail = False
             PlanEx_Main.P99_FehlerBehandlung()
+            TextBox4.Text = PlanEx_Main.GlAnl_Winkel.ToString("###0.00")
+            Gleis_Winkel = PlanEx_Main.GlAnl_Winkel
             GoTo M02_Exit
         End If
         For I = 1 To Len(RTrim(TextBox4.Text))
@@ -235,6 +243,8 @@ M02_Exit:
             PlanEx_Main.Fehl_Code = "E-F04-TB402"
             PlanEx_Main.Fehl_Detail = False
             PlanEx_Main.P99_FehlerBehandlung()
+            TextBox4.Text = PlanEx_Main.GlAnl_Winkel.ToString("###0.00")
+            Gleis_Winkel = PlanEx_Main.GlAnl_Winkel
             GoTo M02_Exit
         End Try
         Gleis_Winkel = Zahl
@@ -255,6 +265,8 @@ M02_Exit:
             PlanEx_Main.Fehl_Code = "E-F04-TB500"
             PlanEx_Main.Fehl_Detail = False
             PlanEx_Main.P99_FehlerBehandlung()
+            TextBox5.Text = PlanEx_Main.GlAnl_Radius.ToString("###0.00")
+            Gleis_Radius = PlanEx_Main.GlAnl_Radius
             GoTo M02_Exit
         End If
         For I = 1 To Len(RTrim(TextBox5.Text))
@@ -280,6 +292,8 @@ M02_Exit:
             PlanEx_Main.Fehl_Code = "E-F04-TB502"
             PlanEx_Main.Fehl_Detail = False
             PlanEx_Main.P99_FehlerBehandlung()
+            TextBox5.Text = PlanEx_Main.GlAnl_Radius.ToString("###0.00")
+            Gleis_Radius = PlanEx_Main.GlAnl_Radius
             GoTo M02_Exit
         End Try
         Gleis_Radius = Zahl
