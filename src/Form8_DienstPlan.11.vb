@@ -590,6 +590,7 @@ Lab_181_P35_Tueftle:
             Dim Hi_Dialog_29 As Form29
             Hi_Dialog_29 = New Form29
             Hi_Dialog_29.ShowDialog()
+            Hi_Dialog_29.Dispose()
             If KzExportAbbruch = True Then
                 Exit Sub
             End If
@@ -735,6 +736,7 @@ Lab_181_P35_Tueftle:
             U_Dialog_27 = New Form27
 
             U_Dialog_27.ShowDialog()
+            U_Dialog_27.Dispose()
             Exit Sub
 
         End If
@@ -788,6 +790,7 @@ Lab_181_P35_Tueftle:
         U_Dialog = New Form33
 
         U_Dialog.ShowDialog()
+        U_Dialog.Dispose()
 
         ' Jetzt kann die Widerspruchskontrolle als ERLEDIGT angesehen werden.
         ' Folgebetätigungen nicht mehr, bzw. nur ausnahmsweise., Z.B.
