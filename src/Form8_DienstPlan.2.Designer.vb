@@ -897,7 +897,7 @@ Partial Class Form8_DienstPlan
         '
         Me.DemoAnlagenToolStripMenuItem.Image = My.Resources.Resources.Sym_Toolbox_Info
         Me.DemoAnlagenToolStripMenuItem.Name = "DemoAnlagenToolStripMenuItem"
-        Me.DemoAnlagenToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.D), System.Windows.Forms.Keys)
+        Me.DemoAnlagenToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.M), System.Windows.Forms.Keys)
         Me.DemoAnlagenToolStripMenuItem.Size = New System.Drawing.Size(211, 22)
         Me.DemoAnlagenToolStripMenuItem.Text = "Demo-Anlagen"
         '
@@ -905,7 +905,7 @@ Partial Class Form8_DienstPlan
         '
         Me.InfoToolStripMenuItem.Image = My.Resources.Resources.Sym_Toolbox_Info
         Me.InfoToolStripMenuItem.Name = "InfoToolStripMenuItem"
-        Me.InfoToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.I), System.Windows.Forms.Keys)
+        Me.InfoToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.N), System.Windows.Forms.Keys)
         Me.InfoToolStripMenuItem.Size = New System.Drawing.Size(211, 22)
         Me.InfoToolStripMenuItem.Text = "Info"
         '
