@@ -287,7 +287,7 @@ Partial Public Class Form8_DienstPlan
         If File.Exists(Pfad_PDF) = True Then
             ' The manual path goes to the PDF reader as its argument. Pfad_PlanEx must end with a
             ' path separator, because the file name is appended directly.
-            Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExKuAnGes20.pdf")
+            Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExKuAnGes20.pdf""")
         Else
             ' Runs when no PDF reader exists at Pfad_PDF.
             P92_TextHandbuchReaderFehlt()
@@ -297,7 +297,7 @@ Partial Public Class Form8_DienstPlan
     Private Sub HandbuchToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HandbuchToolStripMenuItem.Click
 
         If File.Exists(Pfad_PDF) = True Then
-            Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanEx20.pdf")
+            Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanEx20.pdf""")
         Else
             P92_TextHandbuchReaderFehlt()
         End If
@@ -306,7 +306,7 @@ Partial Public Class Form8_DienstPlan
     Private Sub TechnicalManualToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TechnicalManualToolStripMenuItem.Click
 
         If File.Exists(Pfad_PDF) = True Then
-            Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExTeMa20.pdf")
+            Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExTeMa20.pdf""")
         Else
             P92_TextHandbuchReaderFehlt()
         End If
@@ -315,7 +315,7 @@ Partial Public Class Form8_DienstPlan
     Private Sub DemoAnlagenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DemoAnlagenToolStripMenuItem.Click
 
         If File.Exists(Pfad_PDF) = True Then
-            Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanExDemoAnl20.pdf")
+            Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanExDemoAnl20.pdf""")
         Else
             P92_TextHandbuchReaderFehlt()
         End If
@@ -330,7 +330,7 @@ Partial Public Class Form8_DienstPlan
     Private Sub GBSHandbuchToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GBSHandbuchToolStripMenuItem.Click
 
         If File.Exists(Pfad_PDF) = True Then
-            Process.Start(Pfad_PDF, Pfad_PlanEx & "PlanEx_GBS_V7.pdf")
+            Process.Start(Pfad_PDF, """" & Pfad_PlanEx & "PlanEx_GBS_V7.pdf""")
         Else
             P92_TextHandbuchReaderFehlt()
         End If
@@ -431,6 +431,11 @@ Partial Public Class Form8_DienstPlan
         If ZoomStufe > 0 Then PictureBox6.Image = Sym_ZoomMinus_Aktiv : PictureBox6.Refresh()
         If ZoomStufe = 3 Then PictureBox7.Image = Sym_ZoomPlus_Deakt : PictureBox7.Refresh()
         P01_ZoomStufenEinst() : P05_AnzeigeBereichGrundst() : P04_AnlagenDateiAnzeigen()
+        KzWeichenAnzeige = True : KzWeichenAnzLoeschen = False
+        Button14.Image = WeichenAnzeigeAktiv
+        KzZielKonfliktAnzeige = True : KzZielKonfliktAnzLoeschen = False
+        Button15.Image = ZielKonfliktAnzeigeAktiv
+        Button3.Image = ZielKnotenAnzeigeAktiv
         PictureBox8.Refresh()
 
     End Sub
