@@ -251,6 +251,7 @@ Partial Public Class Form8_DienstPlan
                          BildStelleX, BildStelleY)
       Next
     Next
+    Grafik.Dispose()
 
     PictureBox8.Refresh()
   End Sub
@@ -454,6 +455,8 @@ Schleife1:
       Next    ' Y-Schleife Gleis- Weichensymbole
       '***
     Next    ' X-Schleife Gleis- Weichensymbole
+    GrundBild.Dispose()
+    Grafik.Dispose()
 
     '*********************
     PictureBox8.Refresh()
@@ -501,6 +504,7 @@ Schleife1:
       Next
       '****
     Next
+    Grafik.Dispose()
     '*******************
 
     PictureBox8.Refresh()
@@ -1033,6 +1037,7 @@ Ende:
     '*** Gleisnummer als Untergrund zeichnen
     SymbolOrt = System.Drawing.Graphics.FromImage(PlanEx_Main.GlSym_Temp(PlanEx_Main.ZoomStufe))
     SymbolOrt.DrawImage(PlanEx_Main.BuGrund(PlanEx_Main.ZoomStufe, StartZielGleisNr), 0, 0)
+    SymbolOrt.Dispose()
 
     '*** nur Signal- und Bocksymbole
     If GleisSymbol <> 3 And GleisSymbol <> 12 Then
