@@ -139,6 +139,7 @@ Partial Public Class Form8_DienstPlan
         ' Only the Breite x Höhe area is drawn at Pixx/Pixy, so these fields must describe the
         ' current cell before the call.
         PicGraf.DrawImage(gra, Pixx, Pixy, New System.Drawing.Rectangle(0, 0, Breite, Höhe), Drawing.GraphicsUnit.Pixel)
+        PicGraf.Dispose()
         PictureBox8.Refresh()
     End Sub
 #End Region
@@ -184,6 +185,7 @@ Partial Public Class Form8_DienstPlan
         Dim PicGraf As System.Drawing.Graphics
         PicGraf = System.Drawing.Graphics.FromImage(PictureBox8.Image)
         PicGraf.DrawImage(Bild, PointX, PointY, New System.Drawing.Rectangle(0, 0, Breite, Höhe), Drawing.GraphicsUnit.Pixel)
+        PicGraf.Dispose()
 
         If PlanEx_Main.GlAnl_GleisSymbol(PlanEx_Main.StaZi_VerlVon_X, PlanEx_Main.StaZi_VerlVon_Y) = 3 Then
             ' RotateFlip changes the bitmap itself, so mirroring a second time returns it to its
@@ -221,6 +223,7 @@ Partial Public Class Form8_DienstPlan
         ' The current picture area at Pixx/Pixy is saved into the temporary bitmap of this zoom
         ' level before the marking is redrawn.
         TesGraphics.DrawImage(PictureBox8.Image, 0, 0, New System.Drawing.Rectangle(Pixx, Pixy, Breite, Höhe), Drawing.GraphicsUnit.Pixel)
+        TesGraphics.Dispose()
 
         'Neuen Wert im Array eintragen
         PlanEx_Main.GlAnl_StartZiel(PlanEx_Main.Posx, PlanEx_Main.Posy) = PlanEx_Main.GlAnl_StartZiel(PlanEx_Main.StaZi_VerlVon_X, PlanEx_Main.StaZi_VerlVon_Y)
@@ -235,6 +238,7 @@ Partial Public Class Form8_DienstPlan
         ' The temporary bitmap is copied back onto the plan at the same Pixx/Pixy area it was
         ' taken from.
         TesGraphics.DrawImage(PlanEx_Main.GlSym_Temp(PlanEx_Main.ZoomStufe), Pixx, Pixy, New System.Drawing.Rectangle(0, 0, Breite, Höhe), Drawing.GraphicsUnit.Pixel)
+        TesGraphics.Dispose()
         PictureBox8.Refresh()
     End Sub
 #End Region
