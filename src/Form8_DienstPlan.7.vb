@@ -178,9 +178,9 @@ Analyse:
             StrY = P.DiPla_Weg_Y(P.DiPla_Index, P.DiPla_IndexZielGl, xWeg)
             StrY_Alt = StrY
         Else
-            StrY_Alt = StrY
             StrX = P.StaZi_Gleis_X(P.DiPla_StartGleis(P.DiPla_Index)) ' Referenzwert
             StrY = P.StaZi_Gleis_Y(P.DiPla_StartGleis(P.DiPla_Index))
+            StrY_Alt = StrY
             ' The first checked cell is one column past the start track.
             StrX = StrX + StrStepX
             StrY = StrY + StrStepY
