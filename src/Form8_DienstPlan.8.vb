@@ -58,6 +58,7 @@ Partial Public Class Form8_DienstPlan
                 'Alten Hintergrund wieder auf das Temp-Bild übertragen
                 Dim GrafikObjekt As Graphics = Graphics.FromImage(PlanEx_Main.GlSym_Temp(PlanEx_Main.ZoomStufe))
                 GrafikObjekt.DrawImage(PlanEx_Main.GlSym_WeiStra(PlanEx_Main.ZoomStufe, FahrStrassenSymbol), 0, 0)
+                GrafikObjekt.Dispose()
                 ' Only background symbols below 14 are rotated and copied to the plan. For all
                 ' others the plan stays unchanged.
                 If SymbolLoGl < 14 Then
@@ -72,6 +73,7 @@ Partial Public Class Form8_DienstPlan
                     PosY = CShort((PlanEx_Main.DiPla_Weg_Y(PlanEx_Main.DiPla_Index, PlanEx_Main.DiPla_IndexZielGl, xWeg) * PlanEx_Main.GrPlanQua))
                     GrafikObjekt = Graphics.FromImage(PictureBox8.Image)
                     GrafikObjekt.DrawImage(PlanEx_Main.GlSym_Temp(PlanEx_Main.ZoomStufe), PosX, PosY)
+                    GrafikObjekt.Dispose()
                 End If        ' Kein Hintergrund bei schaltbaren Sonderweichen
             Next xWeg
             ' 1I is an Integer literal. The sum still has to fit the type of DiPla_IndexZielGl.
@@ -265,6 +267,7 @@ Partial Public Class Form8_DienstPlan
                     If Ausrichtung = 1 Or Ausrichtung = 3 Then SymbolNeu = 16 Else SymbolNeu = 12
                     Dim GrafikObjekt As Graphics = Graphics.FromImage(PlanEx_Main.GlSym_Temp(PlanEx_Main.ZoomStufe))
                     GrafikObjekt.DrawImage(PlanEx_Main.GlSym_Bild(PlanEx_Main.ZoomStufe, SymbolNeu, 0), 0, 0)
+                    GrafikObjekt.Dispose()
                     Call PlanEx_Main.P03_SymbolDrehen(SymbolNeu, PlanEx_Main.Symbol_Ausrichtung, Ausrichtung, PlanEx_Main.ZoomStufe)
                     PosX = CShort((PlanEx_Main.DiPla_Weg_X(PlanEx_Main.DiPla_Index, IndexZiel, xWeg) * PlanEx_Main.GrPlanQua))
                     PosY = CShort((PlanEx_Main.DiPla_Weg_Y(PlanEx_Main.DiPla_Index, IndexZiel, xWeg) * PlanEx_Main.GrPlanQua))
@@ -273,6 +276,7 @@ Partial Public Class Form8_DienstPlan
                     End If
                     GrafikObjekt = Graphics.FromImage(PictureBox8.Image)
                     GrafikObjekt.DrawImage(PlanEx_Main.GlSym_Temp(PlanEx_Main.ZoomStufe), PosX, PosY)
+                    GrafikObjekt.Dispose()
                 Else
                     ' Start/target tracks that are not gamma switches are left untouched here, and
                     ' so is any cell with symbol 255.
@@ -284,6 +288,7 @@ Partial Public Class Form8_DienstPlan
                         End If
                         Dim GrafikObjekt As Graphics = Graphics.FromImage(PlanEx_Main.GlSym_Temp(PlanEx_Main.ZoomStufe))
                         GrafikObjekt.DrawImage(PlanEx_Main.GlSym_Bild(PlanEx_Main.ZoomStufe, SymbolNeu, 0), 0, 0)
+                        GrafikObjekt.Dispose()
                         ' Only symbols below 14 are copied back to the plan, matching the marking
                         ' rule in P14.
                         If SymbolLoGl < 14 Then        ' kein Hintergrund bei physische Ziele
@@ -293,6 +298,7 @@ Partial Public Class Form8_DienstPlan
                             ' --- Kopie auf MDI Fenster
                             GrafikObjekt = Graphics.FromImage(Me.PictureBox8.Image)
                             GrafikObjekt.DrawImage(PlanEx_Main.GlSym_Temp(PlanEx_Main.ZoomStufe), PosX, PosY)
+                            GrafikObjekt.Dispose()
                         End If
                     End If
                 End If
