@@ -463,7 +463,7 @@ FilterListeFertig:
             P65_BlockParameterLesen(GlAnl_Winkel, GlAnl_Abstand, GlAnl_Radius, 1)
             ' KzGeneralStop was cleared at 409, so a True here comes from the loading and
             ' block reading just above.
-            If KzGeneralStop = True Then Me.Close()
+            If KzGeneralStop = True Then Me.Close() : Exit Sub
 
             GroupBox5.Text = GlAnl_Name
 
@@ -486,7 +486,7 @@ FilterListeFertig:
             StaZi_VerlVon_Y = 255
             '
             P03_AnlagenDateiPruefen()
-            If KzGeneralStop = True Then Me.Close()
+            If KzGeneralStop = True Then Me.Close() : Exit Sub
 
             '-------------------------------------------------------
             Button15.Image = ZielKonfliktAnzeigeInaktiv
