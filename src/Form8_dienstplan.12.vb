@@ -240,6 +240,7 @@ Wiederherstellen:
             ' Declared as Object, so the writer's methods are bound late, which Option Strict Off
             ' allows.
             Dim s As Object = New StreamWriter(fs)
+            Try
             'der Datei die Namen der einzelnen StrukturdatenElemente vorausstellen
             Dim text1 As String = ""
             Dim text2 As String = ""
@@ -384,7 +385,9 @@ Wiederherstellen:
             Next n
             ' Closing the writer flushes the buffered text and closes the FileStream, so the hint
             ' below follows a complete file.
-            s.Close()
+            Finally
+                s.Close()
+            End Try
             '
             ' jetzt Infos in Protokolldatei schreiben
             '
