@@ -383,7 +383,7 @@ Public Class Form9
         TextBox9.Text = ""
 
         RadioButton1.Checked = True
-        If RichtUmkehr Then RadioButton4.Checked = True
+        If RadioButton4.Enabled Then RadioButton4.Checked = True Else RichtUmkehr = True
         RadioButton6.Checked = True
         Me.Refresh()
 
@@ -1285,7 +1285,7 @@ Anzeigen:
             End If
         Next x
 
-        s = TextBox5.Text
+        If Not Int16.TryParse(TextBox5.Text, s) Then s = -1
         If s > 400 Or s < 0 Then
             PlanEx_Main.P98_FehlerBehandlungGrundstellen()
             PlanEx_Main.Fehl_Art = "E"
@@ -1361,6 +1361,7 @@ Anzeigen:
             PlanEx_Main.DiPla_StandFilter(PlanEx_Main.DiPla_Index) = False
             PlanEx_Main.DiPla_RoutenFilter(PlanEx_Main.DiPla_Index) = False
             TextBox2.Text = ""
+            Filter_LFdN = "   "
             TextBox2.Enabled = False
             TextBox3.Text = ""
             TextBox3.Enabled = True
@@ -1427,6 +1428,7 @@ Anzeigen:
             PlanEx_Main.DiPla_StandFilter(PlanEx_Main.DiPla_Index) = False
             PlanEx_Main.DiPla_RoutenFilter(PlanEx_Main.DiPla_Index) = True
             TextBox2.Text = ""
+            Filter_LFdN = "   "
             TextBox2.Enabled = False
             TextBox3.Text = ""
             TextBox3.Enabled = False
