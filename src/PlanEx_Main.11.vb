@@ -34,6 +34,7 @@ Partial Public Class PlanEx_Main
         KzRel1X_Anlage = False
         ExportErfolgt = False
         Sr = File.OpenText(P53_AnlaName)
+        Try
         Do While Sr.Peek() > -1
             Zeile = Sr.ReadLine
             P45_ParmSeparieren(Zeile, Schluessel, Wert)
@@ -499,7 +500,7 @@ Partial Public Class PlanEx_Main
                             Tak_Richtung(Tak_Index) = CType(Mid$(Wert, 104, 1), Byte)
                             Tak_Funktion(Tak_Index) = CType(Mid$(Wert, 112, 1), Char)
                             ' 28.11.08 §§§5
-                            If Tak_Funktion(Tak_Index) = "" Then
+                            If Trim$(Mid$(Wert, 112, 1)) = "" Then
                                 VorgName = "Kontakt-Nr " & Tak_Index.ToString
                                 DimExpFehler = "Parameter 'Funktion' ist leer" : GoTo AbbruchDimFehler
                             End If
@@ -632,6 +633,10 @@ AbbruchDimFehler:
         Fehl_Inserts(0) = RTrim$(Schluessel) : Fehl_Inserts(1) = VorgName : Fehl_Inserts(2) = DimExpFehler
         P99_FehlerBehandlung()
         KzGeneralStop = True
+        Catch
+            Sr.Close()
+            Throw
+        End Try
 
 Err4:
         ' Err4 is reached after a normal end, an unknown key or an aborted contact, so the reader
