@@ -22,6 +22,7 @@ Partial Public Class PlanEx_Main
         Dim AnlDatei As New IO.FileStream(GlAnl_PfadName, IO.FileMode.Create)
         Dim StreamAnl As Object = New IO.StreamWriter(AnlDatei)
         Dim Zeile As String
+        Try
 
 
         Zeile = "Name=" & GlAnl_Name
@@ -179,7 +180,9 @@ Partial Public Class PlanEx_Main
 
         ' Close flushes the buffered lines. If an exception occurs before this point, the changed
         ' flag stays set.
-        StreamAnl.Close()
+        Finally
+            StreamAnl.Close()
+        End Try
 
         KzVeraendert = False
 
