@@ -36,7 +36,7 @@ Partial Public Class PlanEx_Main
                 GlAnl_FehlerNr(x, y) = 0
                 GlAnl_StartZiel(x, y) = 255
                 GlAnl_GleisNummer(x, y) = 0
-                GlAnl_GleisNummer(x, y) = 0
+                GlAnl_GleisNrBlock(x, y) = 0
                 GlAnl_LfdWeicheId(x, y) = 0
                 GlAnl_Ziel(x, y) = False
                 GlAnl_Start(x, y) = False
@@ -352,24 +352,25 @@ Partial Public Class PlanEx_Main
         GleisTeilX_High(GleisTeil_Ind) = xVon - 1                                  'Übergabe von Wert X_Bis
         AnzBl = GleisTeil_Ind                                                       'Übergabe letzter Index-Wert = Anzahl Gleise 
         For z = 1 To AnzBl
-            GleisTeilY_Low(z) = 0                                                  'Arbeitsfeld für eine Spalte
-            GleisTeilY_Low(z) = 0
+            GleisTeilY_High(z) = 0                                                 'Arbeitsfeld für eine Spalte
+            GleisTeilY_Low(z) = 255
         Next z
 
         ' Each block's rows are narrowed to the first and last row holding any symbol, so the
-        ' numbering below skips empty rows above and below it. A low value of 0 counts as not yet
-        ' found.
+        ' numbering below skips empty rows above and below it. A low value of 255 counts as not yet
+        ' found; a block without symbols gets rows 0 to 0.
         For z = 1 To AnzBl
             For yVon = Gly_Low To Gly_High                                                  'Block von oben nach unten einlesen
                 For xVon = GleisTeilX_Low(z) To GleisTeilX_High(z)                          'Block von links nach rechts einlesen
                     If GlAnl_GleisSymbol(xVon, yVon) <> 255 Then
-                        If GleisTeilY_Low(z) = 0 Then
+                        If GleisTeilY_Low(z) = 255 Then
                             GleisTeilY_Low(z) = yVon
                         End If
                         GleisTeilY_High(z) = yVon
                     End If
                 Next
             Next yVon
+            If GleisTeilY_Low(z) = 255 Then GleisTeilY_Low(z) = 0
         Next z
 
         'Nummerierung der Einzelgleissymbole
