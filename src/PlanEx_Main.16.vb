@@ -267,8 +267,12 @@ Partial Public Class PlanEx_Main
                                     GoTo Widerspruch
                                 Else
                                     KzFehl = True
+                                    Fil_Q = ""
+                                    Fil_Z = RTrim(DiPla_Filter(m, 0))
+                                    If DiPla_RoutenFilter(m) Then FiZ = "R" Else FiZ = "F"
                                     P73_WiderspruecheVerwalten(j, Fil_Q, FiQ, m, Fil_Z, FiZ)
                                 End If
+                                Exit Do
                             Else
                                 Exit Do
                             End If
@@ -360,14 +364,19 @@ Partial Public Class PlanEx_Main
 
                         Do
 
-                            If m > DiPla_Index - 1 Then Exit Do
+                            If m > DiPla_Index Then Exit Do
 
                             If Not (DiPla_StartGleis(m) = QGleis1) Then
                             Else
 
                                 ' mit unbestimmtem Ziel ist Vergleich uninteressant
 
-                                If DiPla_Filter(j, 0) = "        " Or DiPla_Filter(m, 0) = "        " Then
+                                If DiPla_Filter(j, 0) = "        " Or DiPla_Filter(m, 0) = "        " _
+                                Or DiPla_Filter(j, 0) = Nothing Or DiPla_Filter(m, 0) = Nothing Then
+                                    Fil_Q = RTrim(DiPla_Filter(j, 0))
+                                    Fil_Z = RTrim(DiPla_Filter(m, 0))
+                                    If DiPla_RoutenFilter(j) Then FiQ = "R" Else FiQ = "F"
+                                    If DiPla_RoutenFilter(m) Then FiZ = "R" Else FiZ = "F"
                                 Else
 
                                     ' Ziel-Gleise müssen identisch sein, da sonst anderer Durchlauf
@@ -385,7 +394,8 @@ Partial Public Class PlanEx_Main
 
                                         If k > DiPla_DimFilter Then GoTo NaechsterEintrag
 
-                                        If DiPla_Filter(j, k) = "        " Then GoTo NaechsterEintrag
+                                        If DiPla_Filter(j, k) = "        " _
+                                        Or DiPla_Filter(j, k) = Nothing Then GoTo NaechsterEintrag
 
                                         Fil_Q = RTrim(DiPla_Filter(j, k))
                                         If DiPla_RoutenFilter(j) Then
@@ -398,7 +408,8 @@ Partial Public Class PlanEx_Main
 
                                             If l > DiPla_DimFilter Then Exit For
 
-                                            If DiPla_Filter(m, l) = "        " Then Exit For
+                                            If DiPla_Filter(m, l) = "        " _
+                                            Or DiPla_Filter(m, l) = Nothing Then Exit For
 
                                             Fil_Z = RTrim(DiPla_Filter(m, l))
                                             If DiPla_RoutenFilter(m) Then
