@@ -126,17 +126,21 @@ Partial Public Class PlanEx_Main
                 ' subfolder.
                 Pfad_EEP = RtpKey.GetValue("ResBase") & "\"
                 Pfad_EEP_Unp = RtpKey.GetValue("ResBase") & ".Unp\"
+                RtpKey.Close()
                 RtpKey = Registry.LocalMachine.OpenSubKey("Software\Trend\EEP 8.00\EEXP", False)
                 RtpEepVersion = RtpKey.GetValue("VERSION")
                 RtpEepVersionS = RtpEepVersion.ToString("000000")
+                RtpKey.Close()
             Catch
                 Try
                     RtpKey = Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Trend\EEP 8.00\EEXP", False)
                     Pfad_EEP = RtpKey.GetValue("ResBase") & "\"
                     Pfad_EEP_Unp = RtpKey.GetValue("ResBase") & ".Unp\"
+                    RtpKey.Close()
                     RtpKey = Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Trend\EEP 8.00\EEXP", False)
                     RtpEepVersion = RtpKey.GetValue("VERSION")
                     RtpEepVersionS = RtpEepVersion.ToString("000000")
+                    RtpKey.Close()
                 Catch ex As Exception
                     P98_FehlerBehandlungGrundstellen()
                     Fehl_Art = "A"
@@ -153,17 +157,21 @@ Partial Public Class PlanEx_Main
                 RtpKey = Registry.LocalMachine.OpenSubKey("Software\Trend\EEP 7.00\EEXP", False)
                 Pfad_EEP = RtpKey.GetValue("ResBase") & "\"
                 Pfad_EEP_Unp = RtpKey.GetValue("ResBase") & ".Unp\"
+                RtpKey.Close()
                 RtpKey = Registry.LocalMachine.OpenSubKey("Software\Trend\EEP 7.00\EEXP", False)
                 RtpEepVersion = RtpKey.GetValue("VERSION")
                 RtpEepVersionS = RtpEepVersion.ToString("000000")
+                RtpKey.Close()
             Catch
                 Try
                     RtpKey = Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Trend\EEP 7.00\EEXP", False)
                     Pfad_EEP = RtpKey.GetValue("ResBase") & "\"
                     Pfad_EEP_Unp = RtpKey.GetValue("ResBase") & ".Unp\"
+                    RtpKey.Close()
                     RtpKey = Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Trend\EEP 7.00\EEXP", False)
                     RtpEepVersion = RtpKey.GetValue("VERSION")
                     RtpEepVersionS = RtpEepVersion.ToString("000000")
+                    RtpKey.Close()
                 Catch ex As Exception
                     P98_FehlerBehandlungGrundstellen()
                     Fehl_Art = "A"
@@ -458,9 +466,12 @@ Fehlerbehandlung:
             End If
         Next ix
 
-        ' Convert.ToSingle uses the current culture, so ',' is a decimal separator only where that
-        ' culture uses one. An empty f skips the loop and still reaches this call.
-        F1 = Convert.ToSingle(f)
+        ' The conversion uses the current culture, so ',' is a decimal separator only where that
+        ' culture uses one. An empty f skips the loop and reaches TryParse, which sets KzFehl.
+        If Not Single.TryParse(f, F1) Then
+            KzFehl = True
+            Exit Sub
+        End If
 
         If F1 < GLow Or F1 > GHigh Then
             KzFehl = True
