@@ -67,5 +67,6 @@ Partial Public Class PlanEx_Main
         F28 = New Form28
         ' ShowDialog blocks until the error dialog is closed.
         F28.ShowDialog()
+        F28.Dispose()
     End Sub
 End Class
