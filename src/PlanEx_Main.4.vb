@@ -68,27 +68,35 @@ Partial Public Class PlanEx_Main
                 ' temp and the image keep matching sizes.
                 P02_Graphics1 = System.Drawing.Graphics.FromImage(GlSym_Temp(P02_ZoomStufe))
                 P02_Graphics1.DrawImage(GlSym_Bild(P02_ZoomStufe, P02_Symbol, 0), 0, 0)
+                P02_Graphics1.Dispose()
                 P03_SymbolDrehen(P02_Symbol, P02_SymAusrAlt, P02_SymAusrNeu, P02_ZoomStufe)
                 P02_Graphics1 = System.Drawing.Graphics.FromImage(GlSym_Bild(P02_ZoomStufe, P02_Symbol, 0))
                 P02_Graphics1.DrawImage(GlSym_Temp(P02_ZoomStufe), 0, 0)
+                P02_Graphics1.Dispose()
 
                 P02_Graphics1 = System.Drawing.Graphics.FromImage(GlSym_Temp(P02_ZoomStufe))
                 P02_Graphics1.DrawImage(GlSym_Bild(P02_ZoomStufe, P02_Symbol, 1), 0, 0)
+                P02_Graphics1.Dispose()
                 P03_SymbolDrehen(P02_Symbol, P02_SymAusrAlt, P02_SymAusrNeu, P02_ZoomStufe)
                 P02_Graphics1 = System.Drawing.Graphics.FromImage(GlSym_Bild(P02_ZoomStufe, P02_Symbol, 1))
                 P02_Graphics1.DrawImage(GlSym_Temp(P02_ZoomStufe), 0, 0)
+                P02_Graphics1.Dispose()
 
                 P02_Graphics1 = System.Drawing.Graphics.FromImage(GlSym_Temp(P02_ZoomStufe))
                 P02_Graphics1.DrawImage(GlSym_Bild(P02_ZoomStufe, P02_Symbol, 2), 0, 0)
+                P02_Graphics1.Dispose()
                 P03_SymbolDrehen(P02_Symbol, P02_SymAusrAlt, P02_SymAusrNeu, P02_ZoomStufe)
                 P02_Graphics1 = System.Drawing.Graphics.FromImage(GlSym_Bild(P02_ZoomStufe, P02_Symbol, 2))
                 P02_Graphics1.DrawImage(GlSym_Temp(P02_ZoomStufe), 0, 0)
+                P02_Graphics1.Dispose()
 
                 P02_Graphics1 = System.Drawing.Graphics.FromImage(GlSym_Temp(P02_ZoomStufe))
                 P02_Graphics1.DrawImage(GlSym_Bild(P02_ZoomStufe, P02_Symbol, 3), 0, 0)
+                P02_Graphics1.Dispose()
                 P03_SymbolDrehen(P02_Symbol, P02_SymAusrAlt, P02_SymAusrNeu, P02_ZoomStufe)
                 P02_Graphics1 = System.Drawing.Graphics.FromImage(GlSym_Bild(P02_ZoomStufe, P02_Symbol, 3))
                 P02_Graphics1.DrawImage(GlSym_Temp(P02_ZoomStufe), 0, 0)
+                P02_Graphics1.Dispose()
 
             Next P02_Symbol
         Next P02_ZoomStufe
@@ -305,6 +313,7 @@ Partial Public Class PlanEx_Main
             ' Image state 1 makes the copy appear marked. The loaded images lie in
             ' Symbol_Ausrichtung and are turned to the source cell's orientation.
             P05_Graphics1.DrawImage(GlSym_Bild(ZoomStufe, P05_SymPic, 1), 0, 0)
+            P05_Graphics1.Dispose()
 
             'Symbol drehen
             If P05_AusrSymbol <> Symbol_Ausrichtung Then
@@ -334,6 +343,7 @@ Partial Public Class PlanEx_Main
             'Anzeige des Symbols im Pic1
             P05_Graphics1 = System.Drawing.Graphics.FromImage(MyForm.PictureBox8.Image)
             P05_Graphics1.DrawImage(GlSym_Temp(ZoomStufe), P05_PosxPic1, P05_PosyPic1)
+            P05_Graphics1.Dispose()
 
             'Symbol für Rückgängig-Fkt. speichern -neu- (30.10.2006)
             '------------------------------------
@@ -481,6 +491,7 @@ Partial Public Class PlanEx_Main
             ' No turn is needed, because P02 has already brought the images to Symbol_Ausrichtung,
             ' which is also stored for the cell (symbol 14 aside).
             P07_Graphics1.DrawImage(GlSym_Bild(ZoomStufe, P07_SymPic, 1), P07_PosxPic1, P07_PosyPic1)
+            P07_Graphics1.Dispose()
 
             'Symbol für Rückgängig-Fkt. speichern -neu- (30.10.2006)
             '------------------------------------
@@ -571,8 +582,8 @@ Partial Public Class PlanEx_Main
             GlAnl_Markiert(P08_Posx, P08_Posy) = P08_Funkt
 
             'Feststellung der Symbolausrichtung an Position der gesetzten Markierung
-            If P08_Funkt = 3 Or P08_Funkt = 4 Then   'Nicht drehen bei Löschfunktion oder rot
-                ' Functions 3 and 4 treat the state image as lying in orientation 0, and all
+            If P08_Funkt = 4 Then   'Nicht drehen bei Löschfunktion
+                ' Function 4 treats the state image as lying in orientation 0, and all
                 ' others as lying in Symbol_Ausrichtung. In both cases it is then turned to the
                 ' cell's stored orientation.
                 P08_Ausr = 0
@@ -614,6 +625,7 @@ Partial Public Class PlanEx_Main
                                                P08_SymPic, _
                                                P08_Funkt), _
                                                0, 0)
+            P08_Graphics2.Dispose()
 
             'Alte Ausrichtung berücksichtigen
             '--------------------------------
@@ -643,6 +655,7 @@ Partial Public Class PlanEx_Main
             P08_Graphics1.DrawImage(GlSym_Temp(ZoomStufe), _
                                     P08_PosxPic1, P08_PosyPic1)
         End If
+        P08_Graphics1.Dispose()
 
         KzVeraendert = True
     End Sub
@@ -742,6 +755,7 @@ Partial Public Class PlanEx_Main
                 P11_Graphics1.DrawImage(GlSym_Grund(ZoomStufe), P11_Posx, P11_Posy)
             Next P11_Posy
         Next P11_Posx
+        P11_Graphics1.Dispose()
 
         MyForm.PictureBox8.Refresh()
     End Sub
@@ -830,6 +844,8 @@ Partial Public Class PlanEx_Main
 
             Next P12_Posy
         Next P12_Posx
+        P12_Graphics1.Dispose()
+        P12_Graphics2.Dispose()
 
         ' Block marks and addresses are cleared after every redraw of the area.
         P32_BlockMarkLoeschen(MyForm)
