@@ -184,6 +184,7 @@ Partial Public Class PlanEx_Main
         End If
         g = Graphics.FromImage(GlSym_Temp(ZoomStufe))
         g.DrawImage(GlSym_Bild(ZoomStufe, w_SymIndex, 1), 0, 0)
+        g.Dispose()
         ' Rotation is requested only when the target differs from Symbol_Ausrichtung. The base
         ' image is drawn with style index 1.
         If P16_SollAusr <> Symbol_Ausrichtung Then
@@ -200,6 +201,7 @@ Partial Public Class PlanEx_Main
         Dim w_y As Int16 = (Posy * GrPlanQua)                   'y-Pixel-Position Gleisquadrat
         g = Graphics.FromImage(MyForm.PictureBox8.Image)
         g.DrawImage(GlSym_Temp(ZoomStufe), w_x, w_y)
+        g.Dispose()
 
     End Sub
 
@@ -234,6 +236,7 @@ Partial Public Class PlanEx_Main
         Dim w_y As Int16 = (Posy * GrPlanQua)                   'y-Pixel-Position Gleisquadrat
         g = Graphics.FromImage(MyForm.PictureBox8.Image)
         g.DrawImage(GlSym_Grund(ZoomStufe), w_x, w_y)
+        g.Dispose()
 
         '-- Gegenseitige Anlagen- und Dreh-Kurvensymbole angliedern --------------------------------
 
@@ -711,6 +714,7 @@ Partial Public Class PlanEx_Main
                 For Posy = Blocky_Low To Blocky_High                    'Y-Loop
                     ' The symbol is read before P17 overwrites the square with 255.
                     w_Symbol = GlAnl_GleisSymbol(Posx, Posy)
+                    w_Ausricht = GlAnl_Ausrichtung(Posx, Posy)
                     P17_LoeschenPlanQuadrat(MyForm)
                     P19_EditStatistik(MyForm, w_Symbol, w_Ausricht)
                 Next
