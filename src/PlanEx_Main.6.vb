@@ -334,6 +334,7 @@ Partial Public Class PlanEx_Main
 
             ' Anzeigen Form
             Form6.ShowDialog()
+            Form6.Dispose()
             'Mark. von BloZix und Blockx_Low... löschen
             P32_BlockMarkLoeschen(MyForm)
 
@@ -375,6 +376,7 @@ Partial Public Class PlanEx_Main
                         'Plan-Quadrat im Grundbild löschen
                         Dim GraFiGru As Graphics = Graphics.FromImage(MyForm.PictureBox8.Image)
                         GraFiGru.DrawImage(GlSym_Grund(ZoomStufe), sx, sy)
+                        GraFiGru.Dispose()
                     End If
                 Next
 
@@ -540,6 +542,8 @@ Partial Public Class PlanEx_Main
         ' GraFiTem wird in das vorbereitete Bild (PictureBox8) kopiert
         Dim GraFiAnl As Graphics = Graphics.FromImage(MyForm.PictureBox8.Image)
         GraFiAnl.DrawImage(GlSym_Temp(ZoomStufe), Sx, Sy)
+        GraFiAnl.Dispose()
+        GraFiTem.Dispose()
 
     End Sub
 #End Region
