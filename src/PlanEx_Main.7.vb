@@ -58,6 +58,7 @@ Partial Public Class PlanEx_Main
                 ' The temp image for this zoom level is overwritten from colour slot 1 before P03
                 ' is called, then drawn onto PictureBox8.
                 SymGraf.DrawImage(GlSym_Bild(ZoomStufe, SymbolnummerTemp, 1), 0, 0)
+                SymGraf.Dispose()
 
                 'Die neue Ausrichtung
                 Select Case GlTab_Ausrichtung(index)
@@ -81,6 +82,7 @@ Partial Public Class PlanEx_Main
 
                 Dim Bodengrafik As Graphics = Graphics.FromImage(MyForm.PictureBox8.Image)
                 Bodengrafik.DrawImage(GlSym_Temp(ZoomStufe), Boden_x, Boden_y)
+                Bodengrafik.Dispose()
 
                 'Alter Gleiszustand
                 Symbol_Alt = GlAnl_GleisSymbol(Posx, Posy)
@@ -139,6 +141,7 @@ Partial Public Class PlanEx_Main
                 'Temp-Symbol kopieren
                 Dim SymGraf As Graphics = Graphics.FromImage(GlSym_Temp(ZoomStufe))
                 SymGraf.DrawImage(GlSym_Bild(ZoomStufe, SymbolnummerTemp, 1), 0, 0)
+                SymGraf.Dispose()
 
                 'Die neue Ausrichtung
                 Select Case GlTab_Ausrichtung(index)
@@ -161,6 +164,7 @@ Partial Public Class PlanEx_Main
 
                 Dim Bodengrafik As Graphics = Graphics.FromImage(MyForm.PictureBox8.Image)
                 Bodengrafik.DrawImage(GlSym_Temp(ZoomStufe), Boden_x, Boden_y)
+                Bodengrafik.Dispose()
 
                 'Alter Gleiszustand
                 Symbol_Alt = GlAnl_GleisSymbol(Posx, Posy)
@@ -451,14 +455,20 @@ Partial Public Class PlanEx_Main
     Public Shared Sub P43_GrundfarbenUebernehmen()
 
         Dim GlSymGru As Graphics 'Hintergrundgrafik Grund übertragen
+        Dim GrundPinsel As New SolidBrush(GrundFarbe)
         GlSymGru = Graphics.FromImage(GlSym_Grund(0))
-        GlSymGru.FillRectangle(New SolidBrush(GrundFarbe), New Rectangle(0, 0, 12, 12))
+        GlSymGru.FillRectangle(GrundPinsel, New Rectangle(0, 0, 12, 12))
+        GlSymGru.Dispose()
         GlSymGru = Graphics.FromImage(GlSym_Grund(1))
-        GlSymGru.FillRectangle(New SolidBrush(GrundFarbe), New Rectangle(0, 0, 17, 17))
+        GlSymGru.FillRectangle(GrundPinsel, New Rectangle(0, 0, 17, 17))
+        GlSymGru.Dispose()
         GlSymGru = Graphics.FromImage(GlSym_Grund(2))
-        GlSymGru.FillRectangle(New SolidBrush(GrundFarbe), New Rectangle(0, 0, 35, 35))
+        GlSymGru.FillRectangle(GrundPinsel, New Rectangle(0, 0, 35, 35))
+        GlSymGru.Dispose()
         GlSymGru = Graphics.FromImage(GlSym_Grund(3))
-        GlSymGru.FillRectangle(New SolidBrush(GrundFarbe), New Rectangle(0, 0, 51, 51))
+        GlSymGru.FillRectangle(GrundPinsel, New Rectangle(0, 0, 51, 51))
+        GlSymGru.Dispose()
+        GrundPinsel.Dispose()
 
         'Hintergrundraster
         If KonstRaster = True Then
@@ -479,28 +489,34 @@ Partial Public Class PlanEx_Main
 
         End If
 
+        Dim RasterPinsel As New SolidBrush(RasterFarbe)
         GlSymGru = Graphics.FromImage(GlSym_Grund(0))
         ' Short strokes at both ends of the bottom row and the right column; neighbouring tiles
         ' join them into small crosses at the cell corners.
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(0, 11, 2, 1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(10, 11, 2, 1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(11, 0, 1, 1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(11, 10, 1, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(0, 11, 2, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(10, 11, 2, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(11, 0, 1, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(11, 10, 1, 1))
+        GlSymGru.Dispose()
         GlSymGru = Graphics.FromImage(GlSym_Grund(1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(0, 16, 2, 1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(15, 16, 2, 1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(16, 0, 1, 1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(16, 15, 1, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(0, 16, 2, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(15, 16, 2, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(16, 0, 1, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(16, 15, 1, 1))
+        GlSymGru.Dispose()
         GlSymGru = Graphics.FromImage(GlSym_Grund(2))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(0, 34, 4, 1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(31, 34, 4, 1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(34, 0, 1, 4))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(34, 31, 1, 4))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(0, 34, 4, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(31, 34, 4, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(34, 0, 1, 4))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(34, 31, 1, 4))
+        GlSymGru.Dispose()
         GlSymGru = Graphics.FromImage(GlSym_Grund(3))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(0, 50, 8, 1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(43, 50, 8, 1))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(50, 0, 1, 8))
-        GlSymGru.FillRectangle(New SolidBrush(RasterFarbe), New Rectangle(50, 43, 1, 8))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(0, 50, 8, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(43, 50, 8, 1))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(50, 0, 1, 8))
+        GlSymGru.FillRectangle(RasterPinsel, New Rectangle(50, 43, 1, 8))
+        GlSymGru.Dispose()
+        RasterPinsel.Dispose()
 
     End Sub ' P43_GrundfarbenUebernehmen
 
