@@ -97,6 +97,14 @@ Public Class Form3_Main
                 Me.Close()
             End If
             Call P.P44_ParameterLesen(q, Me)
+            If q = True Then
+                Call P98_FehlerBehandlungGrundstellen()
+                Fehl_Art = "A"
+                Fehl_Code = "A-C01-P9003"
+                Call P99_FehlerBehandlung()
+                Me.Close()
+                Exit Sub
+            End If
             ' Image.FromFile throws if a bitmap is missing from the Symbole folder.
             PictureBox1.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Toolbox_05.bmp")
             PictureBox2.Image = P48_BildLaden(Pfad_PlanEx & "Symbole\Sym_Toolbox_07.bmp")

@@ -11,8 +11,7 @@ Partial Public Class PlanEx_Main
         Dim Parameter As String
         Dim ParmInhalt As String
 
-        ' This sub only clears KzFehler; a missing settings file raises an exception from OpenText
-        ' instead of setting it.
+        ' This sub clears KzFehler and sets it when the settings file is missing.
         KzFehler = False
 
 
@@ -20,6 +19,11 @@ Partial Public Class PlanEx_Main
             F1 = "C:\Programme\PlanEx\Einstellungen\Parameter_20.txt"
         Else
             F1 = Pfad_PlanEx + "Einstellungen\Parameter_20.txt"
+        End If
+
+        If Not System.IO.File.Exists(F1) Then
+            KzFehler = True
+            Exit Sub
         End If
 
         ' These are reset before reading, so a key missing from the file leaves them empty; all
@@ -32,6 +36,7 @@ Partial Public Class PlanEx_Main
         SigNameV_Unsi = Nothing
 
         Dim srd As System.IO.StreamReader = System.IO.File.OpenText(F1)
+        Try
         Do While srd.Peek() > -1
 
             Line1 = srd.ReadLine()
@@ -229,8 +234,9 @@ Partial Public Class PlanEx_Main
 
             End Select
         Loop
-
-        srd.Close()
+        Finally
+            srd.Close()
+        End Try
 
         ' When sTest is set the frame file is not copied.
         If sTest Then
@@ -280,7 +286,7 @@ Partial Public Class PlanEx_Main
 
         'sämtliche Parameter werden aus dem Parameterstring reduziert
         '-----------------------------------------------------------------------
-        For I2 = I4 To Len(Parmsatz) - 1             'I2 MUß AB POS NACH DEM PARAMETER-NAME ERHALTEN BLIEBEN SEIN
+        For I2 = I4 To Len(Parmsatz)             'I2 MUß AB POS NACH DEM PARAMETER-NAME ERHALTEN BLIEBEN SEIN
             ' The value starts right after the first "=" and ends at a double space or the end of
             ' the line. Spaces after "=" are kept, trailing spaces are trimmed, and at most 250
             ' characters fit.
@@ -299,8 +305,8 @@ Partial Public Class PlanEx_Main
                 Exit For
             End If
         Next I2
-        ' If no "=" is found before the last character, InText still holds the name, so ParmInhalt
-        ' equals Parameter; "Radius=" returns "Radius" for both. An empty line returns two empty
+        ' If no "=" is found, InText still holds the name, so ParmInhalt equals Parameter;
+        ' "Radius=" returns an empty ParmInhalt. An empty line returns two empty
         ' strings.
         ParmInhalt = RTrim(InText)           'nachfolgende spaces enfernen
 
@@ -406,6 +412,7 @@ Partial Public Class PlanEx_Main
         End If
         'Standard-Dateien zeilenweise lesen und in die BegriffsTabelle strukturiert eintragen
         srd1 = System.IO.File.OpenText(F1)  'Pfad und File für die Begriffs-Tabelle
+        Try
         Do While srd1.Peek() > -1
             sOneFileLine = srd1.ReadLine()
             ' Only a leading "-" marks a comment; an empty line is treated as data and fails in
@@ -448,7 +455,9 @@ Partial Public Class PlanEx_Main
 
             End If
         Loop
-        srd1.Close()
+        Finally
+            srd1.Close()
+        End Try
 
     End Sub
 
