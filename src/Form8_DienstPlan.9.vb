@@ -356,6 +356,7 @@ FilterListeFertig:
                 cHilfsName = "                                                  "
 
                 For i1 = i0 + 11 To Len(GlAnl_PfadName) - 1
+                    If i2 > Len(cHilfsName) Then Exit For
 
                     If Mid(GlAnl_PfadName, i1, 1) <> "." Then
 

@@ -30,6 +30,7 @@ Partial Public Class PlanEx_Main
                 LnAnlId = 1
                 For k = i + 11 To Len(GlAnl_PfadName) - 1
                     If Mid$(GlAnl_PfadName, k, 1) = "." Then Exit For
+                    If LnAnlId > Len(AnfangsName) Then Exit For
                     Mid$(AnfangsName, LnAnlId, 1) = Mid$(GlAnl_PfadName, k, 1)
                     LnAnlId = LnAnlId + 1
                 Next
