@@ -478,6 +478,11 @@ Public Class EditorTests
                     GetType(Control).GetMethod("OnMouseMove", Alle).Invoke(Bild, {New MouseEventArgs(MouseButtons.None, 0, 12 * 12 + 3, 34 * 12 + 3, 0)})
                     Assert.Equal("012", Text(f, "TextBox9"))
                     Assert.Equal("034", Text(f, "TextBox10"))
+                    ' dragged with the button held beyond the left and the top edge
+                    GetType(Control).GetMethod("OnMouseMove", Alle).Invoke(Bild, {New MouseEventArgs(MouseButtons.Left, 0, -2 * 12, 5 * 12, 0)})
+                    Assert.Equal("005", Text(f, "TextBox10"))
+                    GetType(Control).GetMethod("OnMouseMove", Alle).Invoke(Bild, {New MouseEventArgs(MouseButtons.Left, 0, 7 * 12, -2 * 12, 0)})
+                    Assert.Equal("007", Text(f, "TextBox9"))
                 Finally
                     While PlanEx_Main.ZoomStufe < Start
                         Programm.Klicken(f, "PictureBox6")
