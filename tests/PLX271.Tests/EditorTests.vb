@@ -696,6 +696,25 @@ Public Class EditorTests
         File.Delete(Datei)
     End Sub
 
+    ''' <summary>P61 (run by every save) numbers each block from its first occupied row, also row 0.</summary>
+    <Fact>
+    Public Sub E14_GleisNumerierung_ZeileNullUndTrennerAmRechtenRand()
+        ImEditor(
+            Sub(f)
+                Ausrichten(f, "RadioButton1", "RadioButton3")
+                Setzen(f, 0, 10, 0)
+                Setzen(f, 0, 10, 1)
+                PlanEx_Main.P61_EinzelGleisNumerierung()
+                Assert.Equal(1, CInt(PlanEx_Main.GlAnl_GleisNummer(10, 0)))
+                Assert.Equal(1 + PlanEx_Main.GlSym_AnzGlTyp(0, 0), CInt(PlanEx_Main.GlAnl_GleisNummer(10, 1)))
+                ' a separator in the rightmost column leaves the last block empty: rows 0 to 0
+                Setzen(f, 13, 11, 0)
+                PlanEx_Main.P61_EinzelGleisNumerierung()
+                Dim n = PlanEx_Main.AnzBl
+                Assert.True(PlanEx_Main.GleisTeilY_High(n) >= PlanEx_Main.GleisTeilY_Low(n))
+            End Sub)
+    End Sub
+
     ''' <summary>P52's kinds of errors, each from a small layout, as Form7 lists them.</summary>
     <Theory>
     <InlineData(1, "0:10,10 0:11,10 0:12,10 14:11,12")>
