@@ -630,8 +630,9 @@ Public Class EditorTests
     ''' <summary>Save as, then open: symbols, orientations, marks and lanterns come back (P56 → P53).</summary>
     <Fact>
     Public Sub E13_E15_SpeichernUnterUndEinlesen()
-        Dim Datei = Anlagendatei("Rundreise")
+        Dim Datei = Anlagendatei("Rundreise"), Lang = Anlagendatei(New String("L"c, 50))
         File.Delete(Datei)
+        File.Delete(Lang)
         ImEditor(
             Sub(f)
                 GeradeReihe(f, 10)
@@ -664,8 +665,15 @@ Public Class EditorTests
                 Assert.Equal("ABAB----", PlanEx_Main.GlAnl_Laterne(11, 10))
                 Assert.Equal("AAAA----", PlanEx_Main.GlAnl_Laterne(10, 10))
                 Assert.Equal(PlanEx_Main.GlAnl_AnzGleiseAkt.ToString, Text(f, "TextBox6"))
+
+                ' a name over 50 characters is cut to 50
+                DateiDialog(Anlagendatei(New String("L"c, 60)))
+                Programm.Klicken(f, "PictureBox4")
+                Assert.Equal(New String("L"c, 50), PlanEx_Main.GlAnl_Name)
+                Assert.True(File.Exists(Lang))
             End Sub)
         File.Delete(Datei)
+        File.Delete(Lang)
     End Sub
 
     ''' <summary>Save (menu) writes Anlagen_20\&lt;Name&gt;.plx after the plan check; an error list in Form7 stops it.</summary>
