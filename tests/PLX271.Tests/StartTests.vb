@@ -84,4 +84,35 @@ Public Class StartTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub HinterDerFreischaltung_LiestAuchDieEntpacktenSounds()
+        Programm.Ausfuehren(
+            Sub()
+                ' EEP's unpacked resources (<ResBase>.Unp) with one more contact sound
+                Dim Unp = Programm.EEP & ".Unp"
+                Dim Ordner = Path.Combine(Unp, "Sounds", "Kontakt")
+                Directory.CreateDirectory(Ordner)
+                File.Copy(Path.Combine(Programm.EEP, "Sounds", "Kontakt", "Pfiff.wav"), Path.Combine(Ordner, "Zusatz.wav"), True)
+                Programm.Zuruecksetzen()
+                Programm.Schluesseldatei("kein Schluessel")
+                PlanEx_Main.sTest = True
+                Dim Haupt As Form3_Main = Nothing
+                Try
+                    Haupt = Starten()
+                    Assert.Empty(Programm.Meldungen)
+                    Assert.False(Haupt.IsDisposed)
+                    Assert.Contains("Pfiff.wav", PlanEx_Main.Sounds)
+                    Assert.Contains("Zusatz.wav", PlanEx_Main.Sounds)
+                Finally
+                    If Haupt IsNot Nothing Then
+                        Haupt.Close()
+                        Programm.Freigeben(Haupt)
+                    End If
+                    PlanEx_Main.sTest = False
+                    Programm.Schluesseldatei(Nothing)
+                    Directory.Delete(Unp, True)
+                End Try
+            End Sub)
+    End Sub
+
 End Class
