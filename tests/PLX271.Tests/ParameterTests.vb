@@ -8,6 +8,10 @@ Public Class ParameterTests
         PlanEx_Main.P45_ParmSeparieren("ZoomStufe=2  Zoomstufe 0..3", Name, Wert)
         Assert.Equal("ZoomStufe", Name)
         Assert.Equal("2", Wert)
+        ' a key without a value gives an empty value
+        PlanEx_Main.P45_ParmSeparieren("Radius=", Name, Wert)
+        Assert.Equal("Radius", Name)
+        Assert.Equal("", Wert)
     End Sub
 
 End Class
