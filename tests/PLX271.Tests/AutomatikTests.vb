@@ -552,6 +552,31 @@ Public Class AutomatikTests
     End Sub
 
     <Fact>
+    Public Sub Wiedergabe_P30SchliesstEinLeeresElementOhneAttribute()
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                PlanExPfad()
+                Dim F12 As New Form12_Automatic
+                Try
+                    ' a track of another style (replayed only) holds an empty child without attributes
+                    File.WriteAllText(PlanEx_Main.Pfad_PlanEx & "TempFile/PlxTemp2.Xml",
+                        "<sutrackp><Gleissystem GleissystemID=""1""><Gleis GleisID=""7"" stil=""100""><Leer />" &
+                        "<Charakteristik Kruemmung=""0"" Torsion=""0"" Fuehrungsverdrehung=""0"" Laenge=""2000"" /></Gleis>" &
+                        "<Gleis GleisID=""8"" stil=""100""></Gleis></Gleissystem><Kamera Name=""Standard"" /></sutrackp>")
+                    Setzen(F12, "HoechsteZugID", 1S)
+                    Aufruf(F12, "P30_NeueEEPAnlageAufbauen", "")
+                    Dim Neu = XDocument.Load(PlanEx_Main.Pfad_PlanEx & "TempFile/PlxTemp3.Xml")
+                    Assert.Equal({"Gleissystem", "Kamera"}, Neu.Root.Elements().Select(Function(e) e.Name.LocalName))
+                    Assert.Equal({"7", "8"}, Neu.Root.Element("Gleissystem").Elements("Gleis").Select(Function(g) CStr(g.@GleisID)))
+                    Assert.Empty(Neu.Descendants("Leer").Elements())
+                Finally
+                    F12.Dispose()
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Schaltbedingung_P46KodiertUndP19DekodiertRechtsLinksUndStreckenblock()
         Programm.Ausfuehren(
             Sub()
