@@ -577,6 +577,27 @@ Public Class AutomatikTests
     End Sub
 
     <Fact>
+    Public Sub Wiedergabe_P12SchliesstEinLeeresElementOhneAttribute()
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                PlanExPfad()
+                Dim F12 As New Form12_Automatic
+                Try
+                    Dim Anlage = Datei("Leer.anl3", "<sutrackp><Gleissystem GleissystemID=""1""><Gleis GleisID=""7"" stil=""100""><Leer />" &
+                        "<Charakteristik Laenge=""2000"" /></Gleis><Gleis GleisID=""8"" stil=""100""></Gleis></Gleissystem><Kamera Name=""Standard"" /></sutrackp>")
+                    Assert.False(Aufruf(F12, "P12_KontaktZieleVergeben", Anlage, False)(1))
+                    Dim Temp = XDocument.Load(PlanEx_Main.Pfad_PlanEx & "TempFile/PlxTemp1.Xml")
+                    Assert.Equal({"Gleissystem", "Kamera"}, Temp.Root.Elements().Select(Function(e) e.Name.LocalName))
+                    Assert.Equal({"7", "8"}, Temp.Root.Element("Gleissystem").Elements("Gleis").Select(Function(g) CStr(g.@GleisID)))
+                    Assert.Empty(Temp.Descendants("Leer").Elements())
+                Finally
+                    F12.Dispose()
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Schaltbedingung_P46KodiertUndP19DekodiertRechtsLinksUndStreckenblock()
         Programm.Ausfuehren(
             Sub()
