@@ -598,6 +598,31 @@ Public Class AutomatikTests
     End Sub
 
     <Fact>
+    Public Sub Wiedergabe_P60SchliesstEinLeeresElementOhneAttributeImFuhrpark()
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                PlanExPfad()
+                Dim F12 As New Form12_Automatic
+                Try
+                    PlanEx_Main.GlAnl_EEPAnlage = Datei("Fuhrpark.anl3", "")
+                    File.WriteAllText(PlanEx_Main.Pfad_PlanEx & "TempFile/PlxTemp3.Xml",
+                        "<sutrackp><Fuhrpark FuhrparkID=""1""><Zugverband ZugID=""1"" name=""#XAEJN001""><Leer />" &
+                        "<Rollmaterial name=""Lok"" /></Zugverband><Zugverband ZugID=""2"" name=""#XAEJN002""></Zugverband></Fuhrpark><Kamera Name=""Standard"" /></sutrackp>")
+                    ' no switching car: only the replay is written
+                    Setzen(F12, "EEP_AdrSchAuto", "0")
+                    Aufruf(F12, "P60_SchaltAutosEinfuegen", "")
+                    Dim Neu = XDocument.Load(Path.Combine(Path.GetDirectoryName(PlanEx_Main.GlAnl_EEPAnlage), "Fuhrpark_Neu.anl3"))
+                    Assert.Equal({"Fuhrpark", "Kamera"}, Neu.Root.Elements().Select(Function(e) e.Name.LocalName))
+                    Assert.Equal({"1", "2"}, Neu.Root.Element("Fuhrpark").Elements("Zugverband").Select(Function(z) CStr(z.@ZugID)))
+                    Assert.Empty(Neu.Descendants("Leer").Elements())
+                Finally
+                    F12.Dispose()
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Schaltbedingung_P46KodiertUndP19DekodiertRechtsLinksUndStreckenblock()
         Programm.Ausfuehren(
             Sub()
