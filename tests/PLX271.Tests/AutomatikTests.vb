@@ -623,6 +623,29 @@ Public Class AutomatikTests
     End Sub
 
     <Fact>
+    Public Sub Lesefehler_P10UndP12GebenDieDateienFrei()
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                PlanExPfad()
+                Dim F12 As New Form12_Automatic
+                Try
+                    ' a Key_Id that is no number makes P10 throw
+                    Dim Anlage = Datei("Kaputt.anl3", "<sutrackp><Gleis GleisID=""1"" stil=""101"" Key_Id=""x""><Dreibein><Vektor x=""1"" y=""2"" z=""-100.1"">Pos</Vektor></Dreibein></Gleis><Meldung Key_Id=""x"" /></sutrackp>")
+                    Assert.ThrowsAny(Of Exception)(Sub() Aufruf(F12, "P10_ReferenzTabellenAufbauen", Anlage))
+                    Using Frei = File.Open(Anlage, FileMode.Open, FileAccess.ReadWrite, FileShare.None) : End Using
+                    ' a Pos z that is no number makes P12 throw
+                    Anlage = Datei("Kaputt2.anl3", "<sutrackp><Gleis GleisID=""1"" stil=""101""><Dreibein><Vektor x=""1"" y=""2"" z=""abc"">Pos</Vektor></Dreibein></Gleis></sutrackp>")
+                    Assert.ThrowsAny(Of Exception)(Sub() Aufruf(F12, "P12_KontaktZieleVergeben", Anlage, False))
+                    Using Frei = File.Open(Anlage, FileMode.Open, FileAccess.ReadWrite, FileShare.None) : End Using
+                    Using Frei = File.Open(PlanEx_Main.Pfad_PlanEx & "TempFile/PlxTemp1.Xml", FileMode.Open, FileAccess.ReadWrite, FileShare.None) : End Using
+                Finally
+                    F12.Dispose()
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Schaltbedingung_P46KodiertUndP19DekodiertRechtsLinksUndStreckenblock()
         Programm.Ausfuehren(
             Sub()
