@@ -231,6 +231,25 @@ Public Class AutomatikTests
     End Sub
 
     <Fact>
+    Public Sub A3_LeereHoehe_WirdGemeldetUndDieGeltendeBleibt()
+        Automatik(
+            Sub(Haupt, F12)
+                PlanLaden(F12)
+                Dim Vorher = PlanEx_Main.GlAnl_GlHoehe
+                ImDialog(Of Form4)(
+                    Sub(f)
+                        Dim Feld = Programm.Steuerelement(Of TextBox)(f, "TextBox2")
+                        Feld.Text = ""
+                        GetType(Control).GetMethod("OnValidating", Alle).Invoke(Feld, {New ComponentModel.CancelEventArgs()})
+                        Programm.Klicken(f, "Button2")
+                    End Sub)
+                Programm.Klicken(F12, "Button4")
+                Assert.Equal({"E-F04-TB200", "H-F04-BT200"}, Programm.Meldungen)
+                Assert.Equal(Vorher, PlanEx_Main.GlAnl_GlHoehe)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub A3_AbgewieseneGrunddaten_LassenDieWeichenlaengenDerGeltendenDaten()
         Automatik(
             Sub(Haupt, F12)
