@@ -571,6 +571,30 @@ Public Class DienstplanTests
                 Assert.Single(Programm.Meldungen)
                 Assert.StartsWith("E-C01-P71", Programm.Meldungen(0))
                 Assert.Equal(1, CInt(PlanEx_Main.DiPla_Index))
+                ' D → B: an emptied speed is refused and the stored one shown again
+                Programm.Meldungen.Clear()
+                Programm.Klicken(f8, "Button6")
+                Zelle(f8, 7, 3)
+                Zelle(f8, 13, 3)
+                Dim Fehler As Exception = Nothing, Vorher As String = Nothing, Nachher As String = Nothing
+                Antwort(Of Form9)(
+                    Sub(f9)
+                        Dim Kmh = Programm.Steuerelement(Of TextBox)(f9, "TextBox5")
+                        Vorher = Kmh.Text
+                        Kmh.Text = ""
+                        Try
+                            Rufen(f9, "TextBox5_Validating", Kmh, New ComponentModel.CancelEventArgs())
+                            Nachher = Kmh.Text
+                        Catch ex As Exception
+                            Fehler = ex
+                            Kmh.Text = Vorher       ' closing the page validates the box once more
+                        End Try
+                        Programm.Klicken(f9, "Button2")
+                    End Sub)
+                Programm.Klicken(f8, "Button4")
+                Assert.Null(Fehler)
+                Assert.Equal({"E-F09-TB501"}, Programm.Meldungen.ToArray())
+                Assert.Equal(Vorher, Nachher)
             End Sub)
     End Sub
 
