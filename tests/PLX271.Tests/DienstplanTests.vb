@@ -595,6 +595,22 @@ Public Class DienstplanTests
                 Assert.Null(Fehler)
                 Assert.Equal({"E-F09-TB501"}, Programm.Meldungen.ToArray())
                 Assert.Equal(Vorher, Nachher)
+                ' D → B again: a serial number, then filter text; the filter is the text, not the number
+                Programm.Klicken(f8, "Button6")
+                Zelle(f8, 7, 3)
+                Zelle(f8, 13, 3)
+                Antwort(Of Form9)(
+                    Sub(f9)
+                        Dim Nr = Programm.Steuerelement(Of TextBox)(f9, "TextBox2")
+                        Nr.Text = "7"
+                        Rufen(f9, "TextBox2_Validating", Nr, New ComponentModel.CancelEventArgs())
+                        Programm.Steuerelement(Of RadioButton)(f9, "RadioButton2").Checked = True
+                        Programm.Steuerelement(Of TextBox)(f9, "TextBox3").Text = "ICE"
+                        Programm.Klicken(f9, "Button3")
+                    End Sub)
+                Programm.Klicken(f8, "Button4")
+                Assert.Equal(2, CInt(PlanEx_Main.DiPla_Index))
+                Assert.Equal("ICE", PlanEx_Main.DiPla_Filter(1, 0))
             End Sub)
     End Sub
 
