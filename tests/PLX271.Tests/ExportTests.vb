@@ -109,6 +109,13 @@ Public Class ExportTests
             Concat({(Inhalt.Length - 20) \ 148, (Inhalt.Length - 20) Mod 148}).ToArray()
     End Function
 
+    ''' <summary>The records of a block file, 37 four-byte fields each (23 signature, 24 id, 25/26 start signal/id, 28/29 end signal/id).</summary>
+    Private Shared Function Saetze(Datei As String) As List(Of Integer())
+        Dim Inhalt = File.ReadAllBytes(Datei)
+        Return Enumerable.Range(0, (Inhalt.Length - 20) \ 148).
+            Select(Function(k) Enumerable.Range(0, 37).Select(Function(f) BitConverter.ToInt32(Inhalt, 20 + k * 148 + f * 4)).ToArray()).ToList()
+    End Function
+
     <Fact>
     Public Sub Export_Bau0_SchreibtBloeckeSteuerkreisUndKontakteInDieAnlage()
         Dienstplan(
@@ -239,6 +246,11 @@ Public Class ExportTests
                 Assert.EndsWith("PlanEx_GBS\Beispiel\ Beispiel_GBS.bl9", Liste.Last())
                 Dim Kopfdaten = Kopf(Gbs)
                 Assert.Equal({9, Kopfdaten(5), 0}, {Kopfdaten(0), Kopfdaten(4), Kopfdaten(6)})
+                ' P66: every link carries its neighbour's own signature; a row's first track has no predecessor
+                Dim Gleise = Saetze(Gbs)
+                Dim Signatur = Gleise.ToDictionary(Function(g) g(24), Function(g) g(23))
+                Assert.All(Gleise, Sub(g) Assert.Equal({If(g(26) = 0, 0, Signatur(g(26))), If(g(29) = 0, 0, Signatur(g(29)))}, {g(25), g(28)}))
+                Assert.All(Gleise.Take(Gleise.Count - 1), Sub(g) Assert.Contains(g(26), {0, g(24) - 1}))
                 Dim Anlage = File.ReadAllLines(PlanEx_Main.GlAnl_PfadName)
                 Assert.Contains("GBSGewuenscht=J", Anlage)
                 Assert.Contains(Anlage, Function(z) z.StartsWith("GBSPlan="))
