@@ -295,6 +295,33 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub P97_GbsPlanZeileOhneNamen_IstAbSpalte65Leer()
+        Programm.Ausfuehren(
+            Sub()
+                Programm.Zuruecksetzen()
+                Dim Datei = Path.GetTempFileName()
+                Dim AltPfad = PlanEx_Main.GlAnl_PfadName, AltInd = PlanEx_Main.GBS_Index, AltVerf = PlanEx_Main.GBS_Verfuegbar
+                Dim AltN = PlanEx_Main.GBS_Name, AltG = PlanEx_Main.GBS_GleisNr, AltP = PlanEx_Main.GBS_PosInGleis, AltS = PlanEx_Main.GBS_SigNr
+                Try
+                    ' two symbols, the second without a name
+                    PlanEx_Main.GlAnl_PfadName = Datei
+                    PlanEx_Main.GBS_Verfuegbar = False
+                    PlanEx_Main.GBS_Index = 2
+                    PlanEx_Main.GBS_Name = {"", "Reset", ""}
+                    PlanEx_Main.GBS_GleisNr = New Short(2) {} : PlanEx_Main.GBS_PosInGleis = New Single(2) {} : PlanEx_Main.GBS_SigNr = New Short(2) {}
+                    Using F33 As New Form33
+                        Aufruf(F33, "P97_GBS_GleisPlanAusgeben")
+                    End Using
+                    Assert.Equal({"Reset", ""}, File.ReadAllLines(Datei).Select(Function(z) z.Substring(64).Trim()))
+                Finally
+                    PlanEx_Main.GlAnl_PfadName = AltPfad : PlanEx_Main.GBS_Index = AltInd : PlanEx_Main.GBS_Verfuegbar = AltVerf
+                    PlanEx_Main.GBS_Name = AltN : PlanEx_Main.GBS_GleisNr = AltG : PlanEx_Main.GBS_PosInGleis = AltP : PlanEx_Main.GBS_SigNr = AltS
+                    File.Delete(Datei)
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Export_Pruefungen_EinfahrtOhneAusfahrt_KopfgleisAmTrenngleis_WiderspruchInForm27()
         Dienstplan(
             Sub(f)
