@@ -20,7 +20,7 @@ Partial Class Form33
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
     'Das Bearbeiten ist mit dem Windows Form-Designer möglich.
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
-    'Die Steuerelemente sind in Form33.vb und Form33.2.vb (GroupBox1) deklariert.
+    'Die Steuerelemente sind in Form33.vb und Form33.GleisBlockdatei.vb (GroupBox1) deklariert.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox

@@ -136,11 +136,11 @@ Partial Public Class Form33
     Private RefNr_GBS As Long = -60001
     Private RefNr_SKA As Long = -20001
 
-    'Kontaktgenerierung (Form33.17): Index des Zieles in DiPla_ZielGleise, Kennzeichen Fahrweg 2
+    'Kontaktgenerierung (Form33.Dienstanweisung): Index des Zieles in DiPla_ZielGleise, Kennzeichen Fahrweg 2
     Private ZielIndex As Byte
     Private KzWeg2 As Boolean
 
-    'Kontaktnummer (gehört zu den Kon_*-Feldern aus Form33.16)
+    'Kontaktnummer (gehört zu den Kon_*-Feldern aus Form33.KontakteGenerieren)
     Private Kon_Nr As Short
 
 End Class
