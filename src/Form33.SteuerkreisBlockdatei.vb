@@ -159,9 +159,8 @@ Partial Public Class Form33
             cc = Convert.ToSingle(Mid(Anlage_Version, 42, 2)) * 10     'Meter - Zuweisung
             cc = cc + Convert.ToSingle(Mid(Anlage_Version, 45, 2)) * 10 'Dezimeter - Zuweisung
             cc = cc + Convert.ToSingle(Mid(Anlage_Version, 48, 2))     'Zentimeter - Zuweisung
-            ' Under any culture, cc = 33 gives "100.033" and
-            ' 100.033. cc
-            ' must stay below 1000, since only the first three digits fit into the string.
+            ' cc = 33 gives "100.033", read as 100.033 under any culture. cc must stay below 1000,
+            ' since only the first three digits fit into the string.
             Dim strNew As String = "100.   "
             Mid(strNew, 5, 3) = cc.ToString("000")
             cc = Convert.ToSingle(strNew, System.Globalization.CultureInfo.InvariantCulture)

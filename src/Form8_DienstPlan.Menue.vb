@@ -7,7 +7,8 @@ Partial Public Class Form8_DienstPlan
     Private KzZielKonfliktAnzeige As Boolean : Private KzZielKonfliktAnzLoeschen As Boolean
     ''' <summary>
     ''' Each display uses two flags. Both False means nothing is there to toggle and the button only
-    ''' beeps. Otherwise exactly one is True: Anzeige means shown, AnzLoeschen means hidden.
+    ''' beeps. Otherwise exactly one is True: Anzeige means the next click shows the numbers,
+    ''' AnzLoeschen that it removes them.
     ''' </summary>
     Private KzWeichenAnzeige As Boolean
     Private KzDetailAnzeige As Boolean : Private KzSignalWahl As Boolean
@@ -411,7 +412,7 @@ Partial Public Class Form8_DienstPlan
         If ZoomStufe < 3 Then PictureBox7.Image = Sym_ZoomPlus_Aktiv : PictureBox7.Refresh()
         If ZoomStufe = 0 Then PictureBox6.Image = Sym_ZoomMinus_Deakt : PictureBox6.Refresh()
         P01_ZoomStufenEinst() : P05_AnzeigeBereichGrundst() : P04_AnlagenDateiAnzeigen()
-        ' After zooming out, both overlays are marked as shown and their buttons reset to active.
+        ' The plan is drawn again without numbers, so both buttons offer to show them.
         KzWeichenAnzeige = True : KzWeichenAnzLoeschen = False
         Button14.Image = WeichenAnzeigeAktiv
         KzZielKonfliktAnzeige = True : KzZielKonfliktAnzLoeschen = False
