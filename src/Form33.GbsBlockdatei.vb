@@ -258,7 +258,7 @@ Partial Public Class Form33
             Mid(ZeilenTextLaenge, 5, 3) = Temp.ToString("000")
             ' The comma is read as the decimal separator whatever the current culture, so
             ' "400,155" is 400.155.
-            Temp = Convert.ToSingle(ZeilenTextLaenge.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
+            Temp = Convert.ToSingle(ZeilenTextLaenge, System.Globalization.CultureInfo.GetCultureInfo("de-DE"))
             Adr_Breite_f = Adr_Breite_f + Temp
             ' Adr_Breite_i stays 0 outside this branch, so the Gleis_ID test below can only match
             ' here, since ids start at 1.

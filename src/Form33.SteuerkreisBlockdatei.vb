@@ -159,11 +159,11 @@ Partial Public Class Form33
             cc = Convert.ToSingle(Mid(Anlage_Version, 42, 2)) * 10     'Meter - Zuweisung
             cc = cc + Convert.ToSingle(Mid(Anlage_Version, 45, 2)) * 10 'Dezimeter - Zuweisung
             cc = cc + Convert.ToSingle(Mid(Anlage_Version, 48, 2))     'Zentimeter - Zuweisung
-            ' cc = 33 gives "100.033", read as 100.033 under any culture. cc must stay below 1000,
+            ' cc = 33 gives "100,033", read as 100.033 under any culture. cc must stay below 1000,
             ' since only the first three digits fit into the string.
-            Dim strNew As String = "100.   "
+            Dim strNew As String = "100,   "
             Mid(strNew, 5, 3) = cc.ToString("000")
-            cc = Convert.ToSingle(strNew, System.Globalization.CultureInfo.InvariantCulture)
+            cc = Convert.ToSingle(strNew, System.Globalization.CultureInfo.GetCultureInfo("de-DE"))
             ' Example: "05" at 31 and "01", "02", "03" at 42, 45, 48 give cc = 10 + 20 + 3 = 33,
             ' RaumEntfernalt = 5 + 100.033 = 105.033 and Pos_Z = 10503.3.
             RaumEntfernalt = RaumEntfernalt + cc                       '???? Physikalisches Sinnergebnis erforderlich ?????
