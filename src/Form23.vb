@@ -70,7 +70,8 @@ Public Class Form23
         Else
             Call P01_EingabeValidierung()
             Call P03_AnzeigeVorbereiten()
-            Call P04_Berechnen()
+            ' A rejected value has been reported and reset, so nothing is calculated for it.
+            If FehlNr = 0 Then Call P04_Berechnen()
         End If
     End Sub
 
@@ -837,8 +838,8 @@ Fehler:
 
     ''' <summary>
     ''' Checks one input field. Digits and commas pass, a dot is replaced by a comma in place, and
-    ''' any other character sets FehlNr to 1 and stops the scan. An empty string passes because the
-    ''' loop does not run.
+    ''' any other character sets FehlNr to 1 and stops the scan. Text that is then still no number,
+    ''' such as an empty field or a lone comma, sets FehlNr to 1 as well.
     ''' </summary>
     Private Sub P90_FeldPruefung(ByRef S As String)
 
@@ -862,6 +863,8 @@ Fehler:
                 Exit For
             End If
         Next i2
+        ' An empty field, or one that is only commas, is no number either.
+        If FehlNr = 0 And Not Double.TryParse(S, Nothing) Then FehlNr = 1
 
     End Sub
 

@@ -279,6 +279,17 @@ Public Class Form2_EditNeu
         Dim TextAblaufTiefe As String
         Dim Fehl_Wert As Single
 
+        ' A parameter box whose Validating handler refused its text is reported again, as in
+        ' Übernehmen, and nothing is calculated.
+        For Each Feld As TextBox In {TextBox10, TextBox11, TextBox12}
+            Try
+                Zahl = Feld.Text
+            Catch
+                Me.GetType().GetMethod(Feld.Name & "_Validating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Me, {Feld, New System.ComponentModel.CancelEventArgs})
+                Exit Sub
+            End Try
+        Next
+
         'Button Aussehen
         Button5.BackColor = Color.LightGray
         Button5.ForeColor = Color.Gray
@@ -1265,7 +1276,7 @@ Public Class Form2_EditNeu
             'Variieren des Abstand um 1 mm in beide Richtungen
             'bis Gleis berechenbar, parameter unverändert “asymetrischer Schritt”
             'falls nicht berechenbar, Rückgabe Kz_Parm_Moeglich auf false
-            KzVariante = (KzWahl_A = "SU")
+            KzVariante = (Faktor_A = 1)
             If KzVariante Then
                 Gleis_Abstand = 3
             Else
@@ -1289,7 +1300,7 @@ Public Class Form2_EditNeu
             'Variieren des Winkel um 0.1Grad in beide Richtungen
             'bis Gleis berechenbar
             'falls nicht berechenbar, Rückgabe Kz_Parm_Moeglich auf false
-            KzVariante = (KzWahl_W = "SU")
+            KzVariante = (Faktor_W = 1)
             If KzVariante Then
                 Gleis_Winkel = 3
             Else
@@ -1309,7 +1320,7 @@ Public Class Form2_EditNeu
             'Variieren des Radius um 1 mm in beide Richtungen
             'bis Gleis berechenbar, parameter unverändert “asymetrischer Schritt”
             'falls nicht berechenbar, Rückgabe Kz_Parm_Moeglich auf false
-            KzVariante = (KzWahl_R = "SU")
+            KzVariante = (Faktor_R = 1)
             If KzVariante Then
                 Gleis_Radius = 23
             Else

@@ -540,7 +540,7 @@ Partial Public Class Form33
         Next i
 
         For i = 0 To DiPla_DimPassZie Step 1
-            If DiPla_KonfliktPassZieWeg1(d, z, i) <> 0 Then
+            If DiPla_KonfliktPassZie(d, z, i) <> 0 Then
                 AnzPassZieKonflikte = AnzPassZieKonflikte + 1
             End If
         Next i

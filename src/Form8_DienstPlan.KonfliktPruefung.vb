@@ -36,7 +36,7 @@ Partial Public Class Form8_DienstPlan
         ' against the later orders.
         ZielGleis1 = PlanEx_Main.DiPla_ZielGleise(x, z)
         '------------------------------------------------------------------------
-40:     For X1 = x + 1 To PlanEx_Main.DiPla_Index
+40:     For X1 = x + 1 To PlanEx_Main.DiPla_Index - 1
 50:         For Y1 = 0 To 7
                 ' 255 ends the target list of an order. Slots after it are never read.
                 If PlanEx_Main.DiPla_ZielGleise(X1, Y1) = 255 Then Exit For

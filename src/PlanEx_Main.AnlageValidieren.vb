@@ -53,7 +53,8 @@ Partial Public Class PlanEx_Main
             ZwAr_Ykoordinate(J) = 0
             J = J + 1
         Next
-        ' From here on, J is the next free slot in the error list, which holds slots 0 to 100.
+        ' From here on, J is the next free slot in the error list, which holds slots 0 to 100. Once
+        ' it is full, each further finding takes the last slot.
         J = 0
         ' These Shared arrays keep their contents between calls, so they are reset before every
         ' run. 255 means no end was found in that row.
@@ -167,7 +168,7 @@ Partial Public Class PlanEx_Main
                         ZwAr_FehlerArt(J) = 2
                         ZwAr_Xkoordinate(J) = GlAnl_EndGleiseWest(Y)
                         ZwAr_Ykoordinate(J) = Y
-                        J = J + 1
+                        If J < 100 Then J = J + 1
                         KzSaveStop = True
                     End If
                 ElseIf GlAnl_Ausrichtung(GlAnl_EndGleiseWest(Y), Y) = 0 Or GlAnl_Ausrichtung(GlAnl_EndGleiseWest(Y), Y) = 3 Then
@@ -178,7 +179,7 @@ Partial Public Class PlanEx_Main
                         ZwAr_FehlerArt(J) = 2
                         ZwAr_Xkoordinate(J) = GlAnl_EndGleiseWest(Y)
                         ZwAr_Ykoordinate(J) = Y
-                        J = J + 1
+                        If J < 100 Then J = J + 1
                         KzSaveStop = True
                     End If  'GleisSymbol kann nur Diogonale sein, die Symbol-Nachbarn sind einfach leer!
                 Else
@@ -188,7 +189,7 @@ Partial Public Class PlanEx_Main
                         ZwAr_FehlerArt(J) = 2
                         ZwAr_Xkoordinate(J) = GlAnl_EndGleiseWest(Y)
                         ZwAr_Ykoordinate(J) = Y
-                        J = J + 1
+                        If J < 100 Then J = J + 1
                         KzSaveStop = True
                     End If
                 End If
@@ -209,7 +210,7 @@ Partial Public Class PlanEx_Main
                         ZwAr_FehlerArt(J) = 3
                         ZwAr_Xkoordinate(J) = GlAnl_EndGleiseOst(Y)
                         ZwAr_Ykoordinate(J) = Y
-                        J = J + 1
+                        If J < 100 Then J = J + 1
                         KzSaveStop = True
                     End If
                 ElseIf GlAnl_Ausrichtung(GlAnl_EndGleiseOst(Y), Y) = 0 Or GlAnl_Ausrichtung(GlAnl_EndGleiseOst(Y), Y) = 3 Then
@@ -220,7 +221,7 @@ Partial Public Class PlanEx_Main
                         ZwAr_FehlerArt(J) = 3
                         ZwAr_Xkoordinate(J) = GlAnl_EndGleiseOst(Y)
                         ZwAr_Ykoordinate(J) = Y
-                        J = J + 1
+                        If J < 100 Then J = J + 1
                         KzSaveStop = True
                     End If  'GleisSymbol kann nur Diogonale sein, die Symbol-Nachbarn sind einfach leer!
                 Else
@@ -230,7 +231,7 @@ Partial Public Class PlanEx_Main
                         ZwAr_FehlerArt(J) = 3
                         ZwAr_Xkoordinate(J) = GlAnl_EndGleiseOst(Y)
                         ZwAr_Ykoordinate(J) = Y
-                        J = J + 1
+                        If J < 100 Then J = J + 1
                         KzSaveStop = True
                     End If
                 End If
@@ -259,7 +260,7 @@ Partial Public Class PlanEx_Main
                             ZwAr_FehlerArt(J) = 1
                             ZwAr_Xkoordinate(J) = X
                             ZwAr_Ykoordinate(J) = Y2
-                            J = J + 1                           'in der Fehler-Liste wird bei nzu 10 der Nachfolger markiert
+                            If J < 100 Then J = J + 1                           'in der Fehler-Liste wird bei nzu 10 der Nachfolger markiert
                             KzSaveStop = True
                         Else                            ' ok, nur ein Trennobj-Symbol
                             'Prüfung nach einmal erkannter Verletzung ist i.O.
@@ -272,7 +273,7 @@ Partial Public Class PlanEx_Main
                             ZwAr_FehlerArt(J) = 1
                             ZwAr_Xkoordinate(J) = X
                             ZwAr_Ykoordinate(J) = Y2
-                            J = J + 1                           'in der Fehler-Liste wird bei nzu 10 der Nachfolger markiert
+                            If J < 100 Then J = J + 1                           'in der Fehler-Liste wird bei nzu 10 der Nachfolger markiert
                             KzSaveStop = True
                         Else                                    ' ok, nur ein Bahnsteig-Symbol
                             'Prüfung nach einmal erkannter Verletzung ist i.O.
@@ -286,7 +287,7 @@ Partial Public Class PlanEx_Main
                             ZwAr_FehlerArt(J) = 1
                             ZwAr_Xkoordinate(J) = X
                             ZwAr_Ykoordinate(J) = Y2
-                            J = J + 1                           'in der Fehler-Liste wird bei nzu 10 der Nachfolger markiert
+                            If J < 100 Then J = J + 1                           'in der Fehler-Liste wird bei nzu 10 der Nachfolger markiert
                             KzSaveStop = True
                         Else                                    ' ok, nur Gleis-Symbole
                             'Prüfung nach einmal erkannter Verletzung ist i.O.
@@ -308,7 +309,7 @@ Partial Public Class PlanEx_Main
                     ZwAr_FehlerArt(J) = 4
                     ZwAr_Xkoordinate(J) = X16
                     ZwAr_Ykoordinate(J) = 0
-                    J = J + 1
+                    If J < 100 Then J = J + 1
                     KzSaveStop = True                   'Verletzung
                 End If
             End If
@@ -323,7 +324,7 @@ Partial Public Class PlanEx_Main
                     ZwAr_FehlerArt(J) = 5
                     ZwAr_Xkoordinate(J) = X16
                     ZwAr_Ykoordinate(J) = 100
-                    J = J + 1
+                    If J < 100 Then J = J + 1
                     KzSaveStop = True                   'Verletzung
                 End If
             End If
@@ -339,7 +340,7 @@ Partial Public Class PlanEx_Main
                     ZwAr_FehlerArt(J) = 6
                     ZwAr_Xkoordinate(J) = 0
                     ZwAr_Ykoordinate(J) = Y
-                    J = J + 1
+                    If J < 100 Then J = J + 1
                     KzSaveStop = True                   'Verletzung
                 End If
             End If
@@ -355,7 +356,7 @@ Partial Public Class PlanEx_Main
                     ZwAr_FehlerArt(J) = 7
                     ZwAr_Xkoordinate(J) = 100
                     ZwAr_Ykoordinate(J) = Y
-                    J = J + 1
+                    If J < 100 Then J = J + 1
                     KzSaveStop = True                   'Verletzung
                 End If
             End If
@@ -433,7 +434,7 @@ Partial Public Class PlanEx_Main
                         ZwAr_FehlerArt(J) = 8
                         ZwAr_Xkoordinate(J) = X16
                         ZwAr_Ykoordinate(J) = Y
-                        J = J + 1                           'in der Fehler-Liste wird der Fehler eingetragen
+                        If J < 100 Then J = J + 1                           'in der Fehler-Liste wird der Fehler eingetragen
                         KzSaveStop = True                   'Verletzung
                     End If
                 End If
@@ -457,7 +458,7 @@ Partial Public Class PlanEx_Main
                             ZwAr_FehlerArt(J) = 9
                             ZwAr_Xkoordinate(J) = X16
                             ZwAr_Ykoordinate(J) = Y
-                            J = J + 1                           'in der Fehler-Liste wird der Fehler eingetragen
+                            If J < 100 Then J = J + 1                           'in der Fehler-Liste wird der Fehler eingetragen
                             KzSaveStop = True                   'Verletzung
                         End If
                     Else                                    'Weiche ist nach Ost oder West ausgerichtet
@@ -469,7 +470,7 @@ Partial Public Class PlanEx_Main
                             ZwAr_FehlerArt(J) = 9
                             ZwAr_Xkoordinate(J) = X16
                             ZwAr_Ykoordinate(J) = Y
-                            J = J + 1                           'in der Fehler-Liste wird der Fehler eingetragen
+                            If J < 100 Then J = J + 1                           'in der Fehler-Liste wird der Fehler eingetragen
                             KzSaveStop = True                   'Verletzung
                         End If
                     End If
@@ -490,7 +491,7 @@ Partial Public Class PlanEx_Main
                         ZwAr_FehlerArt(J) = 10
                         ZwAr_Xkoordinate(J) = X16
                         ZwAr_Ykoordinate(J) = Y
-                        J = J + 1                           'in der Fehler-Liste wird ein Signal 10 = 11 markiert
+                        If J < 100 Then J = J + 1                           'in der Fehler-Liste wird ein Signal 10 = 11 markiert
                         KzSaveStop = True                   'Verletzung
                     Else
                         'ist nur Nachbar links-Y-Symbol, ist ok!
@@ -511,7 +512,7 @@ Partial Public Class PlanEx_Main
                         ZwAr_FehlerArt(J) = 11
                         ZwAr_Xkoordinate(J) = X16
                         ZwAr_Ykoordinate(J) = Y
-                        J = J + 1                           'in der Fehler-Liste wird ein Signal 10 = 11 markiert
+                        If J < 100 Then J = J + 1                           'in der Fehler-Liste wird ein Signal 10 = 11 markiert
                         KzSaveStop = True                   'Verletzung
                         ' Exit For leaves the For Y loop around this Do loop. The first signal
                         ' error therefore ends the signal scan for all remaining rows, and at most
@@ -525,7 +526,7 @@ Partial Public Class PlanEx_Main
                             ZwAr_FehlerArt(J) = 11
                             ZwAr_Xkoordinate(J) = X16
                             ZwAr_Ykoordinate(J) = Y
-                            J = J + 1
+                            If J < 100 Then J = J + 1
                             KzSaveStop = True                   'Verletzung
                             Exit For
                         Else        'prüfe links1(!), rechts1(!) auf folgendes "Sig"
@@ -537,7 +538,7 @@ Partial Public Class PlanEx_Main
                                     ZwAr_FehlerArt(J) = 11
                                     ZwAr_Xkoordinate(J) = X16
                                     ZwAr_Ykoordinate(J) = Y
-                                    J = J + 1
+                                    If J < 100 Then J = J + 1
                                     KzSaveStop = True                   'Verletzung
                                     Exit For
                                 End If
@@ -551,7 +552,7 @@ Partial Public Class PlanEx_Main
                                     ZwAr_FehlerArt(J) = 11
                                     ZwAr_Xkoordinate(J) = X16
                                     ZwAr_Ykoordinate(J) = Y
-                                    J = J + 1
+                                    If J < 100 Then J = J + 1
                                     KzSaveStop = True                   'Verletzung
                                     Exit For
                                 End If

@@ -636,8 +636,53 @@ Public Class DienstplanTests
                 ' P32: D→B with reversal, F→B without, same trains
                 PlanEx_Main.DiPla_RichtUmkehr(2) = True
                 Programm.Klicken(f8, "PictureBox3")
-                Assert.Equal({"A-F08-P2401", "E-F08-P2402", "E-F08-P2403", "E-F08-P2404"}, Programm.Meldungen.ToArray())
+                ' P26 reads no further than the last line: B→D in the slot after it is no line
+                PlanEx_Main.DiPla_StartGleis(4) = 1 : PlanEx_Main.DiPla_ZielGleise(4, 0) = 5
+                Programm.Klicken(f8, "PictureBox3")
+                PlanEx_Main.DiPla_StartGleis(4) = 255 : PlanEx_Main.DiPla_ZielGleise(4, 0) = 255
+                Assert.Equal({"A-F08-P2401", "E-F08-P2402", "E-F08-P2403", "E-F08-P2404", "E-F08-P2404"}, Programm.Meldungen.ToArray())
                 Assert.False(File.Exists(Datei))
+            End Sub)
+    End Sub
+
+    ''' <summary>Gleisparameter berechnen (Form23): a value out of range, or an empty one, is reported and nothing is calculated for it.</summary>
+    <Fact>
+    Public Sub Gleisparameter_AbgewiesenerOderLeererWertWirdNichtBerechnet()
+        ImDienstplan(
+            Sub(f8)
+                Dim Meldungen = 0, Zeilen As New List(Of Integer), Fehler As Exception = Nothing
+                Dim Uhr As New Timer With {.Interval = 200}
+                AddHandler Uhr.Tick,
+                    Sub()
+                        Dim Meldung = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(d) d.Visible AndAlso d.GetType().Name = "MessageBoxForm")
+                        If Meldung Is Nothing OrElse Meldung.Tag IsNot Nothing Then Return
+                        Meldung.Tag = 1
+                        Meldungen += 1
+                        Meldung.BeginInvoke(New MethodInvoker(AddressOf Meldung.Controls.OfType(Of Button).First().PerformClick))
+                    End Sub
+                Uhr.Start()
+                Antwort(Of Form23)(
+                    Sub(d)
+                        Try
+                            Rufen(d, "PictureBox2_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+                            Dim Liste = Programm.Steuerelement(Of ListView)(d, "ListView1")
+                            For Each Eingabe In {"", "TextBox3=1500", "TextBox2="}
+                                If Eingabe <> "" Then Programm.Steuerelement(Of TextBox)(d, Eingabe.Split("="c)(0)).Text = Eingabe.Split("="c)(1)
+                                Programm.Klicken(d, "Button1")
+                                Zeilen.Add(Liste.Items.Count)
+                            Next
+                        Catch ex As Exception
+                            Fehler = ex
+                        End Try
+                        d.Close()
+                    End Sub)
+                Programm.Klicken(f8, "GleisParameterBerechnenToolStripMenuItem")
+                Uhr.Stop()
+                Uhr.Dispose()
+                If Fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Fehler).Throw()
+                Assert.True(Zeilen(0) > 0)
+                Assert.Equal({0, 0}, Zeilen.Skip(1).ToArray())
+                Assert.Equal(2, Meldungen)
             End Sub)
     End Sub
 

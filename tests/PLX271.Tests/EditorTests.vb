@@ -573,6 +573,13 @@ Public Class EditorTests
                         Programm.Klicken(d, "Button1")
                         Assert.True(d.Visible)
                         Assert.Equal(New String() {"E-F02-TB200", "E-F02-TB200"}, Programm.Meldungen.ToArray)
+                        ' Rechnen with a parameter box its check refused: the same message, nothing calculated
+                        Dim Abstand = Programm.Steuerelement(Of TextBox)(d, "TextBox10")
+                        GetType(Form2_EditNeu).GetMethod("TextBox10_Enter", Alle).Invoke(d, {Abstand, EventArgs.Empty})
+                        Abstand.Text = "x"
+                        Pruefen(d, "TextBox10")
+                        Programm.Klicken(d, "Button5")
+                        Assert.Equal(New String() {"E-F02-TB200", "E-F02-TB200", "E-F02-TB102", "E-F02-TB102"}, Programm.Meldungen.ToArray)
                         Programm.Klicken(d, "Button3")
                     End Sub)
                 Programm.Klicken(f, "PictureBox1")
@@ -612,6 +619,17 @@ Public Class EditorTests
                         Programm.Klicken(d, "Button7")
                         Programm.Klicken(d, "Button9")
                         Assert.False(PlanEx_Main.KzSymbolFehler)
+                        ' the same failed run from the angle box, Vorschlagen with no direction chosen:
+                        ' the sweep runs upward from its lower bound, as after one click
+                        Dim Winkel = Programm.Steuerelement(Of TextBox)(d, "TextBox11")
+                        Dim Gefunden = Winkel.Text
+                        GetType(Form2_EditNeu).GetMethod("TextBox11_Enter", Alle).Invoke(d, {Winkel, EventArgs.Empty})
+                        Abstand.Text = "15"
+                        Winkel.Text = "3"
+                        Programm.Klicken(d, "Button5")
+                        Programm.Klicken(d, "Button9")
+                        Assert.False(PlanEx_Main.KzSymbolFehler)
+                        Assert.Equal(Gefunden, Winkel.Text)
 
                         Programm.Steuerelement(Of TextBox)(d, "TextBox1").Text = "Anders"
                         Programm.Klicken(d, "Button2")
@@ -700,6 +718,20 @@ Public Class EditorTests
                 Assert.True(File.Exists(Datei))
                 Assert.Contains("H-C01-P5100", Programm.Meldungen)
                 Assert.Contains("GleisSymbol=X=011,Y=010,Sym=00", File.ReadAllText(Datei))
+
+                ' more findings than the list's 101 slots (60 lone tracks, two ends each): a full list
+                File.Delete(Datei)
+                For y = 20 To 79
+                    PlanEx_Main.GlAnl_GleisSymbol(30, y) = 0
+                Next
+                Antwort(Of Form7)(
+                    Sub(d)
+                        Liste = Programm.Steuerelement(Of ListBox)(d, "ListBox1").Items.Cast(Of String).ToArray
+                        Programm.Klicken(d, "Button1")
+                    End Sub)
+                Programm.Klicken(f, "PlanExAnlageSpeichernToolStripMenuItem")
+                Assert.Equal(101, Liste.Length)
+                Assert.False(File.Exists(Datei))
             End Sub)
         File.Delete(Datei)
     End Sub

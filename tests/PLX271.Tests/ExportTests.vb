@@ -390,6 +390,30 @@ Public Class ExportTests
             End Sub, Gbs:=True)
     End Sub
 
+    ''' <summary>P62 counts a line's common pass-target conflicts from the common list, not from way 1's.</summary>
+    <Fact>
+    Public Sub P62_GemeinsamePassivzielKonflikteAusDerGemeinsamenListe()
+        Programm.Ausfuehren(
+            Sub()
+                Dim Alt = {PlanEx_Main.DiPla_KonfliktPassZie, PlanEx_Main.DiPla_KonfliktPassZieWeg1}
+                Dim AltDim = PlanEx_Main.DiPla_DimPassZie, AltDim1 = PlanEx_Main.DiPla_DimPassZieWeg1
+                Try
+                    ' line 0, target 0: two common conflicts, none on way 1
+                    PlanEx_Main.DiPla_KonfliktPassZie = New Short(100, 7, 2) {}
+                    PlanEx_Main.DiPla_KonfliktPassZieWeg1 = New Short(100, 7, 2) {}
+                    PlanEx_Main.DiPla_DimPassZie = 2 : PlanEx_Main.DiPla_DimPassZieWeg1 = 2
+                    PlanEx_Main.DiPla_KonfliktPassZie(0, 0, 0) = 4 : PlanEx_Main.DiPla_KonfliktPassZie(0, 0, 2) = 7
+                    Using F33 As New Form33
+                        Aufruf(F33, "P62_ErmittelnAnzahlZielkonflikte", CByte(0), CByte(0))
+                        Assert.Equal(2, CInt(Programm.Steuerelement(Of Byte)(F33, "AnzPassZieKonflikte")))
+                    End Using
+                Finally
+                    PlanEx_Main.DiPla_KonfliktPassZie = Alt(0) : PlanEx_Main.DiPla_KonfliktPassZieWeg1 = Alt(1)
+                    PlanEx_Main.DiPla_DimPassZie = AltDim : PlanEx_Main.DiPla_DimPassZieWeg1 = AltDim1
+                End Try
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub Form36_AusschlussEinesKleinbuchstabenGleisesErreichtP68C()
         Programm.Ausfuehren(
