@@ -17,7 +17,7 @@ Partial Public Class Form8_DienstPlan
 
         Dim x As Byte = 0
         Dim z As Byte = 0
-        Dim X1 As Byte = 0
+        Dim X1 As Short = 0
         Dim Y1 As Byte = 0
         '------------------------------------------------------------------------------------------------------------------
         'The loop compares Target1 of one order with start of the next orders
