@@ -162,14 +162,7 @@ Public Class Form2_EditNeu
         'hier komplett alle Textboxen erneut prüfen...
         ' A number box whose Validating handler refused its text (empty, or no number) still holds
         ' it: the handler reports it again and nothing is taken over, before the conversions below.
-        For Each Feld As TextBox In {TextBox2, TextBox3, TextBox4, TextBox6, TextBox7, TextBox8, TextBox10, TextBox11, TextBox12}
-            Try
-                Zahl = Feld.Text
-            Catch
-                Me.GetType().GetMethod(Feld.Name & "_Validating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Me, {Feld, New System.ComponentModel.CancelEventArgs})
-                Exit Sub
-            End Try
-        Next
+        If P07_ZahlfeldAbgewiesen({TextBox2, TextBox3, TextBox4, TextBox6, TextBox7, TextBox8, TextBox10, TextBox11, TextBox12}) Then Exit Sub
         ' A corrected value is shown first; the next click takes it over.
         Dim KzKorrigiert As Boolean
         P01_Validierung(KzKorrigiert)
@@ -281,14 +274,7 @@ Public Class Form2_EditNeu
 
         ' A parameter box whose Validating handler refused its text is reported again, as in
         ' Übernehmen, and nothing is calculated.
-        For Each Feld As TextBox In {TextBox10, TextBox11, TextBox12}
-            Try
-                Zahl = Feld.Text
-            Catch
-                Me.GetType().GetMethod(Feld.Name & "_Validating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Me, {Feld, New System.ComponentModel.CancelEventArgs})
-                Exit Sub
-            End Try
-        Next
+        If P07_ZahlfeldAbgewiesen({TextBox10, TextBox11, TextBox12}) Then Exit Sub
 
         'Button Aussehen
         Button5.BackColor = Color.LightGray
@@ -1406,6 +1392,22 @@ Public Class Form2_EditNeu
         Button10.Enabled = False
 
     End Sub
+
+    ''' <summary>
+    ''' Finds the first box whose text is no number, has its own Validating handler report it again
+    ''' and returns True; False when every box holds a number.
+    ''' </summary>
+    Private Function P07_ZahlfeldAbgewiesen(ByVal Felder As TextBox()) As Boolean
+        For Each Feld As TextBox In Felder
+            Try
+                Zahl = Feld.Text
+            Catch
+                Me.GetType().GetMethod(Feld.Name & "_Validating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Me, {Feld, New System.ComponentModel.CancelEventArgs})
+                Return True
+            End Try
+        Next
+        Return False
+    End Function
 
     Private Sub TabPage3_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabPage3.Leave
         'Radio Button
