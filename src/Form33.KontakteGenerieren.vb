@@ -93,12 +93,11 @@ Partial Public Class Form33
 	''' P68D - Weichenstraße aus der Liste der Analogie zum Dienstplan entnehmen
 	''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 	Private Sub P68D_WeichenstrassenDienstplanAnalogie(ByVal s As Byte, ByVal z As Byte, ByRef KzAusschluss As Boolean)
-		Dim i, k As Byte
+		Dim i As Integer, k As Byte
 		
 		' KzAusschluss stays False only when a duty-plan entry for start s lists z among its eight
 		' target slots. With no entries, every pair is excluded.
 		KzAusschluss = False
-		If DiPla_Index Then
 		For i = 0 To DiPla_Index - 1
 			If DiPla_StartGleis(i) = s Then
 				For k = 0 To 7
@@ -108,7 +107,6 @@ Partial Public Class Form33
 				Next k
 			End If
 		Next i
-		End If
 		KzAusschluss = True
 		
 	End Sub
